@@ -1,0 +1,1371 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmOMS1S13
+    Inherits BaseForm
+
+    '      フォームをデザインするには、デザイナーのサポートが必要です。
+    'コード エディターを使用してフォームを変更しないで下さい。
+
+    'Form は dispose をオーバーライドしてコンポーネント一覧をクリーンアップします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOMS1S13))
+        Me.radXY01 = New ctlRadioButton()
+        Me.radXY00 = New ctlRadioButton()
+        Me.grpRpm = New System.Windows.Forms.GroupBox()
+        Me.grpBrand = New System.Windows.Forms.GroupBox()
+        Me.lblComment = New System.Windows.Forms.Label()
+        Me.lblInertia0 = New System.Windows.Forms.Label()
+        Me.lblTitle00 = New System.Windows.Forms.Label()
+        Me.lblTitle02 = New System.Windows.Forms.Label()
+        Me.btnBack = New System.Windows.Forms.Button()
+        Me.TabControl1 = New System.Windows.Forms.TabControl()
+        Me.TabPage1 = New System.Windows.Forms.TabPage()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.TextM0 = New ctlNumberBox()
+        Me.Label53 = New System.Windows.Forms.Label()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.Label54 = New System.Windows.Forms.Label()
+        Me.TextP0 = New ctlNumberBox()
+        Me.Label56 = New System.Windows.Forms.Label()
+        Me.cboMaterial0 = New ctlComboBox()
+        Me.Label52 = New System.Windows.Forms.Label()
+        Me.TextL0 = New ctlNumberBox()
+        Me.Label51 = New System.Windows.Forms.Label()
+        Me.TextD10 = New ctlNumberBox()
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.radMode00 = New ctlRadioButton()
+        Me.radMode01 = New ctlRadioButton()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.TabPage2 = New System.Windows.Forms.TabPage()
+        Me.Label24 = New System.Windows.Forms.Label()
+        Me.Label25 = New System.Windows.Forms.Label()
+        Me.TextD11 = New ctlNumberBox()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.Label15 = New System.Windows.Forms.Label()
+        Me.Label16 = New System.Windows.Forms.Label()
+        Me.TextM1 = New ctlNumberBox()
+        Me.Label17 = New System.Windows.Forms.Label()
+        Me.Label18 = New System.Windows.Forms.Label()
+        Me.Label19 = New System.Windows.Forms.Label()
+        Me.TextP1 = New ctlNumberBox()
+        Me.Label20 = New System.Windows.Forms.Label()
+        Me.cboMaterial1 = New ctlComboBox()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.TextL1 = New ctlNumberBox()
+        Me.Label22 = New System.Windows.Forms.Label()
+        Me.TextD2 = New ctlNumberBox()
+        Me.GroupBox3 = New System.Windows.Forms.GroupBox()
+        Me.radMode10 = New ctlRadioButton()
+        Me.radMode11 = New ctlRadioButton()
+        Me.PictureBox2 = New System.Windows.Forms.PictureBox()
+        Me.GroupBox5 = New System.Windows.Forms.GroupBox()
+        Me.radXY11 = New ctlRadioButton()
+        Me.radXY10 = New ctlRadioButton()
+        Me.TabPage3 = New System.Windows.Forms.TabPage()
+        Me.Label26 = New System.Windows.Forms.Label()
+        Me.Label27 = New System.Windows.Forms.Label()
+        Me.TextA0 = New ctlNumberBox()
+        Me.Label31 = New System.Windows.Forms.Label()
+        Me.Label32 = New System.Windows.Forms.Label()
+        Me.Label33 = New System.Windows.Forms.Label()
+        Me.TextM2 = New ctlNumberBox()
+        Me.Label34 = New System.Windows.Forms.Label()
+        Me.Label35 = New System.Windows.Forms.Label()
+        Me.Label36 = New System.Windows.Forms.Label()
+        Me.TextP2 = New ctlNumberBox()
+        Me.Label37 = New System.Windows.Forms.Label()
+        Me.cboMaterial2 = New ctlComboBox()
+        Me.Label38 = New System.Windows.Forms.Label()
+        Me.TextC = New ctlNumberBox()
+        Me.Label39 = New System.Windows.Forms.Label()
+        Me.TextB = New ctlNumberBox()
+        Me.GroupBox6 = New System.Windows.Forms.GroupBox()
+        Me.radMode20 = New ctlRadioButton()
+        Me.radMode21 = New ctlRadioButton()
+        Me.PictureBox3 = New System.Windows.Forms.PictureBox()
+        Me.GroupBox8 = New System.Windows.Forms.GroupBox()
+        Me.radXY21 = New ctlRadioButton()
+        Me.radXY20 = New ctlRadioButton()
+        Me.TabPage4 = New System.Windows.Forms.TabPage()
+        Me.Label41 = New System.Windows.Forms.Label()
+        Me.Label42 = New System.Windows.Forms.Label()
+        Me.txtWorkInertia = New ctlNumberBox()
+        Me.Label43 = New System.Windows.Forms.Label()
+        Me.Label44 = New System.Windows.Forms.Label()
+        Me.TextM3 = New ctlNumberBox()
+        Me.btnOK = New System.Windows.Forms.Button()
+        Me.btnCalc = New System.Windows.Forms.Button()
+        Me.grpRpm.SuspendLayout()
+        Me.grpBrand.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        Me.GroupBox2.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.TabPage2.SuspendLayout()
+        Me.GroupBox3.SuspendLayout()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox5.SuspendLayout()
+        Me.TabPage3.SuspendLayout()
+        Me.GroupBox6.SuspendLayout()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox8.SuspendLayout()
+        Me.TabPage4.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'radXY01
+        '
+        Me.radXY01.AutoSize = True
+        Me.radXY01.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY01.Location = New System.Drawing.Point(84, 24)
+        Me.radXY01.Name = "radXY01"
+        Me.radXY01.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY01.Size = New System.Drawing.Size(67, 17)
+        Me.radXY01.TabIndex = 1
+        Me.radXY01.Text = "Y-Axis"
+        Me.radXY01.UseVisualStyleBackColor = True
+        '
+        'radXY00
+        '
+        Me.radXY00.AutoSize = True
+        Me.radXY00.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY00.Location = New System.Drawing.Point(12, 24)
+        Me.radXY00.Name = "radXY00"
+        Me.radXY00.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY00.Size = New System.Drawing.Size(67, 17)
+        Me.radXY00.TabIndex = 0
+        Me.radXY00.Text = "X-Axis"
+        Me.radXY00.UseVisualStyleBackColor = True
+        '
+        'grpRpm
+        '
+        Me.grpRpm.Controls.Add(Me.radXY01)
+        Me.grpRpm.Controls.Add(Me.radXY00)
+        Me.grpRpm.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.grpRpm.Location = New System.Drawing.Point(256, 8)
+        Me.grpRpm.Name = "grpRpm"
+        Me.grpRpm.Size = New System.Drawing.Size(156, 60)
+        Me.grpRpm.TabIndex = 0
+        Me.grpRpm.TabStop = False
+        Me.grpRpm.Text = "Rotation Axis"
+        '
+        'grpBrand
+        '
+        Me.grpBrand.Controls.Add(Me.lblComment)
+        Me.grpBrand.Controls.Add(Me.lblInertia0)
+        Me.grpBrand.Controls.Add(Me.lblTitle00)
+        Me.grpBrand.Controls.Add(Me.lblTitle02)
+        Me.grpBrand.Location = New System.Drawing.Point(8, 375)
+        Me.grpBrand.Name = "grpBrand"
+        Me.grpBrand.Size = New System.Drawing.Size(600, 79)
+        Me.grpBrand.TabIndex = 1
+        Me.grpBrand.TabStop = False
+        Me.grpBrand.Text = "Calculation Result"
+        '
+        'lblComment
+        '
+        Me.lblComment.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblComment.Location = New System.Drawing.Point(12, 47)
+        Me.lblComment.Name = "lblComment"
+        Me.lblComment.Size = New System.Drawing.Size(576, 23)
+        Me.lblComment.TabIndex = 112
+        Me.lblComment.Text = "Inertia:"
+        Me.lblComment.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblInertia0
+        '
+        Me.lblInertia0.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblInertia0.Location = New System.Drawing.Point(271, 20)
+        Me.lblInertia0.Name = "lblInertia0"
+        Me.lblInertia0.Size = New System.Drawing.Size(121, 23)
+        Me.lblInertia0.TabIndex = 111
+        Me.lblInertia0.Text = "9XXXXXXXX.99"
+        Me.lblInertia0.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblTitle00
+        '
+        Me.lblTitle00.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblTitle00.Location = New System.Drawing.Point(12, 20)
+        Me.lblTitle00.Name = "lblTitle00"
+        Me.lblTitle00.Size = New System.Drawing.Size(232, 23)
+        Me.lblTitle00.TabIndex = 75
+        Me.lblTitle00.Text = "Inertia:"
+        Me.lblTitle00.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblTitle02
+        '
+        Me.lblTitle02.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblTitle02.Location = New System.Drawing.Point(396, 20)
+        Me.lblTitle02.Name = "lblTitle02"
+        Me.lblTitle02.Size = New System.Drawing.Size(144, 23)
+        Me.lblTitle02.TabIndex = 82
+        Me.lblTitle02.Text = "X10^-4･kg･m^2"
+        Me.lblTitle02.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'btnBack
+        '
+        Me.btnBack.Location = New System.Drawing.Point(296, 460)
+        Me.btnBack.Name = "btnBack"
+        Me.btnBack.Size = New System.Drawing.Size(100, 36)
+        Me.btnBack.TabIndex = 103
+        Me.btnBack.Text = "Cancel"
+        Me.btnBack.UseVisualStyleBackColor = True
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
+        Me.TabControl1.Controls.Add(Me.TabPage3)
+        Me.TabControl1.Controls.Add(Me.TabPage4)
+        Me.TabControl1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TabControl1.Location = New System.Drawing.Point(8, 32)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(600, 336)
+        Me.TabControl1.SizeMode = System.Windows.Forms.TabSizeMode.Fixed
+        Me.TabControl1.TabIndex = 0
+        '
+        'TabPage1
+        '
+        Me.TabPage1.BackColor = System.Drawing.Color.Silver
+        Me.TabPage1.Controls.Add(Me.Label4)
+        Me.TabPage1.Controls.Add(Me.Label3)
+        Me.TabPage1.Controls.Add(Me.Label2)
+        Me.TabPage1.Controls.Add(Me.TextM0)
+        Me.TabPage1.Controls.Add(Me.Label53)
+        Me.TabPage1.Controls.Add(Me.Label14)
+        Me.TabPage1.Controls.Add(Me.Label54)
+        Me.TabPage1.Controls.Add(Me.TextP0)
+        Me.TabPage1.Controls.Add(Me.Label56)
+        Me.TabPage1.Controls.Add(Me.cboMaterial0)
+        Me.TabPage1.Controls.Add(Me.Label52)
+        Me.TabPage1.Controls.Add(Me.TextL0)
+        Me.TabPage1.Controls.Add(Me.Label51)
+        Me.TabPage1.Controls.Add(Me.TextD10)
+        Me.TabPage1.Controls.Add(Me.GroupBox2)
+        Me.TabPage1.Controls.Add(Me.PictureBox1)
+        Me.TabPage1.Controls.Add(Me.grpRpm)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(592, 309)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "Cylinder"
+        '
+        'Label4
+        '
+        Me.Label4.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label4.Location = New System.Drawing.Point(528, 216)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(52, 23)
+        Me.Label4.TabIndex = 114
+        Me.Label4.Text = "kg"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label3
+        '
+        Me.Label3.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label3.Location = New System.Drawing.Point(528, 132)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(52, 23)
+        Me.Label3.TabIndex = 113
+        Me.Label3.Text = "mm"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label2
+        '
+        Me.Label2.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label2.Location = New System.Drawing.Point(528, 104)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(52, 23)
+        Me.Label2.TabIndex = 112
+        Me.Label2.Text = "mm"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextM0
+        '
+        Me.TextM0.AllowZero = False
+        Me.TextM0.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextM0.DecKeta = 2
+        Me.TextM0.ErrorCode = "ERR_R0095"
+        Me.TextM0.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextM0.Location = New System.Drawing.Point(380, 216)
+        Me.TextM0.MaxLength = 8
+        Me.TextM0.MaxValue = New Decimal(New Integer() {9999999, 0, 0, 131072})
+        Me.TextM0.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextM0.Name = "TextM0"
+        Me.TextM0.Size = New System.Drawing.Size(144, 23)
+        Me.TextM0.StatusMessageCode = "STS_R0095"
+        Me.TextM0.TabIndex = 6
+        Me.TextM0.Text = "0"
+        Me.TextM0.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label53
+        '
+        Me.Label53.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label53.Location = New System.Drawing.Point(226, 216)
+        Me.Label53.Name = "Label53"
+        Me.Label53.Size = New System.Drawing.Size(144, 23)
+        Me.Label53.TabIndex = 101
+        Me.Label53.Text = "Mass:"
+        Me.Label53.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label14
+        '
+        Me.Label14.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label14.Location = New System.Drawing.Point(488, 188)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(96, 23)
+        Me.Label14.TabIndex = 99
+        Me.Label14.Text = "X10^3･kg/m^3"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label54
+        '
+        Me.Label54.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label54.Location = New System.Drawing.Point(226, 188)
+        Me.Label54.Name = "Label54"
+        Me.Label54.Size = New System.Drawing.Size(144, 23)
+        Me.Label54.TabIndex = 98
+        Me.Label54.Text = "Density:"
+        Me.Label54.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextP0
+        '
+        Me.TextP0.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextP0.DecKeta = 2
+        Me.TextP0.ErrorCode = "ERR_R0004"
+        Me.TextP0.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextP0.Location = New System.Drawing.Point(380, 188)
+        Me.TextP0.MaxLength = 5
+        Me.TextP0.MaxValue = New Decimal(New Integer() {9999, 0, 0, 131072})
+        Me.TextP0.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextP0.Name = "TextP0"
+        Me.TextP0.Size = New System.Drawing.Size(104, 23)
+        Me.TextP0.StatusMessageCode = "STS_R0004"
+        Me.TextP0.TabIndex = 5
+        Me.TextP0.Text = "0"
+        Me.TextP0.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label56
+        '
+        Me.Label56.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label56.Location = New System.Drawing.Point(226, 160)
+        Me.Label56.Name = "Label56"
+        Me.Label56.Size = New System.Drawing.Size(144, 23)
+        Me.Label56.TabIndex = 96
+        Me.Label56.Text = "Material:"
+        Me.Label56.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cboMaterial0
+        '
+        Me.cboMaterial0.ComboType = "材質"
+        Me.cboMaterial0.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboMaterial0.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.cboMaterial0.FormattingEnabled = True
+        Me.cboMaterial0.Location = New System.Drawing.Point(380, 160)
+        Me.cboMaterial0.Name = "cboMaterial0"
+        Me.cboMaterial0.Size = New System.Drawing.Size(144, 24)
+        Me.cboMaterial0.StatusMessageCode = "STS0010"
+        Me.cboMaterial0.TabIndex = 4
+        Me.cboMaterial0.Value = ""
+        '
+        'Label52
+        '
+        Me.Label52.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label52.Location = New System.Drawing.Point(226, 132)
+        Me.Label52.Name = "Label52"
+        Me.Label52.Size = New System.Drawing.Size(144, 23)
+        Me.Label52.TabIndex = 94
+        Me.Label52.Text = "Ｌ:"
+        Me.Label52.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextL0
+        '
+        Me.TextL0.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextL0.DecKeta = 1
+        Me.TextL0.ErrorCode = "ERR_R0097"
+        Me.TextL0.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextL0.Location = New System.Drawing.Point(380, 132)
+        Me.TextL0.MaxLength = 7
+        Me.TextL0.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextL0.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextL0.Name = "TextL0"
+        Me.TextL0.Size = New System.Drawing.Size(144, 23)
+        Me.TextL0.StatusMessageCode = "STS_R0097"
+        Me.TextL0.TabIndex = 3
+        Me.TextL0.Text = "0"
+        Me.TextL0.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label51
+        '
+        Me.Label51.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label51.Location = New System.Drawing.Point(226, 104)
+        Me.Label51.Name = "Label51"
+        Me.Label51.Size = New System.Drawing.Size(144, 23)
+        Me.Label51.TabIndex = 92
+        Me.Label51.Text = "Ｄ:"
+        Me.Label51.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextD10
+        '
+        Me.TextD10.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextD10.DecKeta = 1
+        Me.TextD10.ErrorCode = "ERR_R0097"
+        Me.TextD10.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextD10.Location = New System.Drawing.Point(380, 104)
+        Me.TextD10.MaxLength = 7
+        Me.TextD10.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextD10.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextD10.Name = "TextD10"
+        Me.TextD10.Size = New System.Drawing.Size(144, 23)
+        Me.TextD10.StatusMessageCode = "STS_R0097"
+        Me.TextD10.TabIndex = 2
+        Me.TextD10.Text = "0"
+        Me.TextD10.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.radMode00)
+        Me.GroupBox2.Controls.Add(Me.radMode01)
+        Me.GroupBox2.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox2.Location = New System.Drawing.Point(420, 8)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(164, 60)
+        Me.GroupBox2.TabIndex = 1
+        Me.GroupBox2.TabStop = False
+        Me.GroupBox2.Text = "Calculation Mode"
+        '
+        'radMode00
+        '
+        Me.radMode00.AutoSize = True
+        Me.radMode00.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode00.Location = New System.Drawing.Point(92, 24)
+        Me.radMode00.Name = "radMode00"
+        Me.radMode00.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode00.Size = New System.Drawing.Size(53, 17)
+        Me.radMode00.TabIndex = 1
+        Me.radMode00.Text = "Mass"
+        Me.radMode00.UseVisualStyleBackColor = True
+        '
+        'radMode01
+        '
+        Me.radMode01.AutoSize = True
+        Me.radMode01.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode01.Location = New System.Drawing.Point(12, 24)
+        Me.radMode01.Name = "radMode01"
+        Me.radMode01.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode01.Size = New System.Drawing.Size(74, 17)
+        Me.radMode01.TabIndex = 0
+        Me.radMode01.Text = "Density"
+        Me.radMode01.UseVisualStyleBackColor = True
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.Image = CType(resources.GetObject("PictureBox1.Image"), System.Drawing.Image)
+        Me.PictureBox1.Location = New System.Drawing.Point(20, 48)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(132, 168)
+        Me.PictureBox1.TabIndex = 88
+        Me.PictureBox1.TabStop = False
+        '
+        'TabPage2
+        '
+        Me.TabPage2.BackColor = System.Drawing.Color.Silver
+        Me.TabPage2.Controls.Add(Me.Label24)
+        Me.TabPage2.Controls.Add(Me.Label25)
+        Me.TabPage2.Controls.Add(Me.TextD11)
+        Me.TabPage2.Controls.Add(Me.Label13)
+        Me.TabPage2.Controls.Add(Me.Label15)
+        Me.TabPage2.Controls.Add(Me.Label16)
+        Me.TabPage2.Controls.Add(Me.TextM1)
+        Me.TabPage2.Controls.Add(Me.Label17)
+        Me.TabPage2.Controls.Add(Me.Label18)
+        Me.TabPage2.Controls.Add(Me.Label19)
+        Me.TabPage2.Controls.Add(Me.TextP1)
+        Me.TabPage2.Controls.Add(Me.Label20)
+        Me.TabPage2.Controls.Add(Me.cboMaterial1)
+        Me.TabPage2.Controls.Add(Me.Label21)
+        Me.TabPage2.Controls.Add(Me.TextL1)
+        Me.TabPage2.Controls.Add(Me.Label22)
+        Me.TabPage2.Controls.Add(Me.TextD2)
+        Me.TabPage2.Controls.Add(Me.GroupBox3)
+        Me.TabPage2.Controls.Add(Me.PictureBox2)
+        Me.TabPage2.Controls.Add(Me.GroupBox5)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(592, 309)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Hollow cylinder"
+        '
+        'Label24
+        '
+        Me.Label24.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label24.Location = New System.Drawing.Point(528, 76)
+        Me.Label24.Name = "Label24"
+        Me.Label24.Size = New System.Drawing.Size(52, 23)
+        Me.Label24.TabIndex = 141
+        Me.Label24.Text = "mm"
+        Me.Label24.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label25
+        '
+        Me.Label25.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label25.Location = New System.Drawing.Point(226, 76)
+        Me.Label25.Name = "Label25"
+        Me.Label25.Size = New System.Drawing.Size(153, 23)
+        Me.Label25.TabIndex = 140
+        Me.Label25.Text = "Ｄ1:"
+        Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextD11
+        '
+        Me.TextD11.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextD11.DecKeta = 1
+        Me.TextD11.ErrorCode = "ERR_R0097"
+        Me.TextD11.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextD11.Location = New System.Drawing.Point(380, 76)
+        Me.TextD11.MaxLength = 7
+        Me.TextD11.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextD11.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextD11.Name = "TextD11"
+        Me.TextD11.Size = New System.Drawing.Size(144, 23)
+        Me.TextD11.StatusMessageCode = "STS_R0097"
+        Me.TextD11.TabIndex = 2
+        Me.TextD11.Text = "0"
+        Me.TextD11.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label13
+        '
+        Me.Label13.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label13.Location = New System.Drawing.Point(528, 216)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(52, 23)
+        Me.Label13.TabIndex = 135
+        Me.Label13.Text = "kg"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label15
+        '
+        Me.Label15.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label15.Location = New System.Drawing.Point(528, 132)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(52, 23)
+        Me.Label15.TabIndex = 134
+        Me.Label15.Text = "mm"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label16
+        '
+        Me.Label16.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label16.Location = New System.Drawing.Point(528, 104)
+        Me.Label16.Name = "Label16"
+        Me.Label16.Size = New System.Drawing.Size(52, 23)
+        Me.Label16.TabIndex = 133
+        Me.Label16.Text = "mm"
+        Me.Label16.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextM1
+        '
+        Me.TextM1.AllowZero = False
+        Me.TextM1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextM1.DecKeta = 2
+        Me.TextM1.ErrorCode = "ERR_R0095"
+        Me.TextM1.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextM1.Location = New System.Drawing.Point(380, 216)
+        Me.TextM1.MaxLength = 8
+        Me.TextM1.MaxValue = New Decimal(New Integer() {9999999, 0, 0, 131072})
+        Me.TextM1.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextM1.Name = "TextM1"
+        Me.TextM1.Size = New System.Drawing.Size(144, 23)
+        Me.TextM1.StatusMessageCode = "STS_R0095"
+        Me.TextM1.TabIndex = 7
+        Me.TextM1.Text = "0"
+        Me.TextM1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label17
+        '
+        Me.Label17.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label17.Location = New System.Drawing.Point(226, 216)
+        Me.Label17.Name = "Label17"
+        Me.Label17.Size = New System.Drawing.Size(153, 23)
+        Me.Label17.TabIndex = 131
+        Me.Label17.Text = "Mass:"
+        Me.Label17.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label18
+        '
+        Me.Label18.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label18.Location = New System.Drawing.Point(488, 188)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(96, 23)
+        Me.Label18.TabIndex = 130
+        Me.Label18.Text = "X10^3･kg/m^3"
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label19
+        '
+        Me.Label19.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label19.Location = New System.Drawing.Point(226, 188)
+        Me.Label19.Name = "Label19"
+        Me.Label19.Size = New System.Drawing.Size(153, 23)
+        Me.Label19.TabIndex = 129
+        Me.Label19.Text = "Density:"
+        Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextP1
+        '
+        Me.TextP1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextP1.DecKeta = 2
+        Me.TextP1.ErrorCode = "ERR_R0004"
+        Me.TextP1.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextP1.Location = New System.Drawing.Point(380, 188)
+        Me.TextP1.MaxLength = 5
+        Me.TextP1.MaxValue = New Decimal(New Integer() {9999, 0, 0, 131072})
+        Me.TextP1.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextP1.Name = "TextP1"
+        Me.TextP1.Size = New System.Drawing.Size(104, 23)
+        Me.TextP1.StatusMessageCode = "STS_R0004"
+        Me.TextP1.TabIndex = 6
+        Me.TextP1.Text = "0"
+        Me.TextP1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label20
+        '
+        Me.Label20.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label20.Location = New System.Drawing.Point(226, 160)
+        Me.Label20.Name = "Label20"
+        Me.Label20.Size = New System.Drawing.Size(153, 23)
+        Me.Label20.TabIndex = 127
+        Me.Label20.Text = "Material:"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cboMaterial1
+        '
+        Me.cboMaterial1.ComboType = "材質"
+        Me.cboMaterial1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboMaterial1.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.cboMaterial1.FormattingEnabled = True
+        Me.cboMaterial1.Location = New System.Drawing.Point(380, 160)
+        Me.cboMaterial1.Name = "cboMaterial1"
+        Me.cboMaterial1.Size = New System.Drawing.Size(144, 24)
+        Me.cboMaterial1.StatusMessageCode = "STS0010"
+        Me.cboMaterial1.TabIndex = 5
+        Me.cboMaterial1.Value = ""
+        '
+        'Label21
+        '
+        Me.Label21.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label21.Location = New System.Drawing.Point(226, 132)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(153, 23)
+        Me.Label21.TabIndex = 125
+        Me.Label21.Text = "Ｌ:"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextL1
+        '
+        Me.TextL1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextL1.DecKeta = 1
+        Me.TextL1.ErrorCode = "ERR_R0097"
+        Me.TextL1.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextL1.Location = New System.Drawing.Point(380, 132)
+        Me.TextL1.MaxLength = 7
+        Me.TextL1.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextL1.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextL1.Name = "TextL1"
+        Me.TextL1.Size = New System.Drawing.Size(144, 23)
+        Me.TextL1.StatusMessageCode = "STS_R0097"
+        Me.TextL1.TabIndex = 4
+        Me.TextL1.Text = "0"
+        Me.TextL1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label22
+        '
+        Me.Label22.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label22.Location = New System.Drawing.Point(226, 104)
+        Me.Label22.Name = "Label22"
+        Me.Label22.Size = New System.Drawing.Size(153, 23)
+        Me.Label22.TabIndex = 123
+        Me.Label22.Text = "Ｄ2:"
+        Me.Label22.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextD2
+        '
+        Me.TextD2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextD2.DecKeta = 1
+        Me.TextD2.ErrorCode = "ERR_R0097"
+        Me.TextD2.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextD2.Location = New System.Drawing.Point(380, 104)
+        Me.TextD2.MaxLength = 7
+        Me.TextD2.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextD2.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextD2.Name = "TextD2"
+        Me.TextD2.Size = New System.Drawing.Size(144, 23)
+        Me.TextD2.StatusMessageCode = "STS_R0097"
+        Me.TextD2.TabIndex = 3
+        Me.TextD2.Text = "0"
+        Me.TextD2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'GroupBox3
+        '
+        Me.GroupBox3.Controls.Add(Me.radMode10)
+        Me.GroupBox3.Controls.Add(Me.radMode11)
+        Me.GroupBox3.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox3.Location = New System.Drawing.Point(420, 8)
+        Me.GroupBox3.Name = "GroupBox3"
+        Me.GroupBox3.Size = New System.Drawing.Size(164, 60)
+        Me.GroupBox3.TabIndex = 1
+        Me.GroupBox3.TabStop = False
+        Me.GroupBox3.Text = "Calculation mode"
+        '
+        'radMode10
+        '
+        Me.radMode10.AutoSize = True
+        Me.radMode10.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode10.Location = New System.Drawing.Point(92, 24)
+        Me.radMode10.Name = "radMode10"
+        Me.radMode10.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode10.Size = New System.Drawing.Size(53, 17)
+        Me.radMode10.TabIndex = 1
+        Me.radMode10.Text = "Mass"
+        Me.radMode10.UseVisualStyleBackColor = True
+        '
+        'radMode11
+        '
+        Me.radMode11.AutoSize = True
+        Me.radMode11.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode11.Location = New System.Drawing.Point(12, 24)
+        Me.radMode11.Name = "radMode11"
+        Me.radMode11.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode11.Size = New System.Drawing.Size(74, 17)
+        Me.radMode11.TabIndex = 0
+        Me.radMode11.Text = "Density"
+        Me.radMode11.UseVisualStyleBackColor = True
+        '
+        'PictureBox2
+        '
+        Me.PictureBox2.Image = CType(resources.GetObject("PictureBox2.Image"), System.Drawing.Image)
+        Me.PictureBox2.Location = New System.Drawing.Point(20, 48)
+        Me.PictureBox2.Name = "PictureBox2"
+        Me.PictureBox2.Size = New System.Drawing.Size(132, 168)
+        Me.PictureBox2.TabIndex = 119
+        Me.PictureBox2.TabStop = False
+        '
+        'GroupBox5
+        '
+        Me.GroupBox5.Controls.Add(Me.radXY11)
+        Me.GroupBox5.Controls.Add(Me.radXY10)
+        Me.GroupBox5.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox5.Location = New System.Drawing.Point(256, 8)
+        Me.GroupBox5.Name = "GroupBox5"
+        Me.GroupBox5.Size = New System.Drawing.Size(156, 60)
+        Me.GroupBox5.TabIndex = 0
+        Me.GroupBox5.TabStop = False
+        Me.GroupBox5.Text = "Rotation Axis"
+        '
+        'radXY11
+        '
+        Me.radXY11.AutoSize = True
+        Me.radXY11.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY11.Location = New System.Drawing.Point(84, 24)
+        Me.radXY11.Name = "radXY11"
+        Me.radXY11.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY11.Size = New System.Drawing.Size(67, 17)
+        Me.radXY11.TabIndex = 1
+        Me.radXY11.Text = "Y-Axis"
+        Me.radXY11.UseVisualStyleBackColor = True
+        '
+        'radXY10
+        '
+        Me.radXY10.AutoSize = True
+        Me.radXY10.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY10.Location = New System.Drawing.Point(12, 24)
+        Me.radXY10.Name = "radXY10"
+        Me.radXY10.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY10.Size = New System.Drawing.Size(67, 17)
+        Me.radXY10.TabIndex = 0
+        Me.radXY10.Text = "X-Axis"
+        Me.radXY10.UseVisualStyleBackColor = True
+        '
+        'TabPage3
+        '
+        Me.TabPage3.BackColor = System.Drawing.Color.Silver
+        Me.TabPage3.Controls.Add(Me.Label26)
+        Me.TabPage3.Controls.Add(Me.Label27)
+        Me.TabPage3.Controls.Add(Me.TextA0)
+        Me.TabPage3.Controls.Add(Me.Label31)
+        Me.TabPage3.Controls.Add(Me.Label32)
+        Me.TabPage3.Controls.Add(Me.Label33)
+        Me.TabPage3.Controls.Add(Me.TextM2)
+        Me.TabPage3.Controls.Add(Me.Label34)
+        Me.TabPage3.Controls.Add(Me.Label35)
+        Me.TabPage3.Controls.Add(Me.Label36)
+        Me.TabPage3.Controls.Add(Me.TextP2)
+        Me.TabPage3.Controls.Add(Me.Label37)
+        Me.TabPage3.Controls.Add(Me.cboMaterial2)
+        Me.TabPage3.Controls.Add(Me.Label38)
+        Me.TabPage3.Controls.Add(Me.TextC)
+        Me.TabPage3.Controls.Add(Me.Label39)
+        Me.TabPage3.Controls.Add(Me.TextB)
+        Me.TabPage3.Controls.Add(Me.GroupBox6)
+        Me.TabPage3.Controls.Add(Me.PictureBox3)
+        Me.TabPage3.Controls.Add(Me.GroupBox8)
+        Me.TabPage3.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage3.Name = "TabPage3"
+        Me.TabPage3.Size = New System.Drawing.Size(592, 309)
+        Me.TabPage3.TabIndex = 2
+        Me.TabPage3.Text = "Rectangular pillar"
+        '
+        'Label26
+        '
+        Me.Label26.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label26.Location = New System.Drawing.Point(528, 76)
+        Me.Label26.Name = "Label26"
+        Me.Label26.Size = New System.Drawing.Size(52, 23)
+        Me.Label26.TabIndex = 165
+        Me.Label26.Text = "mm"
+        Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label27
+        '
+        Me.Label27.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label27.Location = New System.Drawing.Point(226, 76)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(153, 23)
+        Me.Label27.TabIndex = 164
+        Me.Label27.Text = "Ａ:"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextA0
+        '
+        Me.TextA0.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextA0.DecKeta = 1
+        Me.TextA0.ErrorCode = "ERR_R0097"
+        Me.TextA0.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextA0.Location = New System.Drawing.Point(380, 76)
+        Me.TextA0.MaxLength = 7
+        Me.TextA0.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextA0.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextA0.Name = "TextA0"
+        Me.TextA0.Size = New System.Drawing.Size(144, 23)
+        Me.TextA0.StatusMessageCode = "STS_R0097"
+        Me.TextA0.TabIndex = 2
+        Me.TextA0.Text = "0"
+        Me.TextA0.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label31
+        '
+        Me.Label31.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label31.Location = New System.Drawing.Point(528, 216)
+        Me.Label31.Name = "Label31"
+        Me.Label31.Size = New System.Drawing.Size(52, 23)
+        Me.Label31.TabIndex = 159
+        Me.Label31.Text = "kg"
+        Me.Label31.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label32
+        '
+        Me.Label32.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label32.Location = New System.Drawing.Point(528, 132)
+        Me.Label32.Name = "Label32"
+        Me.Label32.Size = New System.Drawing.Size(52, 23)
+        Me.Label32.TabIndex = 158
+        Me.Label32.Text = "mm"
+        Me.Label32.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label33
+        '
+        Me.Label33.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label33.Location = New System.Drawing.Point(528, 104)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(52, 23)
+        Me.Label33.TabIndex = 157
+        Me.Label33.Text = "mm"
+        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextM2
+        '
+        Me.TextM2.AllowZero = False
+        Me.TextM2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextM2.DecKeta = 2
+        Me.TextM2.ErrorCode = "ERR_R0095"
+        Me.TextM2.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextM2.Location = New System.Drawing.Point(380, 216)
+        Me.TextM2.MaxLength = 8
+        Me.TextM2.MaxValue = New Decimal(New Integer() {9999999, 0, 0, 131072})
+        Me.TextM2.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextM2.Name = "TextM2"
+        Me.TextM2.Size = New System.Drawing.Size(144, 23)
+        Me.TextM2.StatusMessageCode = "STS_R0095"
+        Me.TextM2.TabIndex = 7
+        Me.TextM2.Text = "0"
+        Me.TextM2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label34
+        '
+        Me.Label34.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label34.Location = New System.Drawing.Point(226, 216)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(153, 23)
+        Me.Label34.TabIndex = 155
+        Me.Label34.Text = "Mass:"
+        Me.Label34.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label35
+        '
+        Me.Label35.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label35.Location = New System.Drawing.Point(488, 188)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(96, 23)
+        Me.Label35.TabIndex = 154
+        Me.Label35.Text = "X10^3･kg/m^3"
+        Me.Label35.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label36
+        '
+        Me.Label36.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label36.Location = New System.Drawing.Point(226, 188)
+        Me.Label36.Name = "Label36"
+        Me.Label36.Size = New System.Drawing.Size(153, 23)
+        Me.Label36.TabIndex = 153
+        Me.Label36.Text = "Density:"
+        Me.Label36.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextP2
+        '
+        Me.TextP2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextP2.DecKeta = 2
+        Me.TextP2.ErrorCode = "ERR_R0004"
+        Me.TextP2.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextP2.Location = New System.Drawing.Point(380, 188)
+        Me.TextP2.MaxLength = 5
+        Me.TextP2.MaxValue = New Decimal(New Integer() {9999, 0, 0, 131072})
+        Me.TextP2.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextP2.Name = "TextP2"
+        Me.TextP2.Size = New System.Drawing.Size(104, 23)
+        Me.TextP2.StatusMessageCode = "STS_R0004"
+        Me.TextP2.TabIndex = 6
+        Me.TextP2.Text = "0"
+        Me.TextP2.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label37
+        '
+        Me.Label37.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label37.Location = New System.Drawing.Point(226, 160)
+        Me.Label37.Name = "Label37"
+        Me.Label37.Size = New System.Drawing.Size(153, 23)
+        Me.Label37.TabIndex = 151
+        Me.Label37.Text = "Material:"
+        Me.Label37.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'cboMaterial2
+        '
+        Me.cboMaterial2.ComboType = "材質"
+        Me.cboMaterial2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboMaterial2.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.cboMaterial2.FormattingEnabled = True
+        Me.cboMaterial2.Location = New System.Drawing.Point(380, 160)
+        Me.cboMaterial2.Name = "cboMaterial2"
+        Me.cboMaterial2.Size = New System.Drawing.Size(144, 24)
+        Me.cboMaterial2.StatusMessageCode = "STS0010"
+        Me.cboMaterial2.TabIndex = 5
+        Me.cboMaterial2.Value = ""
+        '
+        'Label38
+        '
+        Me.Label38.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label38.Location = New System.Drawing.Point(226, 132)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(153, 23)
+        Me.Label38.TabIndex = 149
+        Me.Label38.Text = "Ｃ:"
+        Me.Label38.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextC
+        '
+        Me.TextC.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextC.DecKeta = 1
+        Me.TextC.ErrorCode = "ERR_R0097"
+        Me.TextC.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextC.Location = New System.Drawing.Point(380, 132)
+        Me.TextC.MaxLength = 7
+        Me.TextC.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextC.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextC.Name = "TextC"
+        Me.TextC.Size = New System.Drawing.Size(144, 23)
+        Me.TextC.StatusMessageCode = "STS_R0097"
+        Me.TextC.TabIndex = 4
+        Me.TextC.Text = "0"
+        Me.TextC.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label39
+        '
+        Me.Label39.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label39.Location = New System.Drawing.Point(226, 104)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(153, 23)
+        Me.Label39.TabIndex = 147
+        Me.Label39.Text = "Ｂ:"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextB
+        '
+        Me.TextB.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextB.DecKeta = 1
+        Me.TextB.ErrorCode = "ERR_R0097"
+        Me.TextB.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextB.Location = New System.Drawing.Point(380, 104)
+        Me.TextB.MaxLength = 7
+        Me.TextB.MaxValue = New Decimal(New Integer() {999999, 0, 0, 65536})
+        Me.TextB.MinValue = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.TextB.Name = "TextB"
+        Me.TextB.Size = New System.Drawing.Size(144, 23)
+        Me.TextB.StatusMessageCode = "STS_R0097"
+        Me.TextB.TabIndex = 3
+        Me.TextB.Text = "0"
+        Me.TextB.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'GroupBox6
+        '
+        Me.GroupBox6.Controls.Add(Me.radMode20)
+        Me.GroupBox6.Controls.Add(Me.radMode21)
+        Me.GroupBox6.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox6.Location = New System.Drawing.Point(420, 8)
+        Me.GroupBox6.Name = "GroupBox6"
+        Me.GroupBox6.Size = New System.Drawing.Size(164, 60)
+        Me.GroupBox6.TabIndex = 1
+        Me.GroupBox6.TabStop = False
+        Me.GroupBox6.Text = "Calculation mode"
+        '
+        'radMode20
+        '
+        Me.radMode20.AutoSize = True
+        Me.radMode20.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode20.Location = New System.Drawing.Point(92, 24)
+        Me.radMode20.Name = "radMode20"
+        Me.radMode20.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode20.Size = New System.Drawing.Size(53, 17)
+        Me.radMode20.TabIndex = 1
+        Me.radMode20.Text = "Mass"
+        Me.radMode20.UseVisualStyleBackColor = True
+        '
+        'radMode21
+        '
+        Me.radMode21.AutoSize = True
+        Me.radMode21.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMode21.Location = New System.Drawing.Point(12, 24)
+        Me.radMode21.Name = "radMode21"
+        Me.radMode21.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radMode21.Size = New System.Drawing.Size(74, 17)
+        Me.radMode21.TabIndex = 0
+        Me.radMode21.Text = "Density"
+        Me.radMode21.UseVisualStyleBackColor = True
+        '
+        'PictureBox3
+        '
+        Me.PictureBox3.Image = CType(resources.GetObject("PictureBox3.Image"), System.Drawing.Image)
+        Me.PictureBox3.Location = New System.Drawing.Point(20, 92)
+        Me.PictureBox3.Name = "PictureBox3"
+        Me.PictureBox3.Size = New System.Drawing.Size(168, 128)
+        Me.PictureBox3.TabIndex = 143
+        Me.PictureBox3.TabStop = False
+        '
+        'GroupBox8
+        '
+        Me.GroupBox8.Controls.Add(Me.radXY21)
+        Me.GroupBox8.Controls.Add(Me.radXY20)
+        Me.GroupBox8.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.GroupBox8.Location = New System.Drawing.Point(256, 8)
+        Me.GroupBox8.Name = "GroupBox8"
+        Me.GroupBox8.Size = New System.Drawing.Size(156, 60)
+        Me.GroupBox8.TabIndex = 0
+        Me.GroupBox8.TabStop = False
+        Me.GroupBox8.Text = "Rotation Axis"
+        '
+        'radXY21
+        '
+        Me.radXY21.AutoSize = True
+        Me.radXY21.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY21.Location = New System.Drawing.Point(84, 24)
+        Me.radXY21.Name = "radXY21"
+        Me.radXY21.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY21.Size = New System.Drawing.Size(67, 17)
+        Me.radXY21.TabIndex = 1
+        Me.radXY21.Text = "Y-Axis"
+        Me.radXY21.UseVisualStyleBackColor = True
+        '
+        'radXY20
+        '
+        Me.radXY20.AutoSize = True
+        Me.radXY20.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radXY20.Location = New System.Drawing.Point(12, 24)
+        Me.radXY20.Name = "radXY20"
+        Me.radXY20.NotFocusedBackColor = System.Drawing.Color.Silver
+        Me.radXY20.Size = New System.Drawing.Size(67, 17)
+        Me.radXY20.TabIndex = 0
+        Me.radXY20.Text = "X-Axis"
+        Me.radXY20.UseVisualStyleBackColor = True
+        '
+        'TabPage4
+        '
+        Me.TabPage4.BackColor = System.Drawing.Color.Silver
+        Me.TabPage4.Controls.Add(Me.Label41)
+        Me.TabPage4.Controls.Add(Me.Label42)
+        Me.TabPage4.Controls.Add(Me.txtWorkInertia)
+        Me.TabPage4.Controls.Add(Me.Label43)
+        Me.TabPage4.Controls.Add(Me.Label44)
+        Me.TabPage4.Controls.Add(Me.TextM3)
+        Me.TabPage4.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage4.Name = "TabPage4"
+        Me.TabPage4.Size = New System.Drawing.Size(592, 309)
+        Me.TabPage4.TabIndex = 3
+        Me.TabPage4.Text = "Direct input"
+        '
+        'Label41
+        '
+        Me.Label41.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label41.Location = New System.Drawing.Point(336, 103)
+        Me.Label41.Name = "Label41"
+        Me.Label41.Size = New System.Drawing.Size(135, 23)
+        Me.Label41.TabIndex = 171
+        Me.Label41.Text = "X10^-4･kg･m^2"
+        Me.Label41.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label42
+        '
+        Me.Label42.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label42.Location = New System.Drawing.Point(8, 104)
+        Me.Label42.Name = "Label42"
+        Me.Label42.Size = New System.Drawing.Size(172, 23)
+        Me.Label42.TabIndex = 170
+        Me.Label42.Text = "Work moment of inertia:"
+        Me.Label42.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtWorkInertia
+        '
+        Me.txtWorkInertia.BackColor = System.Drawing.SystemColors.Window
+        Me.txtWorkInertia.DecKeta = 2
+        Me.txtWorkInertia.ErrorCode = "ERR_R0091"
+        Me.txtWorkInertia.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.txtWorkInertia.Location = New System.Drawing.Point(186, 103)
+        Me.txtWorkInertia.MaxLength = 11
+        Me.txtWorkInertia.MaxValue = New Decimal(New Integer() {1410065407, 2, 0, 131072})
+        Me.txtWorkInertia.Name = "txtWorkInertia"
+        Me.txtWorkInertia.Size = New System.Drawing.Size(144, 23)
+        Me.txtWorkInertia.StatusMessageCode = "STS_R0091"
+        Me.txtWorkInertia.TabIndex = 0
+        Me.txtWorkInertia.Text = "0"
+        Me.txtWorkInertia.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'Label43
+        '
+        Me.Label43.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label43.Location = New System.Drawing.Point(336, 144)
+        Me.Label43.Name = "Label43"
+        Me.Label43.Size = New System.Drawing.Size(52, 23)
+        Me.Label43.TabIndex = 168
+        Me.Label43.Text = "kg"
+        Me.Label43.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label44
+        '
+        Me.Label44.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label44.Location = New System.Drawing.Point(8, 145)
+        Me.Label44.Name = "Label44"
+        Me.Label44.Size = New System.Drawing.Size(172, 23)
+        Me.Label44.TabIndex = 167
+        Me.Label44.Text = "Mass:"
+        Me.Label44.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextM3
+        '
+        Me.TextM3.AllowZero = False
+        Me.TextM3.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.TextM3.DecKeta = 2
+        Me.TextM3.ErrorCode = "ERR_R0095"
+        Me.TextM3.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.TextM3.Location = New System.Drawing.Point(186, 144)
+        Me.TextM3.MaxLength = 8
+        Me.TextM3.MaxValue = New Decimal(New Integer() {9999999, 0, 0, 131072})
+        Me.TextM3.MinValue = New Decimal(New Integer() {1, 0, 0, 131072})
+        Me.TextM3.Name = "TextM3"
+        Me.TextM3.Size = New System.Drawing.Size(144, 23)
+        Me.TextM3.StatusMessageCode = "STS_R0095"
+        Me.TextM3.TabIndex = 1
+        Me.TextM3.Text = "0"
+        Me.TextM3.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        '
+        'btnOK
+        '
+        Me.btnOK.Location = New System.Drawing.Point(508, 460)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(100, 36)
+        Me.btnOK.TabIndex = 102
+        Me.btnOK.Text = "OK"
+        Me.btnOK.UseVisualStyleBackColor = True
+        '
+        'btnCalc
+        '
+        Me.btnCalc.Location = New System.Drawing.Point(402, 460)
+        Me.btnCalc.Name = "btnCalc"
+        Me.btnCalc.Size = New System.Drawing.Size(100, 36)
+        Me.btnCalc.TabIndex = 101
+        Me.btnCalc.Text = "Calculation"
+        Me.btnCalc.UseVisualStyleBackColor = True
+        '
+        'frmOMS1S13
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.ClientSize = New System.Drawing.Size(616, 530)
+        Me.Controls.Add(Me.btnCalc)
+        Me.Controls.Add(Me.btnOK)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.grpBrand)
+        Me.Controls.Add(Me.btnBack)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.Name = "frmOMS1S13"
+        Me.ProgramId = "OMS1S13"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "イナーシャ計算表示ダイアログ"
+        Me.Controls.SetChildIndex(Me.btnBack, 0)
+        Me.Controls.SetChildIndex(Me.grpBrand, 0)
+        Me.Controls.SetChildIndex(Me.TabControl1, 0)
+        Me.Controls.SetChildIndex(Me.btnOK, 0)
+        Me.Controls.SetChildIndex(Me.btnCalc, 0)
+        Me.grpRpm.ResumeLayout(False)
+        Me.grpRpm.PerformLayout()
+        Me.grpBrand.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox2.PerformLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.TabPage2.ResumeLayout(False)
+        Me.TabPage2.PerformLayout()
+        Me.GroupBox3.ResumeLayout(False)
+        Me.GroupBox3.PerformLayout()
+        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox5.ResumeLayout(False)
+        Me.GroupBox5.PerformLayout()
+        Me.TabPage3.ResumeLayout(False)
+        Me.TabPage3.PerformLayout()
+        Me.GroupBox6.ResumeLayout(False)
+        Me.GroupBox6.PerformLayout()
+        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox8.ResumeLayout(False)
+        Me.GroupBox8.PerformLayout()
+        Me.TabPage4.ResumeLayout(False)
+        Me.TabPage4.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents radXY01 As ctlRadioButton
+    Friend WithEvents radXY00 As ctlRadioButton
+    Friend WithEvents grpRpm As System.Windows.Forms.GroupBox
+    Friend WithEvents grpBrand As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTitle02 As System.Windows.Forms.Label
+    Friend WithEvents lblTitle00 As System.Windows.Forms.Label
+    Friend WithEvents btnBack As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents radMode00 As ctlRadioButton
+    Friend WithEvents radMode01 As ctlRadioButton
+    Friend WithEvents TextM0 As ctlNumberBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents TextP0 As ctlNumberBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents cboMaterial0 As ctlComboBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents TextL0 As ctlNumberBox
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents TextD10 As ctlNumberBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents TextM1 As ctlNumberBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TextP1 As ctlNumberBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents cboMaterial1 As ctlComboBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents TextL1 As ctlNumberBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TextD2 As ctlNumberBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents radMode10 As ctlRadioButton
+    Friend WithEvents radMode11 As ctlRadioButton
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents radXY11 As ctlRadioButton
+    Friend WithEvents radXY10 As ctlRadioButton
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TextD11 As ctlNumberBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents TextA0 As ctlNumberBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents TextM2 As ctlNumberBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents TextP2 As ctlNumberBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents cboMaterial2 As ctlComboBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents TextC As ctlNumberBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents TextB As ctlNumberBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents radMode20 As ctlRadioButton
+    Friend WithEvents radMode21 As ctlRadioButton
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents radXY21 As ctlRadioButton
+    Friend WithEvents radXY20 As ctlRadioButton
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents txtWorkInertia As ctlNumberBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents TextM3 As ctlNumberBox
+    Friend WithEvents lblInertia0 As System.Windows.Forms.Label
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents btnCalc As System.Windows.Forms.Button
+    Friend WithEvents lblComment As System.Windows.Forms.Label
+End Class

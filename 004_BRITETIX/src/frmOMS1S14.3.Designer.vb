@@ -1,0 +1,4 @@
+Partial Class frmOMS1S14
+    Inherits BaseForm
+
+End Class
