@@ -2,12 +2,6 @@ using System.Runtime.CompilerServices;
 using System.Reflection;
 using System.Runtime.InteropServices;
 
-#if DEBUG
-[ assembly: AssemblyKeyFile("debug_key_pair.snk")]
-#else
-[assembly: AssemblyKeyFile("pro1_key_pair.snk")]
-#endif
-
 // アセンブリに関する一般情報は以下の属性セットをとおして制御されます。
 // アセンブリに関連付けられている情報を変更するにはこれらの属性値を変更してください。
 [assembly: AssemblyTitle("Alvovia.CnDraw")]
