@@ -2138,7 +2138,7 @@ namespace Alvovia.CxCommon.Draw
                         // The highlight box is the inverse of the field's fill colour, or the
                         // inverse of white (black) when there is no fill, so it always contrasts
                         // with the background.
-                        if (this.cxText.FillPattern != EmLayerFillPattern.None)
+                        if (this.cxText.FillPattern != EmFillPattern.None)
                         {
                             this.drawBrush.SetBrush(this.cxText.FillPattern, this.cxText.FillColor, this.cxText.BackColor, this.cxText.GetRectangle(), this.cxText.Transparent);
                             color = drawBrush.BrushColor.ToArgb();

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using System.Drawing;
-using Alvovia.CxCommon.Define;
 using Alvovia.CxCommon.Draw.Text;
 using Alvovia.CxCommon.Fed.Object;
 

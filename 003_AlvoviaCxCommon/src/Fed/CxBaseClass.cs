@@ -1,6 +1,5 @@
 using System;
 using System.Collections;
-using Alvovia.CxCommon.Functions;
 using Alvovia.CxCommon.Change;
 
 namespace Alvovia.CxCommon.Fed {

@@ -1,8 +1,5 @@
 using System.Windows.Forms;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.Utility;
-using Alvovia.CxCommon.Interface;
-using Alvovia.CxCommon.Draw.Object;
 
 
 namespace Alvovia.CxCommon.Fed

@@ -4,9 +4,7 @@ namespace Alvovia.CxCommon.Fed
     using System.Drawing;
     using System.Drawing.Drawing2D;
     using System.Windows.Forms;
-    using Alvovia.CxCommon.Fed.Drawing;
     using Alvovia.CxCommon.Fed.Object;
-    using Alvovia.CxCommon.Log;
     using Alvovia.CxCommon.Change;
 
     /// <summary>

@@ -882,7 +882,7 @@ namespace Alvovia.CxCommon.PdfFile {
         //<--- 始点
 
         //---> 終点
-        stPos = ( (int)obj.StartArrowStyle == (int)EmArrowType.None ) ? new Point(obj.PointArray[0].X,obj.PointArray[0].Y) : new Point(lBaseStPos.X,lBaseStPos.Y);
+        stPos = ( (int)obj.StartArrowStyle == (int)EmArrowType.NoArrow ) ? new Point(obj.PointArray[0].X,obj.PointArray[0].Y) : new Point(lBaseStPos.X,lBaseStPos.Y);
         // GetArrowPoint overwrites all the ref points, which is why stPos is taken from the
         // start-arrow values before this call.
         obj.GetArrowPoint(2, ref lBaseStPos, ref lBaseEdPos, ref lLeftStPos, ref lLeftEdPos, ref lRightEdPos);
@@ -957,7 +957,7 @@ namespace Alvovia.CxCommon.PdfFile {
                 }
         }
         // The same applies at the end, using the base returned for point 2.
-        Point edPos = (int)obj.EndArrowStyle == (int)EmArrowType.None ? new Point(obj.PointArray[1].X,obj.PointArray[1].Y) : new Point(lBaseStPos.X,lBaseStPos.Y);
+        Point edPos = (int)obj.EndArrowStyle == (int)EmArrowType.NoArrow ? new Point(obj.PointArray[1].X,obj.PointArray[1].Y) : new Point(lBaseStPos.X,lBaseStPos.Y);
         //<--- 終点
 
         stream.SetLineJoin(1); // round join style
@@ -1462,7 +1462,7 @@ namespace Alvovia.CxCommon.PdfFile {
 
                 // Outside normal level, text is pushed by the height minus the ascent minus 12% of
                 // the height. The offset is scaled to each word's height when rotated.
-                if ( drawText.DrawLevel != PdfDrawLevel.Normal ) {
+                if ( drawText.DrawLevel != EmDrawLevel.Level2 ) {
                     // 下線や取消し線 線を描くのに、X位置を調整しているのに、
                     // 文字だけをここで調整しているので、X 用の調整を緩めに。
                     float extraW = drawText.MaxHight - drawText.MaxAscent - (drawText.MaxHight * 0.12f);

@@ -320,7 +320,7 @@ namespace Alvovia.CxCommon.Qrcode
                 }
 
                 // 親QR毎にパリティを計算
-                if (p.DataDivide == EmQRDataDivide.Normal)
+                if (p.DataDivide == EmDataDivide.Auto)
                 {
                     Parity p1 = new Parity(p.InputData, p.InputDataLength);
                     qrStruct.parity = p1.ParityData;

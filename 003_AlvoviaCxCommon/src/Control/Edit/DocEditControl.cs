@@ -2019,7 +2019,7 @@ namespace Alvovia.CxCommon.Control.Edit
 
             this.GdiDraw.ViewPageOffset = this.DocumentIO.GetPageInfo(this.ViewIndex).offset;
             // With more than one object selected, trackers are drawn in group mode.
-            this.GdiDraw.TrackerMode = this.selectTool.Count > 1 ? EmTrackerMode.Group : EmTrackerMode.Each;
+            this.GdiDraw.TrackerMode = this.selectTool.Count > 1 ? EmTrackerMode.MultiSelect : EmTrackerMode.SingleSelect;
             foreach (CxObject selectObject in this.selectTool)
             {
                 this.GdiDraw.DrawTracker(selectObject);

@@ -1,9 +1,7 @@
 namespace Alvovia.CxCommon.Control.View
 {
     using Alvovia.CxCommon.Fed;
-    using Alvovia.CxCommon.Fed.Drawing;
     using Alvovia.CxCommon.Fed.Object;
-    using Alvovia.CxCommon.Log;
 
     /// <summary>
     /// Label that handles mouse input itself and can be selected.

@@ -10,8 +10,6 @@ using Alvovia.CxCommon;
 using Alvovia.CxCommon.Draw;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
-using Alvovia.CxCommon.Fed.Libmgr;
-using Alvovia.CxCommon.Fed.Chrmgr;
 using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Fed.Printer;
 using Alvovia.CxCommon.WordSearch;
@@ -249,7 +247,7 @@ namespace Alvovia.CxCommon.Control.View
 		}
 
 		/// <summary>印刷モード取得設定</summary>
-		public Alvovia.CxCommon.EmPrintMode PrintMode
+		public Alvovia.CxCommon.Control.View.EmPrintMode PrintMode
 		{
 			get
 			{

@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using System.Drawing.Text;
 using System.Drawing.Imaging;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.UtilityClass;
 
 namespace Alvovia.CxCommon.Fed.Object
 {

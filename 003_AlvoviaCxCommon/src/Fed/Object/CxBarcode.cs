@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Drawing;
 using Alvovia.CxCommon.Barcode;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.Interface;
 using Alvovia.CxCommon.Draw;
 
 

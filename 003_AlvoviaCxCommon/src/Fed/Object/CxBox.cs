@@ -1,8 +1,6 @@
 using System;
 using System.Windows.Forms;
 using System.Drawing;
-using Alvovia.CxCommon.Support;
-using Alvovia.CxCommon.Touch;
 using Alvovia.CxCommon.Change;
 
 namespace Alvovia.CxCommon.Fed.Object

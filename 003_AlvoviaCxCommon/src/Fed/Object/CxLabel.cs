@@ -4,7 +4,6 @@ using System.Drawing.Imaging;
 using System.Windows.Forms;
 using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.UtilityClass;
 
 namespace Alvovia.CxCommon.Fed.Object
 {

@@ -711,126 +711,126 @@ namespace Alvovia.CxCommon.Fed.Object {
             long iValue;
             int iSubValue;
             switch (propertyId) {
-                case Change.EmPropertyId.PolygonCount:
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref count,data);
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonCount:
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref count,data);
                     break;
-                case Change.EmPropertyId.PolygonPolyType:		//POLYの形状
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonPolyType:		//POLYの形状
                     iSubValue  = (int)polyType;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     polyType = (EmPolyType)iSubValue;
                     break;
 
                 //
                 //矢じり
                 //
-                case Change.EmPropertyId.StartArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowStyle:
                     iSubValue = (int)startArrowStyle;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     startArrowStyle = (EmArrowType)iSubValue;
                     break;
-                case Change.EmPropertyId.StartArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowLength:
                     iSubValue = (int)startArrowLength;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     startArrowLength = (EmArrowLength)iSubValue;
                     break;
-                case Change.EmPropertyId.StartArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowExtent:
                     iSubValue = (int)startArrowExtent;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     startArrowExtent = (EmArrowExtent)iSubValue;
                     break;
 
-                case Change.EmPropertyId.EndArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowStyle:
                     iSubValue = (int)endArrowStyle;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     endArrowStyle = (EmArrowType)iSubValue;
                     break;
-                case Change.EmPropertyId.EndArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowLength:
                     iSubValue = (int)endArrowLength;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     endArrowLength = (EmArrowLength)iSubValue;
                     break;
-                case Change.EmPropertyId.EndArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowExtent:
                     iSubValue = (int)endArrowExtent;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iSubValue,data);
                     endArrowExtent = (EmArrowExtent)iSubValue;
                     break;
 
                 //
                 //始点
                 //
-                case Change.EmPropertyId.ObjectStartX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartX:
                     iValue = pointArray[0].X;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
                     pointArray[0].X = (int)iValue;
                     StartX = pointArray[0].X;
                     break;
-                case Change.EmPropertyId.ObjectStartY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartY:
                     iValue = pointArray[0].Y;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
                     pointArray[0].Y = (int)iValue;
                     StartY = pointArray[0].Y;
                     break;
                 //
                 //終点
                 //
-                case Change.EmPropertyId.ObjectEndX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndX:
                     iValue = pointArray[1].X;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
                     pointArray[1].X = (int)iValue;
                     break;
-                case Change.EmPropertyId.ObjectEndY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndY:
                     iValue = pointArray[1].Y;
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref iValue,data);
                     pointArray[1].Y = (int)iValue;
                     break;
                 //
                 //列行
                 //
-                case Change.EmPropertyId.ObjectColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectColumn:
                     iValue = pointArray[0].X;
-                    Change.ChangeData.ChangeSub(ref before,
-                        Change.EmPropertyId.ObjectStartX,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,
+                        Alvovia.CxCommon.Change.EmPropertyId.ObjectStartX,ref iValue,data);
                     pointArray[0].X = (int)iValue;
                     StartX = pointArray[0].X;
                     break;
-                case Change.EmPropertyId.ObjectRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectRow:
                     iValue = pointArray[0].Y;
-                    Change.ChangeData.ChangeSub(ref before,
-                        Change.EmPropertyId.ObjectStartY,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,
+                        Alvovia.CxCommon.Change.EmPropertyId.ObjectStartY,ref iValue,data);
                     pointArray[0].Y = (int)iValue;
                     StartY = pointArray[0].Y;
                     break;
-                case Change.EmPropertyId.ObjectEndColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndColumn:
                     iValue = pointArray[1].X;
-                    Change.ChangeData.ChangeSub(ref before,Change.EmPropertyId.ObjectEndX,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,Alvovia.CxCommon.Change.EmPropertyId.ObjectEndX,ref iValue,data);
                     pointArray[1].X = (int)iValue;
                     break;
-                case Change.EmPropertyId.ObjectEndRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndRow:
                     iValue = pointArray[1].Y;
-                    Change.ChangeData.ChangeSub(ref before,Change.EmPropertyId.ObjectEndY,ref iValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,Alvovia.CxCommon.Change.EmPropertyId.ObjectEndY,ref iValue,data);
                     pointArray[1].Y = (int)iValue;
                     break;
-                case Change.EmPropertyId.PolygonPointList:
-                    Change.ChangeData.ChangeSub(ref before,propertyId,ref pointArray,data);
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonPointList:
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref pointArray,data);
                     count = pointArray.Length;
                     break;
-                case Change.EmPropertyId.SlidePointX:
+                case Alvovia.CxCommon.Change.EmPropertyId.SlidePointX:
                     iSubValue =(int)(data) * -1;
-                    Change.ChangeData.ChangeSub(ref before,Change.EmPropertyId.SlidePointX,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,Alvovia.CxCommon.Change.EmPropertyId.SlidePointX,ref iSubValue,data);
                     this.Offset(new Drawing.Point((int)data,0));
                     break;
-                case Change.EmPropertyId.SlidePointY:
+                case Alvovia.CxCommon.Change.EmPropertyId.SlidePointY:
                     iSubValue =(int)(data) * -1;
-                    Change.ChangeData.ChangeSub(ref before,Change.EmPropertyId.SlidePointY,ref iSubValue,data);
+                    Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,Alvovia.CxCommon.Change.EmPropertyId.SlidePointY,ref iSubValue,data);
                     this.Offset(new Drawing.Point(0,(int)data));
                     break;
 
-                case Change.EmPropertyId.ObjectDirection:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectDirection:
                     return false;
-                case Change.EmPropertyId.ObjectWidth:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectWidth:
                     return false;
 
-                case Change.EmPropertyId.ObjectHeight:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectHeight:
                     return false;
 
                 default:
@@ -854,75 +854,75 @@ namespace Alvovia.CxCommon.Fed.Object {
             }
 
             switch (propertyId) {
-                case Change.EmPropertyId.PolygonCount:
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonCount:
                     data = count;
                     break;
 
-                case Change.EmPropertyId.PolygonPolyType:	//Polygon形状
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonPolyType:	//Polygon形状
                     data = polyType;
                     break;
                 //
                 //矢じり
                 //
-                case Change.EmPropertyId.StartArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowStyle:
                     data = startArrowStyle;
                     break;
-                case Change.EmPropertyId.StartArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowLength:
                     data = startArrowLength;
                     break;
-                case Change.EmPropertyId.StartArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowExtent:
                     data = startArrowExtent;
                     break;
 
-                case Change.EmPropertyId.EndArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowStyle:
                     data = endArrowStyle;
                     break;
-                case Change.EmPropertyId.EndArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowLength:
                     data = endArrowLength;
                     break;
-                case Change.EmPropertyId.EndArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowExtent:
                     data = endArrowExtent;
                     break;
 
                 //
                 //始点
                 //
-                case Change.EmPropertyId.ObjectStartX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartX:
                     data =(long)(pointArray[0].X);
                     break;
-                case Change.EmPropertyId.ObjectStartY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartY:
                     data =(long)(pointArray[0].Y);
                     break;
                 //
                 //終点
                 //
-                case Change.EmPropertyId.ObjectEndX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndX:
                     data =(long)(pointArray[1].X);
                     break;
-                case Change.EmPropertyId.ObjectEndY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndY:
                     data =(long)(pointArray[1].Y);
                     break;
                 //
                 //列行
                 //
-                case Change.EmPropertyId.ObjectColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectColumn:
                     data =(long) pointArray[0].X;
                     break;
-                case Change.EmPropertyId.ObjectRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectRow:
                     data = (long)pointArray[0].Y;
                     break;
-                case Change.EmPropertyId.ObjectEndColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndColumn:
                     data =(long) pointArray[1].X;
                     break;
-                case Change.EmPropertyId.ObjectEndRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndRow:
                     data =(long) pointArray[1].Y;
                     break;
 
-                case Change.EmPropertyId.ObjectDirection:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectDirection:
                     return false;
-                case Change.EmPropertyId.ObjectWidth:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectWidth:
                     return false;
-                case Change.EmPropertyId.ObjectHeight:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectHeight:
                     return false;
                 default:
                     if(border.GetProperty(propertyId,ref data)){
@@ -939,21 +939,21 @@ namespace Alvovia.CxCommon.Fed.Object {
 
         private bool CheckChangePoly(Change.EmPropertyId propertyId) {
             switch (propertyId) {
-                case Change.EmPropertyId.ObjectStartX:
-                case Change.EmPropertyId.ObjectStartY:
-                case Change.EmPropertyId.ObjectColumn:
-                case Change.EmPropertyId.ObjectRow:
-                case Change.EmPropertyId.ObjectEndX:
-                case Change.EmPropertyId.ObjectEndY:
-                case Change.EmPropertyId.ObjectEndColumn:
-                case Change.EmPropertyId.ObjectEndRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectStartY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectRow:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndX:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndY:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndColumn:
+                case Alvovia.CxCommon.Change.EmPropertyId.ObjectEndRow:
 
-                case Change.EmPropertyId.StartArrowStyle:
-                case Change.EmPropertyId.StartArrowLength:
-                case Change.EmPropertyId.StartArrowExtent:
-                case Change.EmPropertyId.EndArrowStyle:
-                case Change.EmPropertyId.EndArrowLength:
-                case Change.EmPropertyId.EndArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.StartArrowExtent:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowStyle:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowLength:
+                case Alvovia.CxCommon.Change.EmPropertyId.EndArrowExtent:
                     return false;
                 default:
                     break;
@@ -962,11 +962,11 @@ namespace Alvovia.CxCommon.Fed.Object {
         }
         private bool CheckChangeLine(Change.EmPropertyId propertyId) {
             switch (propertyId) {
-                case Change.EmPropertyId.GraphicFillColor:
-                case Change.EmPropertyId.GraphicBackColor:
-                case Change.EmPropertyId.GraphicFillPattern:
-                case Change.EmPropertyId.PolygonCount:
-                case Change.EmPropertyId.PolygonPolyType:
+                case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillColor:
+                case Alvovia.CxCommon.Change.EmPropertyId.GraphicBackColor:
+                case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillPattern:
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonCount:
+                case Alvovia.CxCommon.Change.EmPropertyId.PolygonPolyType:
                     return false;
                 default:
                     break;

@@ -7,7 +7,6 @@ using System.Windows.Forms;
 using System.Drawing.Text;
 using System.Drawing.Imaging;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.UtilityClass;
 using Alvovia.CxCommon.Qrcode;
 using Alvovia.CxCommon.Util;
 

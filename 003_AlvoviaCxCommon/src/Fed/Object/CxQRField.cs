@@ -1,7 +1,6 @@
 using System;
 using System.Windows.Forms;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.UtilityClass;
 
 namespace Alvovia.CxCommon.Fed.Object
 {

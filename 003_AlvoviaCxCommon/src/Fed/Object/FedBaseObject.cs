@@ -1,7 +1,6 @@
 using System;
 using System.Drawing;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.Functions;
 using Alvovia.CxCommon.PdfFile.Lib;
 
 namespace Alvovia.CxCommon.Fed.Object {
@@ -9,6 +8,13 @@ namespace Alvovia.CxCommon.Fed.Object {
     /// CxObjectのクラスのオブジェクト
     /// </summary>
     public class CxObject : CxBaseClass {
+        /// <summary>
+        /// FLAGバイトのビット位置
+        /// </summary>
+        public enum EmObjectFlag {
+            Annotation = 0,
+        }
+
         #region 変数
 
         /// <summary>

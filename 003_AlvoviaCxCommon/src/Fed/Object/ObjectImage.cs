@@ -3,7 +3,6 @@ using System.Drawing;
 using System.Drawing.Imaging;
 
 using Alvovia.CxCommon.Fed.Object;
-using Alvovia.CxCommon.Control.Draw;
 
 using Alvovia.CxCommon.Util;
 
@@ -610,7 +609,7 @@ public class CxImage :CxBox
 
 		switch (propertyId)
 		{
-		case Change.EmPropertyId.ImageFileName:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageFileName:
 			if( ObjectType != EmObjectType.ImageField && ObjectType != EmObjectType.Ole )
 				return false;
 
@@ -626,8 +625,8 @@ public class CxImage :CxBox
 				size = GetImageSize( fileName );
 				// The image size and object size are set through ChangeProperty so each step is
 				// recorded for undo.
-				ChangeProperty( ref before, Change.EmPropertyId.ImageImageWidth,	(long)(size.Width) );
-				ChangeProperty( ref before, Change.EmPropertyId.ImageImageHeight,	(long)(size.Height) );
+				ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ImageImageWidth,	(long)(size.Width) );
+				ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ImageImageHeight,	(long)(size.Height) );
 
 				if( keepRatio )
 				{
@@ -636,31 +635,31 @@ public class CxImage :CxBox
 					// The new box keeps its current bottom-right corner as the drag point and fits
 					// inside it for the new picture's size.
 					rect = GetKeepRatioRect( rect, point, size, false );
-					ChangeProperty( ref before, Change.EmPropertyId.ObjectWidth,	(long)(rect.Width) );
-					ChangeProperty( ref before, Change.EmPropertyId.ObjectHeight,	(long)(rect.Height) );
+					ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ObjectWidth,	(long)(rect.Width) );
+					ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ObjectHeight,	(long)(rect.Height) );
 				}
 			}
 			break;
-		case Change.EmPropertyId.ImageIsField:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageIsField:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref isField, data);
 			break;
-		case Change.EmPropertyId.ImageEmbed:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageEmbed:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref embed, data);
 			break;
-		case Change.EmPropertyId.ImageImageType:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageType:
 			// The enum goes through an int so that ChangeSub can handle it like the other integer
 			// properties.
 			ival = (int)imageType;
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref ival, data);
 			imageType = (EmImageType)ival;
 			break;
-		case Change.EmPropertyId.ImageImageWidth:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageWidth:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref imageWidth, data);
 			break;
-		case Change.EmPropertyId.ImageImageHeight:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageHeight:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref imageHeight, data);
 			break;
-		case Change.EmPropertyId.ImageKeepRatio:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageKeepRatio:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref keepRatio, data);
 			// Turning on KeepRatio for a plain image refits the box at once; turning it off leaves
 			// the size as it is.
@@ -669,30 +668,30 @@ public class CxImage :CxBox
 				rectOld = GetRectangle();
 				pointOld = new Point( rectOld.Right, rectOld.Bottom );
 				rectOld = GetKeepRatioRect( rectOld, pointOld, new Size( (int)imageWidth, (int)imageHeight ), false );
-				ChangeProperty( ref before, Change.EmPropertyId.ObjectWidth,	(long)(rectOld.Width) );
-				ChangeProperty( ref before, Change.EmPropertyId.ObjectHeight,	(long)(rectOld.Height) );
+				ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ObjectWidth,	(long)(rectOld.Width) );
+				ChangeProperty( ref before, Alvovia.CxCommon.Change.EmPropertyId.ObjectHeight,	(long)(rectOld.Height) );
 			}
 			// Returns true directly, which has the same result as break here.
 			return true;
-		case Change.EmPropertyId.ImageDataSize:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageDataSize:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref dataSize, data);
 			break;
-		case Change.EmPropertyId.ImageTempFile:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageTempFile:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref tempFile, data);
 			break;
-		case Change.EmPropertyId.ImageDocumentFlag:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageDocumentFlag:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref documentFlag, data);
 			break;
-		case Change.EmPropertyId.ImageImageAbjust:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageAbjust:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref imageAbjust, data);
 			break;
-		case Change.EmPropertyId.ImageImageDpi:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageDpi:
 			Alvovia.CxCommon.Change.ChangeData.ChangeSub( ref before, propertyId, ref imageDpi, data);
 			break;
-		case Change.EmPropertyId.GraphicFillColor:
-		case Change.EmPropertyId.GraphicBackColor:
-		case Change.EmPropertyId.GraphicFillPattern:
-		case Change.EmPropertyId.GraphicTransparent:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillColor:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicBackColor:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillPattern:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicTransparent:
 			// Fill and background properties are rejected so that the base class does not handle
 			// them for images.
 			return false;
@@ -715,51 +714,51 @@ public class CxImage :CxBox
 		switch (propertyId)
 		{
 		// 文字
-		case Change.EmPropertyId.ImageFileName:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageFileName:
 			data = fileName;
 			break;
-		case Change.EmPropertyId.ImageIsField:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageIsField:
 			data = (int)isField;
 			break;
-		case Change.EmPropertyId.ImageEmbed:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageEmbed:
 			data = (bool)embed;
 			break;
-		case Change.EmPropertyId.ImageImageType:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageType:
 			data = (EmImageType)imageType;
 			break;
-		case Change.EmPropertyId.ImageImageWidth:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageWidth:
 			data = (long)imageWidth;
 			break;
-		case Change.EmPropertyId.ImageImageHeight:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageHeight:
 			data = (long)imageHeight;
 			break;
-		case Change.EmPropertyId.ImageKeepRatio:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageKeepRatio:
 			data = (bool)keepRatio;
 			break;
-		case Change.EmPropertyId.ImageDataSize:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageDataSize:
 			data = (ulong)dataSize;
 			break;
-		case Change.EmPropertyId.ImageTempFile:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageTempFile:
 			data = tempFile;
 			break;
-		case Change.EmPropertyId.ImageDocumentFlag:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageDocumentFlag:
 			data = documentFlag;
 			break;
-		case Change.EmPropertyId.ImageImageAbjust:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageAbjust:
 			data = imageAbjust;
 			break;
-		case Change.EmPropertyId.ImageImageDpi:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageDpi:
 			data = imageDpi;
 			break;
-		case Change.EmPropertyId.GraphicFillColor:
-		case Change.EmPropertyId.GraphicBackColor:
-		case Change.EmPropertyId.GraphicFillPattern:
-		case Change.EmPropertyId.GraphicTransparent:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillColor:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicBackColor:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicFillPattern:
+		case Alvovia.CxCommon.Change.EmPropertyId.GraphicTransparent:
 			// Fill and background properties report as absent for images instead of reaching the
 			// base class.
 			return false;
 
-		case Change.EmPropertyId.ImageDummyData:
+		case Alvovia.CxCommon.Change.EmPropertyId.ImageDummyData:
 			data = dummyData;
 			break;
 			

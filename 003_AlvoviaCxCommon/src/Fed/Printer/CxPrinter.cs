@@ -30,6 +30,7 @@ namespace Alvovia.CxCommon.Fed.Printer
 		private int printScale;						// 出力倍率
 		private string paperName;					// プリンタで定義されている用紙名
 		private int printQuality;					// 印刷品質
+		private long xResolution;					// 印刷解像度(X)
 		private long yResolution;					// 印刷解像度
 		private EmColorMode colorMode;				// カラー/モノクロ
 		private EmOrientation orientation;			// 向き
@@ -140,6 +141,15 @@ namespace Alvovia.CxCommon.Fed.Printer
 		{
 			get{ return printQuality; }
 			set{ printQuality = value; }
+		}
+
+		/// <summary>
+		/// 印刷解像度のP管理
+		/// </summary>
+		public long XResolution
+		{
+			get{ return xResolution; }
+			set{ xResolution = value; }
 		}
 
 		/// <summary>
@@ -335,6 +345,7 @@ namespace Alvovia.CxCommon.Fed.Printer
 			printScale = cxPlinterTmp.printScale;
 			paperName = cxPlinterTmp.paperName;
 			printQuality = cxPlinterTmp.PrintQuality;
+			xResolution = cxPlinterTmp.xResolution;
 			yResolution = cxPlinterTmp.yResolution;
 			colorMode = cxPlinterTmp.colorMode;
 			orientation = cxPlinterTmp.orientation;

@@ -388,7 +388,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
             {
                 byte[] key = null;
                 int keyLen = 0;
-                base.control.GetCryptoKey(ref key, ref keyLen, objectNo, 0L);
+                base.control.GetCryptoKey(ref key, ref keyLen, objectNo, 0);
                 writer.BeginCrypto(key, keyLen);
             }
             writer.WriteBinary(this.pixels, (long) this.pixels.Length);

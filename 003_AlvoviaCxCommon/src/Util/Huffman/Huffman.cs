@@ -3,12 +3,6 @@ using System.IO;
 
 namespace Alvovia.CxCommon.Util.Huffman
 {
-    internal struct TY_WORK
-    {
-        public int[] left;
-        public int[] right;
-    }
-
     abstract class HuffmanBase
     {
         protected TY_WORK pwk;

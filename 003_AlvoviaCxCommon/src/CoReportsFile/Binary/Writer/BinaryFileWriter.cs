@@ -2,7 +2,6 @@ using System;
 using System.Collections;
 using System.IO;
 using Alvovia.CxCommon.Fed;
-using Alvovia.CxCommon.Fed.Pattern;
 using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.Fed.Printer;

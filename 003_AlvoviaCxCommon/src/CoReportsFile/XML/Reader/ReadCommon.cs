@@ -5,10 +5,6 @@ using System.Drawing;
 using System.Text.RegularExpressions;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
-using Alvovia.CxCommon.Fed.PlList;
-using Alvovia.CxCommon.Fed.Subsystem;
-using Alvovia.CxCommon.Font;
-using Alvovia.CxCommon.Style;
 using Alvovia.CxCommon.Util;
 
 namespace Alvovia.CxCommon.CoReportsFile.XML.Reader

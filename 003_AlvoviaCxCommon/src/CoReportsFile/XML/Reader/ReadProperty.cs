@@ -383,7 +383,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxPrinter.Orientation = (EmOrientation)readCom.ReadEnumValue( typeof(EmOrientation), Convert.ToInt32( readValue), (int)EmOrientation.Horizontal);
 						break;
 					case "PaperSize" :						// 用紙ｻｲｽﾞ　(0:A4,1:B5,4:A3,5:B4,18:Legalhe,43:B4JIS,256:Userdef)
-						cxPrinter.PaperSize = (Alvovia.CxCommon.Fed.Printer.EmPaperSize)readCom.ReadEnumValue( typeof(Alvovia.CxCommon.Fed.Printer.EmPaperSize), Convert.ToInt32( readValue), (int)Alvovia.CxCommon.Fed.Printer.EmPaperSize.UserDef);			
+						cxPrinter.PaperSize = (Alvovia.CxCommon.Fed.Printer.EmPaperSize)readCom.ReadEnumValue( typeof(Alvovia.CxCommon.Fed.Printer.EmPaperSize), Convert.ToInt32( readValue), (int)Alvovia.CxCommon.Fed.Printer.EmPaperSize.User);			
 						break;
                     case "PaperLength":						// 用紙の長さ
 						cxPrinter.PaperLength = (long)Convert.ToInt64( readValue);
@@ -410,7 +410,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxPrinter.YResolution = Convert.ToInt64 (readValue);
 						break;
 					case "Collate" :						// 部単位　0:Off,1:On
-						cxPrinter.Collate = (EmCollate)readCom.ReadEnumValue( typeof(EmCollate), Convert.ToInt32( readValue), (int)EmCollate.Off);
+						cxPrinter.Collate = (EmCollate)readCom.ReadEnumValue( typeof(EmCollate), Convert.ToInt32( readValue), (int)EmCollate.False);
 						break;
 					case "PaperName" :						// 用紙名称
 						cxPrinter.PaperName = readValue;
@@ -475,10 +475,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         cxHeader.Kinsoku = readValue;
                         break;
                     case "ObjectUnit":						// オブジェクト位置長さ単位 (0: 1/1440", 1: 1/2400", 2:mm, 5: 1/1200")
-                        cxHeader.Unit = (Alvovia.CxCommon.Util.EmUnit)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Util.EmUnit), Convert.ToInt32(readValue), (int)Alvovia.CxCommon.Util.EmUnit.mm);
+                        cxHeader.Unit = (Alvovia.CxCommon.Util.EmUnit)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Util.EmUnit), Convert.ToInt32(readValue), (int)Alvovia.CxCommon.Util.EmUnit.Mm);
                         break;
                     case "Flag":							// ﾌﾗｸﾞ情報
-                        cxHeader.ProductFlags = (Alvovia.CxCommon.Fed.EmProductFlags)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Fed.EmProductFlags), Convert.ToInt32(readValue), (int)Alvovia.CxCommon.Fed.EmProductFlags.Product2004B);
+                        cxHeader.ProductFlags = (Alvovia.CxCommon.Fed.EmProductFlags)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Fed.EmProductFlags), Convert.ToInt32(readValue), (int)Alvovia.CxCommon.Fed.EmProductFlags.Release);
                         break;
                     case "Product":							// 作成製品情報
                         byte[] arrByte = readCom.ConvBase64ToByte(readValue);
@@ -523,7 +523,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         {
                             // 等しければflagを再設定
                             int flagText = Convert.ToByte(verStr[VERSION_PRODUCT_INDEX]) == 0 ? 1 : 0;
-                            cxHeader.ProductFlags = (Alvovia.CxCommon.Fed.EmProductFlags)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Fed.EmProductFlags), Convert.ToInt32(flagText), (int)Alvovia.CxCommon.Fed.EmProductFlags.Product2004B);
+                            cxHeader.ProductFlags = (Alvovia.CxCommon.Fed.EmProductFlags)readCom.ReadEnumValue(typeof(Alvovia.CxCommon.Fed.EmProductFlags), Convert.ToInt32(flagText), (int)Alvovia.CxCommon.Fed.EmProductFlags.Release);
                         }
                         break;
 
@@ -583,13 +583,13 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxFont.ExternFont = Convert.ToBoolean (readValue);
 						break;
 					case "CharacterSet" :					// 文字セット	1=漢字	2=英数
-						cxFont.CharSet = (EmFontChar)readCom.ReadEnumValue( typeof(EmFontChar), Convert.ToInt32( readValue), (int)EmFontChar.Kanji);
+						cxFont.CharSet = (EmFontChar)readCom.ReadEnumValue( typeof(EmFontChar), Convert.ToInt32( readValue), (int)EmFontChar.ShiftJis);
 						break;
 					case "PitchAndFamily" :					// フォントビン・ファミリの値
 						cxFont.PitchAndFamily = Convert.ToByte (readValue);
 						break;
 					case "FontType" :						// フォントタイプ	0=Display	4=DotMatrix	8=Raster
-						cxFont.FontType = (EmFontType)readCom.ReadEnumValue( typeof(EmFontType), Convert.ToInt32( readValue), (int)EmFontType.DotMatrix);
+						cxFont.FontType = (EmFontType)readCom.ReadEnumValue( typeof(EmFontType), Convert.ToInt32( readValue), (int)EmFontType.Device);
 						break;
 
 					default :
@@ -714,7 +714,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxLayer.GridLpi = (long)Convert.ToInt64 (readValue);
 						break;
 					case "LayerMode" :
-						cxLayer.LayerMode = (EmLayerMode)readCom.ReadEnumValue( typeof(EmLayerMode), Convert.ToInt32( readValue), (int)EmLayerMode.InkImage);
+						cxLayer.LayerMode = (EmLayerMode)readCom.ReadEnumValue( typeof(EmLayerMode), Convert.ToInt32( readValue), (int)EmLayerMode.Ap);
 						break;
 					case "BackColor" :
 						cxLayer.BackColor = readCom.ConvStringToColor( readValue);
@@ -723,7 +723,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxLayer.GridColor = readCom.ConvStringToColor( readValue);
 						break;
 					case "GridType" :
-						cxLayer.GridMode = (EmLayerGridMode)readCom.ReadEnumValue( typeof(EmLayerGridMode), Convert.ToInt32( readValue), (int)EmLayerGridMode.Arrange);
+						cxLayer.GridMode = (EmLayerGridMode)readCom.ReadEnumValue( typeof(EmLayerGridMode), Convert.ToInt32( readValue), (int)EmLayerGridMode.Line);
 						break;
 					case "GridAttach" :
 						cxLayer.GridAttach = (EmLayerGridAttach)readCom.ReadEnumValue( typeof(EmLayerGridAttach), Convert.ToInt32( readValue), (int)EmLayerGridAttach.Off);
@@ -918,7 +918,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						}
 						break;
 					case "AdjustType" :								// 調整タイプ
-						setObj.AdjustType = (EmBarAdjustType)readCom.ReadEnumValue( typeof(EmBarAdjustType), Convert.ToInt32( readValue), (int)EmBarAdjustType.Flat);
+						setObj.AdjustType = (EmBarAdjustType)readCom.ReadEnumValue( typeof(EmBarAdjustType), Convert.ToInt32( readValue), (int)EmBarAdjustType.Defalut);
 						break;
 					case "FillColor" :								// ﾊﾞｰｺｰﾄﾞカラーを含めて
 						setObj.BarcodeColor = readCom.ConvStringToColor( readValue);
@@ -930,7 +930,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         break;
 					case "DataType" :
 						setObj.InputDataType = (EmDataType)readCom.ReadEnumValue( typeof(EmDataType),
-							Convert.ToInt32( readValue), (int)EmDataType.BCD );
+							Convert.ToInt32( readValue), (int)EmDataType.Text );
 						break;
 
 					default :
@@ -1318,7 +1318,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 				switch ( tag)
 				{
 					case "FillPattern" :							// 塗りﾊﾟﾀｰﾝ
-						setObj.FillPattern = (EmFillPattern)readCom.ReadEnumValue( typeof(EmFillPattern), Convert.ToInt32( readValue), (int)EmFillPattern.Hankei_0raster);
+						setObj.FillPattern = (EmFillPattern)readCom.ReadEnumValue( typeof(EmFillPattern), Convert.ToInt32( readValue), (int)EmFillPattern.None);
 						break;
 					case "FillColor" :								// 塗り前色
 						setObj.FillColor = readCom.ConvStringToColor( readValue);
@@ -1523,22 +1523,22 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.PointArray[1].Y = Convert.ToInt32 (readValue);
 						break;
 					case "StartArrowStyle" :						// 矢印の種類（始点）
-						setObj.StartArrowStyle = (EmArrowType)readCom.ReadEnumValue( typeof(EmArrowType), Convert.ToInt32( readValue), (int)EmArrowType.none);
+						setObj.StartArrowStyle = (EmArrowType)readCom.ReadEnumValue( typeof(EmArrowType), Convert.ToInt32( readValue), (int)EmArrowType.NoArrow);
 						break;
 					case "EndtArrowStyle" :							// 矢印の種類（終点）
-						setObj.EndArrowStyle = (EmArrowType)readCom.ReadEnumValue( typeof(EmArrowType), Convert.ToInt32( readValue), (int)EmArrowType.none);
+						setObj.EndArrowStyle = (EmArrowType)readCom.ReadEnumValue( typeof(EmArrowType), Convert.ToInt32( readValue), (int)EmArrowType.NoArrow);
 						break;
 					case "StartArrowExtent" :						// 矢印の大きさ（始点）
-						setObj.StartArrowExtent = (EmArrowExtent)readCom.ReadEnumValue( typeof(EmArrowExtent), Convert.ToInt32( readValue), (int)EmArrowExtent.Medium);
+						setObj.StartArrowExtent = (EmArrowExtent)readCom.ReadEnumValue( typeof(EmArrowExtent), Convert.ToInt32( readValue), (int)EmArrowExtent.Middle);
 						break;
 					case "EndArrowExtent" :							// 矢印の大きさ（終点）
-						setObj.EndArrowExtent = (EmArrowExtent)readCom.ReadEnumValue( typeof(EmArrowExtent), Convert.ToInt32( readValue), (int)EmArrowExtent.Medium);
+						setObj.EndArrowExtent = (EmArrowExtent)readCom.ReadEnumValue( typeof(EmArrowExtent), Convert.ToInt32( readValue), (int)EmArrowExtent.Middle);
 						break;
 					case "StartArrowLength" :							// 矢印の長さ（始点）
-						setObj.StartArrowLength = (EmArrowLength)readCom.ReadEnumValue( typeof(EmArrowLength), Convert.ToInt32( readValue), (int)EmArrowLength.Medium);
+						setObj.StartArrowLength = (EmArrowLength)readCom.ReadEnumValue( typeof(EmArrowLength), Convert.ToInt32( readValue), (int)EmArrowLength.Middle);
 						break;
 					case "EndArrowLength" :							// 矢印の長さ（終点）
-						setObj.EndArrowLength = (EmArrowLength)readCom.ReadEnumValue( typeof(EmArrowLength), Convert.ToInt32( readValue), (int)EmArrowLength.Medium);
+						setObj.EndArrowLength = (EmArrowLength)readCom.ReadEnumValue( typeof(EmArrowLength), Convert.ToInt32( readValue), (int)EmArrowLength.Middle);
 						break;
 
 					default :
@@ -1647,7 +1647,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxObj.Height = (long)Convert.ToInt64 (readValue);
 						break;
 					case "Direction" :								// 向き
-						cxObj.Direction = (EmDirection)readCom.ReadEnumValue(typeof(EmDirection), Convert.ToInt32( readValue), (int)EmDirection.Angle360);
+						cxObj.Direction = (EmDirection)readCom.ReadEnumValue(typeof(EmDirection), Convert.ToInt32( readValue), (int)EmDirection.LeftToRight);
 						break;
 					case "DirectionAngle" :							// 向き
 						cxObj.DirectionAngle = Convert.ToInt32( readValue);
@@ -1754,7 +1754,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.DummyInput = Convert.ToBoolean(readValue);
 						break;
 					case "DummyDataType" :							// 入力ﾃﾞｰﾀ
-						setObj.DummyDataType = (EmDummyType)readCom.ReadEnumValue( typeof(EmDummyType), Convert.ToInt32( readValue), (int)EmDummyType.Hex);
+						setObj.DummyDataType = (EmDummyType)readCom.ReadEnumValue( typeof(EmDummyType), Convert.ToInt32( readValue), (int)EmDummyType.Ascii);
 						break;
 					case "DummyData" :
 						// Dummy data is appended, so values split over several tags are joined.
@@ -1834,7 +1834,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 				{
 					case "PolyType" :							// 多角形の種類
                     case "PolygonType":                         // 旧バージョンのキー
-						setObj.PolyType = (EmPolyType)readCom.ReadEnumValue( typeof(EmPolyType), Convert.ToInt32( readValue), (int)EmPolyType.Border);
+						setObj.PolyType = (EmPolyType)readCom.ReadEnumValue( typeof(EmPolyType), Convert.ToInt32( readValue), (int)EmPolyType.Polygon);
 						break;
 					case "Px" :									// x座標
 						// Px and Py fill the shared PolyPoint one coordinate at a time. The caller
@@ -1892,13 +1892,13 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.Divide = Convert.ToBoolean ( readValue);
 						break;
 					case "Model" :
-						setObj.Model = (EmQRModel)readCom.ReadEnumValue( typeof(EmQRModel), Convert.ToInt32( readValue), (int)EmQRModel.Num2);
+						setObj.Model = (EmQRModel)readCom.ReadEnumValue( typeof(EmQRModel), Convert.ToInt32( readValue), (int)EmQRModel.Model2);
 						break;
 					case "EccLevel" :
-						setObj.EccLevel = (EmEccLevel)readCom.ReadEnumValue( typeof(EmEccLevel), Convert.ToInt32( readValue), (int)EmEccLevel.M);
+						setObj.EccLevel = (EmEccLevel)readCom.ReadEnumValue( typeof(EmEccLevel), Convert.ToInt32( readValue), (int)EmEccLevel.LevelM);
 						break;
 					case "Mask" :
-						setObj.Mask = (EmQRMask)readCom.ReadEnumValue( typeof(EmQRMask), Convert.ToInt32( readValue), (int)EmQRMask.Off);
+						setObj.Mask = (EmQRMask)readCom.ReadEnumValue( typeof(EmQRMask), Convert.ToInt32( readValue), (int)EmQRMask.MaskNone);
 						break;
 					case "QrVersion" :
 						setObj.Version = Convert.ToInt32( readValue);
@@ -1910,7 +1910,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.DummyInput = Convert.ToBoolean(readValue);
 						break;
 					case "DummyDataType" :							// 入力ﾃﾞｰﾀ
-						setObj.DummyDataType = (EmDummyType)readCom.ReadEnumValue( typeof(EmDummyType), Convert.ToInt32( readValue), (int)EmDummyType.Hex);
+						setObj.DummyDataType = (EmDummyType)readCom.ReadEnumValue( typeof(EmDummyType), Convert.ToInt32( readValue), (int)EmDummyType.Ascii);
 						break;
 					case "DummyData" :
 						setObj.DummyData += readValue;
@@ -1952,7 +1952,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.DummyCalcSize = Convert.ToBoolean (readValue);
 						break;
 					case "DataDivide" :
-						setObj.DataDivide = (EmDataDivide)readCom.ReadEnumValue( typeof(EmDataDivide), Convert.ToInt32( readValue), (int)EmDataDivide.Manual);
+						setObj.DataDivide = (EmDataDivide)readCom.ReadEnumValue( typeof(EmDataDivide), Convert.ToInt32( readValue), (int)EmDataDivide.OneByOne);
 						break;
 					case "ParentQR" :
 						setObj.ParentQR = readValue;
@@ -2049,13 +2049,13 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.Angle = CxText.ConvNumberToEmAngle( Convert.ToInt32( readValue) / 100);
 						break;
 					case "Alignment" :
-						setObj.Alignment = (EmAlignment)readCom.ReadEnumValue( typeof(EmAlignment), Convert.ToInt32( readValue), (int)EmAlignment.TopRight);
+						setObj.Alignment = (EmAlignment)readCom.ReadEnumValue( typeof(EmAlignment), Convert.ToInt32( readValue), (int)EmAlignment.Right);
 						break;
 					case "LinePitch" :
 						setObj.LinePitch = Convert.ToInt64( readValue);
 						break;
 					case "CharacterRatio" :							// 文字間隔
-						setObj.CharacterRatio = (EmCharacterRatio)readCom.ReadEnumValue( typeof(EmCharacterRatio), Convert.ToInt32( readValue), (int)EmCharacterRatio.Normal);
+						setObj.CharacterRatio = (EmCharacterRatio)readCom.ReadEnumValue( typeof(EmCharacterRatio), Convert.ToInt32( readValue), (int)EmCharacterRatio.CharacterRatio2to1);
 						break;
 					case "Bold" :									// 太字の有無
 						setObj.Bold = Convert.ToBoolean( readValue);
@@ -2067,13 +2067,13 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.TextColor = readCom.ConvStringToColor( readValue);
 						break;
 					case "UnderLine" :								// アンダーライン
-						setObj.UnderLine = (EmDecorateLine)readCom.ReadEnumValue( typeof(EmDecorateLine), Convert.ToInt32( readValue), (int)EmDecorateLine.FontLine);
+						setObj.UnderLine = (EmDecorateLine)readCom.ReadEnumValue( typeof(EmDecorateLine), Convert.ToInt32( readValue), (int)EmDecorateLine.None);
 						break;
 					case "UnderLineColor" :							// アンダーライン色
 						setObj.UnderLineColor = readCom.ConvStringToColor( readValue);
 						break;
 					case "DeleteLine" :								// 打ち消し線
-						setObj.DeleteLine = (EmDecorateLine)readCom.ReadEnumValue( typeof(EmDecorateLine), Convert.ToInt32( readValue), (int)EmDecorateLine.FontLine);
+						setObj.DeleteLine = (EmDecorateLine)readCom.ReadEnumValue( typeof(EmDecorateLine), Convert.ToInt32( readValue), (int)EmDecorateLine.None);
 						break;
 					case "DeleteLineColor" :						// 打ち消し線色
 						setObj.DeleteLineColor = readCom.ConvStringToColor( readValue);
@@ -2116,7 +2116,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.Effects = (EmTextEffects)readCom.ReadEnumValue( typeof(EmTextEffects), Convert.ToInt32( readValue), (int)EmTextEffects.None);
 						break;
 					case "AlignVertical" :							// 　垂直方向の揃え方向
-						setObj.VerticalAlignment = (EmVerAlign)readCom.ReadEnumValue( typeof(EmVerAlign), Convert.ToInt32( readValue), (int)EmVerAlign.UpDown);
+						setObj.VerticalAlignment = (EmVerAlign)readCom.ReadEnumValue( typeof(EmVerAlign), Convert.ToInt32( readValue), (int)EmVerAlign.Top);
 						break;
 					case "No" :							// フォント番号　全角
                     case "FontNo":                      //　Ver1.3対応（キータグの変更）

@@ -103,7 +103,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "Orientation":
                         id = EmPropertyId.PrinterOrientation;
                         data = readCom.ReadEnumValue(typeof(EmOrientation),
-                            System.Convert.ToInt32(readValue), (int)EmOrientation.Portrait);
+                            System.Convert.ToInt32(readValue), (int)EmOrientation.Vertical);
                         break;
                     case "PaperSize":
                         id = EmPropertyId.PrinterPaperSize;
@@ -137,14 +137,14 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmColorMode), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmColorMode.Monochrome);
+                            (int)EmColorMode.MonoChrome);
                         break;
                     case "Duplex":
                         id = EmPropertyId.PrinterDuplex;
                         data = readCom.ReadEnumValue(
                             typeof(EmDuplex), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmDuplex.One_Sided);
+                            (int)EmDuplex.Simplex);
                         break;
                     case "YResolution":
                         id = EmPropertyId.PrinterYResolution;
@@ -170,7 +170,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmAngle), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmAngle.e0);
+                            (int)EmAngle.Angle0);
                         break;
                     default:
                         goto ERROREND;
@@ -239,7 +239,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmUnit), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmUnit.POINT_100);
+                            (int)EmUnit.Point100);
                         break;
                     default:
                         goto ERROREND;
@@ -298,7 +298,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "Orientation":
                         id = EmPropertyId.PageOrientation;
                         data = readCom.ReadEnumValue(typeof(EmOrientation),
-                            System.Convert.ToInt32(readValue), (int)EmOrientation.Portrait);
+                            System.Convert.ToInt32(readValue), (int)EmOrientation.Vertical);
                         break;
                     case "MarginLeft":
                         id = EmPropertyId.PageLeftMargin;
@@ -388,7 +388,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "LayerMode":
                         id = EmPropertyId.LayerLayerMode;
                         data = readCom.ReadEnumValue(typeof(EmLayerMode),
-                            System.Convert.ToInt32(readValue), (int)EmLayerMode.Overlay);
+                            System.Convert.ToInt32(readValue), (int)EmLayerMode.Ap);
                         break;
                     case "BackColor":
                         id = EmPropertyId.LayerBackColor;
@@ -539,7 +539,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmArcType), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArcType.circular);
+                            (int)EmArcType.Arc);
                         break;
                     case "StartAngle":
                         id = EmPropertyId.ArcStartAngle;
@@ -618,7 +618,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "AdjustType":
                         id = EmPropertyId.BarAdjustType;
                         data = readCom.ReadEnumValue(typeof(EmBarAdjustType),
-                            System.Convert.ToInt32(readValue), (int)EmBarAdjustType.Smart);
+                            System.Convert.ToInt32(readValue), (int)EmBarAdjustType.Defalut);
                         break;
                     case "FillColor":
                         id = EmPropertyId.BarBarcodeColor;
@@ -671,7 +671,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmBarcodeType), 
                             System.Convert.ToInt32(readValue), 
-                            (int) EmBarcodeType.CODE128);
+                            (int) EmBarcodeType.Code128);
                         break;
                     case "CheckDigit":
                         id = EmPropertyId.BarcodeCheckDigit;
@@ -1275,7 +1275,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "BitmapType":
                         id = EmPropertyId.ImageImageType;
                         data = readCom.ReadEnumValue(typeof(EmImageType), 
-                            System.Convert.ToInt32(readValue), (int)EmImageType.invalid);
+                            System.Convert.ToInt32(readValue), (int)EmImageType.Unknown);
                         break;
                     case "DataSize":
                         id = EmPropertyId.ImageDataSize;
@@ -1338,7 +1338,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 //--->2015.06.11 URL対応
                 case "URL":
                     tmpFileName = "";
-                    if (getFile.GetUrlImage(workFile, readValue, ref tmpFileName) == 0)
+                    if (getFile.GetUrlImage(workFile, readValue, out tmpFileName) == 0)
                     {
                         id = EmPropertyId.ImageFileName;
                         data = tmpFileName;
@@ -1470,42 +1470,42 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowExtent), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowExtent.Normal);
+                            (int)EmArrowExtent.Middle);
                         break;
                     case "EndArrowExtent":
                         id = EmPropertyId.EndArrowExtent;
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowExtent), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowExtent.Normal);
+                            (int)EmArrowExtent.Middle);
                         break;
                     case "StartArrowLength":
                         id = EmPropertyId.StartArrowLength;
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowLength), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowLength.Normal);
+                            (int)EmArrowLength.Middle);
                         break;
                     case "EndArrowLength":
                         id = EmPropertyId.EndArrowLength;
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowLength), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowLength.Normal);
+                            (int)EmArrowLength.Middle);
                         break;
                     case "StartArrowStyle":
                         id = EmPropertyId.StartArrowStyle;
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowType), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowType.None);
+                            (int)EmArrowType.NoArrow);
                         break;
                     case "EndtArrowStyle":
                         id = EmPropertyId.EndArrowStyle;
                         data = readCom.ReadEnumValue(
                             typeof(EmArrowType), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmArrowType.None);
+                            (int)EmArrowType.NoArrow);
                         break;
                     default:
                         return ReadPolygonPropChange(
@@ -1645,7 +1645,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         id = EmPropertyId.ObjectDirection;
                         data = readCom.ReadEnumValue(typeof(EmDirection), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmDirection.Horizontal);
+                            (int)EmDirection.LeftToRight);
                         break;
                     case "DirectionAngle":
                         id = EmPropertyId.ObjectDirectionAngle;
@@ -1757,7 +1757,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "PolyType":
                         id = EmPropertyId.PolygonPolyType;
                         data = readCom.ReadEnumValue(typeof(EmPolyType),
-                            System.Convert.ToInt32(readValue), (int)EmPolyType.Freehandline);
+                            System.Convert.ToInt32(readValue), (int)EmPolyType.Lines);
                         break;
                     // Px and Py write into the slot of the current point number. Point tags
                     // advance that number, so each point's coordinates must arrive before its
@@ -1916,7 +1916,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmEccLevel), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmEccLevel.L);
+                            (int)EmEccLevel.LevelL);
                         break;
                     case "QrVersion":
                         id = EmPropertyId.QrcodeVersion;
@@ -1941,7 +1941,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                     case "DataDivide":
                         id = EmPropertyId.QrcodeDataDivide;
                         data = readCom.ReadEnumValue(typeof(EmDataDivide), 
-                            System.Convert.ToInt32(readValue), (int)EmDataDivide.AUTO);
+                            System.Convert.ToInt32(readValue), (int)EmDataDivide.Auto);
                         break;
                     case "ChildList":
                         id = EmPropertyId.QrcodeChildList;
@@ -2095,7 +2095,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmCharacterRatio), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmCharacterRatio.HanZenFont);
+                            (int)EmCharacterRatio.CharacterRatio2to1);
                         break;
                     case "Bold":
                         id = EmPropertyId.TextBold;
@@ -2114,7 +2114,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmDecorateLine), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmDecorateLine.NONE);
+                            (int)EmDecorateLine.None);
                         break;
                     case "UnderLineColor":
                         id = EmPropertyId.TextUnderLineColor;
@@ -2125,7 +2125,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmDecorateLine), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmDecorateLine.NONE);
+                            (int)EmDecorateLine.None);
                         break;
                     case "DeleteLineColor":
                         id = EmPropertyId.TextDeleteLineColor;
@@ -2167,7 +2167,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         data = readCom.ReadEnumValue(
                             typeof(EmTextEffects), 
                             System.Convert.ToInt32(readValue), 
-                            (int)EmTextEffects.Off);
+                            (int)EmTextEffects.None);
                         break;
                     case "AlignVertical":
                         id = EmPropertyId.TextVerticalAlignment;
@@ -2429,7 +2429,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
             // buffer is therefore not touched by a URL read.
             string dataTmp = "";
 
-            if (getFile.GetUrlText(workFile, readValue, ref dataTmp) == 0)
+            if (getFile.GetUrlText(workFile, readValue, out dataTmp) == 0)
             {
                 id = EmPropertyId.TextText;
                 data = dataTmp;
@@ -2459,7 +2459,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 
             // A result of 0 from GetUrlByte means success. The raw bytes go to BarInputData for
             // both barcode and QR fields.
-            if (getFile.GetUrlByte(workFile, readValue, ref dataTmp) == 0)
+            if (getFile.GetUrlByte(workFile, readValue, out dataTmp) == 0)
             {
                 id = EmPropertyId.BarInputData;
                 data = dataTmp;
@@ -2482,7 +2482,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 
             // A failed fetch (non-zero result) changes nothing, and no error is reported from this
             // method.
-            if (getFile.GetUrlText(workFile, readValue, ref readData) == 0)
+            if (getFile.GetUrlText(workFile, readValue, out readData) == 0)
             {
                 dataArray = getFile.SplitCSVString(readData);
 

@@ -1230,19 +1230,19 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader {
 									case EmObjectType.List:
 										CxList cxList = (CxList)obj;
 										// A return value of 0 means the linked data was read.
-										if (getFile.GetUrlText(fedObj.WorkFile, obj.Url, ref textData) == 0) {
+										if (getFile.GetUrlText(fedObj.WorkFile, obj.Url, out textData) == 0) {
 											SetCSVTextData(textData, cxList);
 										}
 										break;
 									case EmObjectType.LabelField:
 									case EmObjectType.Data:
 									case EmObjectType.DataField:
-										if (getFile.GetUrlText(fedObj.WorkFile, obj.Url, ref textData) == 0) {
+										if (getFile.GetUrlText(fedObj.WorkFile, obj.Url, out textData) == 0) {
 											obj.ChangeProperty(EmPropertyId.TextText, textData);
 										}
 										break;
 									case EmObjectType.ImageField:
-										if (getFile.GetUrlImage(fedObj.WorkFile, obj.Url, ref imageFile) == 0) {
+										if (getFile.GetUrlImage(fedObj.WorkFile, obj.Url, out imageFile) == 0) {
 											obj.ChangeProperty(EmPropertyId.ImageFileName, imageFile);
 										}
 										break;
@@ -1251,7 +1251,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader {
 									case EmObjectType.QR:
 									case EmObjectType.QRField:
 										byte[] byteData = new byte[0];
-										if (getFile.GetUrlByte(fedObj.WorkFile, obj.Url, ref byteData) == 0) {
+										if (getFile.GetUrlByte(fedObj.WorkFile, obj.Url, out byteData) == 0) {
 											obj.ChangeProperty(EmPropertyId.BarInputData, byteData);
 											// Byte data read from a link is always marked as text
 											// input.
