@@ -1,4 +1,4 @@
-// SKELETON: bodies to be written (area K)
+// SKELETON: bodies to be written (area I)
 using System;
 using System.Windows.Forms;
 
