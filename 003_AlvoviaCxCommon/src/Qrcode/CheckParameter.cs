@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area G)
 using System;
 using Alvovia.CxCommon.Fed.Object;
 
@@ -7,15 +6,58 @@ namespace Alvovia.CxCommon.Qrcode
 	/// <summary>
 	///		QRパラメータチェッククラス
 	/// </summary>
+	/// <remarks>
+	///		列挙値は定義済みの値か、セルの大きさは 1 ドット以上か、補正量は 0 以上かを調べます。
+	/// </remarks>
 	public class CheckParameter
 	{
-		public CheckParameter() { throw new NotImplementedException(); }
-		public bool CheckAdjustType(EmBarAdjustType adjustType) { throw new NotImplementedException(); }
-		public bool CheckCellWidth(long width) { throw new NotImplementedException(); }
-		public bool CheckCellHeight(long height) { throw new NotImplementedException(); }
-		public bool CheckCorrectWidth(long width) { throw new NotImplementedException(); }
-		public bool CheckCorrectHeight(long height) { throw new NotImplementedException(); }
-		public bool CheckEccLevel(EmEccLevel eccLevel) { throw new NotImplementedException(); }
-		public bool CheckDataDivide(EmDataDivide dataDivide) { throw new NotImplementedException(); }
+		/// <summary>
+		///		コンストラクタ
+		/// </summary>
+		public CheckParameter()
+		{
+		}
+
+		/// <summary> サイズ設定方法 </summary>
+		public bool CheckAdjustType(EmBarAdjustType adjustType)
+		{
+			return Enum.IsDefined(typeof(EmBarAdjustType), adjustType);
+		}
+
+		/// <summary> セル幅 (ドット) </summary>
+		public bool CheckCellWidth(long width)
+		{
+			return width >= 1;
+		}
+
+		/// <summary> セル高さ (ドット) </summary>
+		public bool CheckCellHeight(long height)
+		{
+			return height >= 1;
+		}
+
+		/// <summary> 補正幅 (ドット) </summary>
+		public bool CheckCorrectWidth(long width)
+		{
+			return width >= 0;
+		}
+
+		/// <summary> 補正高さ (ドット) </summary>
+		public bool CheckCorrectHeight(long height)
+		{
+			return height >= 0;
+		}
+
+		/// <summary> 誤り訂正レベル </summary>
+		public bool CheckEccLevel(EmEccLevel eccLevel)
+		{
+			return Enum.IsDefined(typeof(EmEccLevel), eccLevel);
+		}
+
+		/// <summary> データ分割方法 </summary>
+		public bool CheckDataDivide(EmDataDivide dataDivide)
+		{
+			return Enum.IsDefined(typeof(EmDataDivide), dataDivide);
+		}
 	}
 }

@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area G)
 using System;
 
 namespace Alvovia.CxCommon.Qrcode
@@ -6,8 +5,17 @@ namespace Alvovia.CxCommon.Qrcode
 	/// <summary>
 	///		インターリーブレベルセルクラス
 	/// </summary>
+	/// <remarks>
+	///		CellHelper がデータを置けるモジュールを 1、機能パターンなどの予約モジュールを 0 で表します。
+	/// </remarks>
 	internal class IntLevCell : Cell
 	{
-		public IntLevCell(int size) { throw new NotImplementedException(); }
+		/// <summary>
+		///		コンストラクタ
+		/// </summary>
+		public IntLevCell(int size)
+			: base(size)
+		{
+		}
 	}
 }

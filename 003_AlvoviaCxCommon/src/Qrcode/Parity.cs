@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area G)
 using System;
 
 namespace Alvovia.CxCommon.Qrcode
@@ -6,9 +5,34 @@ namespace Alvovia.CxCommon.Qrcode
 	/// <summary>
 	///		パリティクラス
 	/// </summary>
+	/// <remarks>
+	///		連結(構造的連接)ヘッダに入れるパリティ、つまり分割前の全データのバイト単位の排他的論理和です。
+	/// </remarks>
 	internal class Parity
 	{
-		public Parity(byte[] data, int length) { throw new NotImplementedException(); }
-		public byte ParityData { get { throw new NotImplementedException(); } }
+		private byte parity;
+
+		/// <summary>
+		///		コンストラクタ
+		/// </summary>
+		/// <param name="data">データ</param>
+		/// <param name="length">データ長</param>
+		public Parity(byte[] data, int length)
+		{
+			parity = 0;
+			if (data == null) return;
+			for (int i = 0; i < length && i < data.Length; i++)
+			{
+				parity ^= data[i];
+			}
+		}
+
+		/// <summary>
+		///		パリティ
+		/// </summary>
+		public byte ParityData
+		{
+			get { return parity; }
+		}
 	}
 }
