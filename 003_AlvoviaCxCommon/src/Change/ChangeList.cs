@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area B)
 using System;
 using System.Collections;
 
@@ -9,12 +8,69 @@ namespace Alvovia.CxCommon.Change
 	/// </summary>
 	public class ChangeList : IEnumerable
 	{
-		public ChangeList() { throw new NotImplementedException(); }
-		public ChangeData this[int index] { get { throw new NotImplementedException(); } }
-		public int Count { get { throw new NotImplementedException(); } }
-		public int Add(ChangeData data) { throw new NotImplementedException(); }
-		public void Remove(ChangeData data) { throw new NotImplementedException(); }
-		public void Clear() { throw new NotImplementedException(); }
-		public IEnumerator GetEnumerator() { throw new NotImplementedException(); }
+		/// <summary>
+		/// 変更データ(ChangeData)の一覧
+		/// </summary>
+		private ArrayList list;
+
+		/// <summary>
+		/// コンストラクタ
+		/// </summary>
+		public ChangeList()
+		{
+			list = new ArrayList();
+		}
+
+		/// <summary>
+		/// 指定位置の変更データ
+		/// </summary>
+		public ChangeData this[int index]
+		{
+			get { return (ChangeData)list[index]; }
+		}
+
+		/// <summary>
+		/// 変更データの数
+		/// </summary>
+		public int Count
+		{
+			get { return list.Count; }
+		}
+
+		/// <summary>
+		/// 変更データを末尾に追加する
+		/// </summary>
+		/// <returns>追加した位置</returns>
+		public int Add(ChangeData data)
+		{
+			return list.Add(data);
+		}
+
+		/// <summary>
+		/// 変更データを取り除く
+		/// </summary>
+		public void Remove(ChangeData data)
+		{
+			list.Remove(data);
+		}
+
+		/// <summary>
+		/// 全ての変更データを取り除く
+		/// </summary>
+		public void Clear()
+		{
+			list.Clear();
+		}
+
+		/// <summary>
+		/// 列挙子を返す
+		/// </summary>
+		/// <remarks>
+		/// 列挙中に Remove されても列挙を続けられるよう、呼び出し時点の写しを列挙します。
+		/// </remarks>
+		public IEnumerator GetEnumerator()
+		{
+			return list.ToArray().GetEnumerator();
+		}
 	}
 }

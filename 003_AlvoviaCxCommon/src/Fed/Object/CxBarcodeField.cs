@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area A)
 using System;
 
 namespace Alvovia.CxCommon.Fed.Object
@@ -8,6 +7,24 @@ namespace Alvovia.CxCommon.Fed.Object
 	/// </summary>
 	public class CxBarcodeField : CxBarcode
 	{
-		public CxBarcodeField() { throw new NotImplementedException(); }
+		/// <summary>
+		///		コンストラクタ
+		/// </summary>
+		public CxBarcodeField() : base()
+		{
+			// オブジェクト種別以外は CxBarcode と同じ
+			objectType = EmObjectType.BarcodeField;
+		}
+
+		/// <summary>
+		///		クローン
+		/// </summary>
+		/// <returns>生成したオブジェクト</returns>
+		public override CxBaseClass Clone()
+		{
+			CxBarcodeField tmp = new CxBarcodeField();
+			tmp.Copy(this);
+			return tmp;
+		}
 	}
 }
