@@ -215,8 +215,15 @@ namespace Alvovia.CxCommon.Draw
                 if(value != null)
                 {
                     IntPtr hdc = value.GetHdc();
-                    headOffSet.Width = GetDeviceCaps(hdc, PHYSICALOFFSETX);
-                    headOffSet.Height = GetDeviceCaps(hdc, PHYSICALOFFSETY);
+                    try
+                    {
+                        headOffSet.Width = GetDeviceCaps(hdc, PHYSICALOFFSETX);
+                        headOffSet.Height = GetDeviceCaps(hdc, PHYSICALOFFSETY);
+                    }
+                    catch
+                    {
+                        // Without gdi32 (Mono) the head offset stays empty, as for a display DC.
+                    }
 
                     value.ReleaseHdc(hdc);
 
@@ -358,9 +365,10 @@ namespace Alvovia.CxCommon.Draw
 
             // GetHdc or GetDeviceCaps may fail on some Graphics. The exception is swallowed, and
             // the margins keep whatever values they held before.
+            IntPtr hdc = IntPtr.Zero;
             try
             {
-                IntPtr hdc = g.GetHdc();
+                hdc = g.GetHdc();
                 physicalMargin.Width = GetDeviceCaps(hdc,PHYSICALOFFSETX);
                 physicalMargin.Height = GetDeviceCaps(hdc,PHYSICALOFFSETY);
                 // Display DCs report zero physical offsets, so both bands stay empty and no margin
@@ -377,10 +385,15 @@ namespace Alvovia.CxCommon.Draw
                 {
                     physicalMarginSide = Size.Empty;
                 }
-                g.ReleaseHdc(hdc);
             }
             catch
             {
+            }
+            finally
+            {
+                // The DC is given back even when GetDeviceCaps fails (no gdi32 under Mono);
+                // otherwise the Graphics stays locked and every later call on it fails.
+                if(hdc != IntPtr.Zero) g.ReleaseHdc(hdc);
             }
             printPageBack = true;
 
