@@ -13,7 +13,6 @@ namespace Alvovia.CnDraw {
     using Alvovia.CxCommon.Util;
     using Alvovia.CxCommon.Fed.Object;
     using Alvovia.CxCommon.Draw;
-    using Alvovia.CxCommon.ExtendMethod;
     using Alvovia.CxCommon.CoReportsFile;
     using Alvovia.CxCommon.Fed.Printer;
     using Alvovia.CnDraw.ExceptionInfo;
@@ -63,7 +62,7 @@ namespace Alvovia.CnDraw {
             /// Initialize then falls back to the first listed printer.
             /// </summary>
             private string defualtParinterName = string.Empty;
-            private EmDrawLevel emDrawLevel = EmDrawLevel.FieldSummaryItem;
+            private EmDrawLevel emDrawLevel = EmDrawLevel.Level2;
             /// <summary>
             /// Every started job is kept here until it is ended or aborted; PrintOut and
             /// OverlappedPrintOut draw the form on each job in this list.
@@ -935,10 +934,10 @@ namespace Alvovia.CnDraw {
                                 CoReports.WriteLogMethod(2, "", new CnNoPrinterException());
                             }
                             try {
-                                cxPrinter.CheckPrinter(EmPropertyId.PaperSize, ps, true);
-                                cxPrinter.CheckPrinter(EmPropertyId.PaperHeight, ps, true);
-                                cxPrinter.CheckPrinter(EmPropertyId.PaperWidth, ps, true);
-                                cxPrinter.CheckPrinter(EmPropertyId.PaperOrientation, ps, true);
+                                cxPrinter.CheckPrinter(EmPropertyId.PrinterPaperSize, ps, true);
+                                cxPrinter.CheckPrinter(EmPropertyId.PrinterPaperLength, ps, true);
+                                cxPrinter.CheckPrinter(EmPropertyId.PrinterPaperWidth, ps, true);
+                                cxPrinter.CheckPrinter(EmPropertyId.PrinterOrientation, ps, true);
                             } catch (Exception ex) {
                                 // Printer check failures are wrapped in CnPrinterException.
                                 CoReports.WriteLogMethod(2, "", new CnPrinterException(ex));

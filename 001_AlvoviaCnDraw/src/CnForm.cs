@@ -3,9 +3,7 @@ using System.Collections;
 using System.IO;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
-using Alvovia.CnDraw.Geometry;
 using Alvovia.CnDraw.ExceptionInfo;
-using Alvovia.CnDraw.ExceptionInfo.Command;
 using Alvovia.CnDraw.ExceptionInfo.Form;
 using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.Fed;
@@ -70,7 +68,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.Author);
+                return (string)GetProperty(EmPropertyId.FormCreater);
             }
         }
 
@@ -81,7 +79,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.Contents);
+                return (string)GetProperty(EmPropertyId.FormContents);
             }
         }
 
@@ -92,7 +90,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return GetDateTime((string)GetProperty(EmPropertyId.CPerTime));
+                return GetDateTime((string)GetProperty(EmPropertyId.FormCreateTime));
             }
         }
 
@@ -103,7 +101,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return GetDateTime((string)GetProperty(EmPropertyId.MModTime));
+                return GetDateTime((string)GetProperty(EmPropertyId.FormUpdateTime));
             }
         }
 
@@ -114,7 +112,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (long)GetProperty(EmPropertyId.MModRevsionNumber);
+                return (long)GetProperty(EmPropertyId.FormUpdateRevision);
             }
         }
 
@@ -125,7 +123,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.MModVer);
+                return (string)GetProperty(EmPropertyId.FormEditorVersion);
             }
         }
 
@@ -136,12 +134,12 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.PgeKinsoku);
+                return (string)GetProperty(EmPropertyId.FormKinsoku);
             }
             set
             {
                 CoReports.NullCheck(value);
-                ChangeProperty(EmPropertyId.PgeKinsoku, value);
+                ChangeProperty(EmPropertyId.FormKinsoku, value);
             }
         }
 
@@ -152,7 +150,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.FNam);
+                return (string)GetProperty(EmPropertyId.BaseName);
             }
         }
         /// <summary>

@@ -8,11 +8,9 @@ using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.Util;
-using Alvovia.CxCommon.Set;
 using System.Drawing;
 using System.Drawing.Imaging;
 using Alvovia.CnDraw.ExceptionInfo;
-using Alvovia.CnDraw.Image;
 
 
 
@@ -82,7 +80,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((string) GetProperty (EmPropertyId.LayerName));
+                return ((string) GetProperty (EmPropertyId.BaseName));
             }
         }
 
@@ -98,7 +96,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (EnumConv.LayerModeToEnum ((EmLayerMode) GetProperty (EmPropertyId.LayerMode)));
+                return (EnumConv.LayerModeToEnum ((EmLayerMode) GetProperty (EmPropertyId.LayerLayerMode)));
             }
         }
 
@@ -111,7 +109,7 @@ namespace Alvovia.CnDraw
             {
                 // The grid spacing is converted from the internal unit to the page unit.
                 // DrawObjectSetting reads the unconverted value instead.
-                return ((long) GetProperty (EmPropertyId.LayerGridSpacingX, Unit, EmUnit.EmLgUnit));
+                return ((long) GetProperty (EmPropertyId.LayerGridCpi, Unit, EmUnit.Twip1000));
             }
         }
 
@@ -122,7 +120,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((long) GetProperty (EmPropertyId.LayerGridSpacingY, Unit, EmUnit.EmLgUnit));
+                return ((long) GetProperty (EmPropertyId.LayerGridLpi, Unit, EmUnit.Twip1000));
             }
         }
 
@@ -155,7 +153,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((bool) GetProperty (EmPropertyId.LayerImageModeForDsp));
+                return ((bool) GetProperty (EmPropertyId.LayerTransparentAtDesing));
             }
         }
 
@@ -167,11 +165,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((bool) GetProperty (EmPropertyId.LayerImageModeForPrint));
+                return ((bool) GetProperty (EmPropertyId.LayerTransparentAtPrint));
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerImageModeForPrint, (object) value);
+                ChangeProperty (EmPropertyId.LayerTransparentAtPrint, (object) value);
             }
         }
 
@@ -182,7 +180,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((bool) GetProperty (EmPropertyId.LayerVisible));
+                return ((bool) GetProperty (EmPropertyId.LayerVisibleAtDesing));
             }
         }
 
@@ -194,11 +192,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((bool) GetProperty (EmPropertyId.LayerVisibleForPrint));
+                return ((bool) GetProperty (EmPropertyId.LayerVisibleAtPrint));
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerVisibleForPrint, (object) value);
+                ChangeProperty (EmPropertyId.LayerVisibleAtPrint, (object) value);
             }
         }
 
@@ -210,11 +208,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((long) GetProperty (EmPropertyId.LayerYokoOffset, Unit, EmUnit.EmLgUnit));
+                return ((long) GetProperty (EmPropertyId.LayerOffsetX, Unit, EmUnit.Twip1000));
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerYokoOffset, (object) value, Unit, EmUnit.EmLgUnit);
+                ChangeProperty (EmPropertyId.LayerOffsetX, (object) value, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -225,11 +223,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((long) GetProperty (EmPropertyId.LayerTateOffset, Unit, EmUnit.EmLgUnit));
+                return ((long) GetProperty (EmPropertyId.LayerOffsetY, Unit, EmUnit.Twip1000));
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerTateOffset, (object) value, Unit, EmUnit.EmLgUnit);
+                ChangeProperty (EmPropertyId.LayerOffsetY, (object) value, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -247,11 +245,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return ((Color) GetProperty (EmPropertyId.LayerColor));
+                return ((Color) GetProperty (EmPropertyId.LayerBackColor));
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerColor, (object) value);
+                ChangeProperty (EmPropertyId.LayerBackColor, (object) value);
             }
         }
 
@@ -270,7 +268,7 @@ namespace Alvovia.CnDraw
             // The layer's draw-order key is taken from a counter shared by the whole form, then
             // incremented. Each move therefore gets a key later than every earlier move, and the
             // layers are re-sorted immediately afterwards.
-            ChangeProperty (EmPropertyId.LayerBack, cnPage.CnForm.changeSeqLayer++);
+            ChangeProperty (EmPropertyId.LayerPositionBottom, cnPage.CnForm.changeSeqLayer++);
             cnPage.CnLayers.LayerDrawSeqChange ();
         }
 
@@ -286,7 +284,7 @@ namespace Alvovia.CnDraw
         /// </example>
         public void MoveTop()
         {
-            ChangeProperty (EmPropertyId.LayerFront, cnPage.CnForm.changeSeqLayer++);
+            ChangeProperty (EmPropertyId.LayerPositionTop, cnPage.CnForm.changeSeqLayer++);
             cnPage.CnLayers.LayerDrawSeqChange ();
         }
 
@@ -348,7 +346,7 @@ namespace Alvovia.CnDraw
                     }
                     switch (cnObj.cxObject.ObjectType)
                     {
-                        case EmObjectType.ListField:            // リストフィールド
+                        case EmObjectType.List:            // リストフィールド
                             // A list field is cleared cell by cell, through every text in every
                             // column.
                             CnListField cnList = (CnListField) cnObj;
@@ -356,30 +354,30 @@ namespace Alvovia.CnDraw
                             {
                                 foreach (CnText cnT in cnText)
                                 {
-                                    PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnT.cxObject)).ObjectID, EmPropertyId.ObjectString, changeList);
+                                    PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnT.cxObject)).ObjectID, EmPropertyId.TextText, changeList);
                                     ((CxText) (cnT.cxObject)).Text = string.Empty;
                                 }
                             }
                             break;
                         case EmObjectType.Text:                 // 文字列オブジェクト(依存フィールドクリア対象)
-                        case EmObjectType.DateTime:             // 時刻オブジェクト  (依存フィールドクリア対象)
-                        case EmObjectType.Planed:               // 定型文オブジェクト(依存フィールドクリア対象)
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ObjectString, changeList);
+                        case EmObjectType.LabelField:             // 時刻オブジェクト  (依存フィールドクリア対象)
+                        case EmObjectType.DataField:               // 定型文オブジェクト(依存フィールドクリア対象)
+                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.TextText, changeList);
                             ((CxText) (cnObj.cxObject)).Text = string.Empty;
                             break;
                         case EmObjectType.Image:                // 依存フィールド画像　
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ObjectFilePath, changeList);
+                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ImageFileName, changeList);
                             ((CxImage) (cnObj.cxObject)).FileName = string.Empty;
                             break;
                         case EmObjectType.Barcode:              // 依存フィールドバーコード
-                        case EmObjectType.BarcodeChar:
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ObjectCharData, changeList);
+                        case EmObjectType.BarcodeField:
+                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.BarInputData, changeList);
                             ((CxBarcode) (cnObj.cxObject)).InputData = null;
                             ((CxBarcode) (cnObj.cxObject)).InputDataLength = 0;
                             break;
                         case EmObjectType.QR:                   // 依存フィールドＱＲコード
-                        case EmObjectType.QRChar:
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ObjectCharData, changeList);
+                        case EmObjectType.QRField:
+                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.BarInputData, changeList);
                             ((CxQR) (cnObj.cxObject)).InputData = null;
                             ((CxQR) (cnObj.cxObject)).InputDataLength = 0;
                             break;
@@ -535,8 +533,8 @@ namespace Alvovia.CnDraw
             CoReports.Logger.outLogFlg = false;
             UnitConv uConv = CnDraw.unitConvert;
             EmUnit unitType = (EmUnit) EnumConv.EnumToUnit(Unit);
-            long gridSpacingX = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridSpacingX);
-            long gridSpacingY = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridSpacingY);
+            long gridSpacingX = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridCpi);
+            long gridSpacingY = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridLpi);
 
             if (cnObj is CnBox)
             {
@@ -555,17 +553,17 @@ namespace Alvovia.CnDraw
                     // read from cxLayer. Example: StartColumn 3 with a spacing of 120 stores 360.
                     // The spacing is read here without unit conversion, unlike the GridSpacingX
                     // property.
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpColumn,  (long) (cnObjBox.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpRow,     (long) (cnObjBox.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeLpColumn,   (long) (cnObjBox.NumColumns * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeLpRow,      (long) (cnObjBox.NumRows * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn,  (long) (cnObjBox.StartColumn * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow,     (long) (cnObjBox.StartRow * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth,   (long) (cnObjBox.NumColumns * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight,      (long) (cnObjBox.NumRows * gridSpacingY));
                 }
                 else
                 {
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointX, uConv.GetUnitToTwips (cnObjBox.StartX, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointY, uConv.GetUnitToTwips (cnObjBox.StartY, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeX, uConv.GetUnitToTwips (cnObjBox.Width, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeY, uConv.GetUnitToTwips (cnObjBox.Height, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartX, uConv.GetUnitToTwips (cnObjBox.StartX, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartY, uConv.GetUnitToTwips (cnObjBox.StartY, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectWidth, uConv.GetUnitToTwips (cnObjBox.Width, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHeight, uConv.GetUnitToTwips (cnObjBox.Height, unitType, false));
                 }
             }
             else if (cnObj is CnLine)
@@ -577,15 +575,15 @@ namespace Alvovia.CnDraw
                     {
                         cnLine.EnableLpMode (GridSpacingX, GridSpacingY);
                     }
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpColumn, (long) (cnLine.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpRow, (long) (cnLine.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndLpColumn, (long) (cnLine.EndColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndLpRow, (long) (cnLine.EndRow * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, (long) (cnLine.StartColumn * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, (long) (cnLine.StartRow * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndColumn, (long) (cnLine.EndColumn * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndRow, (long) (cnLine.EndRow * gridSpacingY));
                 }
                 else
                 {
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointX, uConv.GetUnitToTwips (cnLine.StartX, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointY, uConv.GetUnitToTwips (cnLine.StartY, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartX, uConv.GetUnitToTwips (cnLine.StartX, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartY, uConv.GetUnitToTwips (cnLine.StartY, unitType, false));
                     PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndX, uConv.GetUnitToTwips (cnLine.EndX, unitType, false));
                     PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndY, uConv.GetUnitToTwips (cnLine.EndY, unitType, false));
                 }
@@ -599,41 +597,41 @@ namespace Alvovia.CnDraw
                     {
                         cnObjText.EnableLpMode (GridSpacingX, GridSpacingY);
                     }
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpColumn, (long) (cnObjText.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointLpRow, (long) (cnObjText.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeLpColumn, (long) (cnObjText.NumColumns * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeLpRow, (long) (cnObjText.NumRows * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, (long) (cnObjText.StartColumn * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, (long) (cnObjText.StartRow * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth, (long) (cnObjText.NumColumns * gridSpacingX));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight, (long) (cnObjText.NumRows * gridSpacingY));
                     // In LP mode the font size follows the grid, not the object's own font fields.
                     // Half-width width and height are gridSpacing / 200 × 0.9, so a grid spacing
                     // of 400 gives 1.8; full-width width is twice that (3.6) while its height
                     // stays at 1.8.
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHanWidth, (double) ((double) (gridSpacingX / 200.0 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHanHeight, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectZenWidth, (double) ((double) (gridSpacingX / 200.0 * 2 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectZenHeight, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontHorz, (double) ((double) (gridSpacingX / 200.0 * FONT_SIZE_CHANGE_LP)));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontVert, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontHorz, (double) ((double) (gridSpacingX / 200.0 * 2 * FONT_SIZE_CHANGE_LP)));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontVert, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
                 }
                 else
                 {
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointX, uConv.GetUnitToTwips (cnObjText.StartX, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointY, uConv.GetUnitToTwips (cnObjText.StartY, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeX, uConv.GetUnitToTwips (cnObjText.Width, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeY, uConv.GetUnitToTwips (cnObjText.Height, unitType, false));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHanWidth, PropertyControl.ConvUnitToPoint100 (cnObjText.HanFontWidth, Unit));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHanHeight, PropertyControl.ConvUnitToPoint100 (cnObjText.HanFontHeight, Unit));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectZenWidth, PropertyControl.ConvUnitToPoint100 (cnObjText.ZenFontWidth, Unit));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectZenHeight, PropertyControl.ConvUnitToPoint100 (cnObjText.ZenFontHeight, Unit));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartX, uConv.GetUnitToTwips (cnObjText.StartX, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartY, uConv.GetUnitToTwips (cnObjText.StartY, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectWidth, uConv.GetUnitToTwips (cnObjText.Width, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHeight, uConv.GetUnitToTwips (cnObjText.Height, unitType, false));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontHorz, PropertyControl.ConvUnitToPoint100 (cnObjText.HanFontWidth, Unit));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontVert, PropertyControl.ConvUnitToPoint100 (cnObjText.HanFontHeight, Unit));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontHorz, PropertyControl.ConvUnitToPoint100 (cnObjText.ZenFontWidth, Unit));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontVert, PropertyControl.ConvUnitToPoint100 (cnObjText.ZenFontHeight, Unit));
 
                 }
                 // フォントID（半角）
-                long fontNo = (long) PropertyControl.GetProperty (obj, EmPropertyId.ObjectHanFontNo);
+                long fontNo = (long) PropertyControl.GetProperty (obj, EmPropertyId.TextHanFontNo);
                 CxFont cxFont = cnObjText.FontList.GetCxFont (fontNo);
                 long cnFontNo = cnPage.CnForm.GetCnFontNo (cxFont.Name);
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHanFontNo, cnFontNo);
+                PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontNo, cnFontNo);
                 // フォントID（全角）
-                fontNo = (long) PropertyControl.GetProperty (obj, EmPropertyId.ObjectZenFontNo);
+                fontNo = (long) PropertyControl.GetProperty (obj, EmPropertyId.TextZenFontNo);
                 cxFont = cnObjText.FontList.GetCxFont (fontNo);
                 cnFontNo = cnPage.CnForm.GetCnFontNo (cxFont.Name);
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectZenFontNo, cnFontNo);
+                PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontNo, cnFontNo);
             }
             else if (cnObj is CnPolygon)
             {
@@ -659,10 +657,10 @@ namespace Alvovia.CnDraw
                     CoReports.WriteLogMethod ((int) ConReportLogLevel.Level3, cnObj.GetType(), new CnException ("Alvovia.CnDraw.Error.InvalActiveLayerLp"));
                 }
                 CnCircle cnObjCircle = (CnCircle) cnObj;
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEllipseX, uConv.GetUnitToTwips (cnObjCircle.CenterX, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEllipseY, uConv.GetUnitToTwips (cnObjCircle.CenterY, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRadiusX, uConv.GetUnitToTwips (cnObjCircle.RadiusX, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRadiusY, uConv.GetUnitToTwips (cnObjCircle.RadiusY, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.CircleCenterX, uConv.GetUnitToTwips (cnObjCircle.CenterX, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.CircleCenterY, uConv.GetUnitToTwips (cnObjCircle.CenterY, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.CircleHankeiX, uConv.GetUnitToTwips (cnObjCircle.RadiusX, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.CircleHankeiY, uConv.GetUnitToTwips (cnObjCircle.RadiusY, unitType, false));
             }
             else
             {
@@ -694,10 +692,10 @@ namespace Alvovia.CnDraw
                 }
 
                 /* 座標計算 */
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointX, uConv.GetUnitToTwips (cnObj.StartX, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectPointY, uConv.GetUnitToTwips (cnObj.StartY, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeX, uConv.GetUnitToTwips (cnObj.Width, unitType, false));
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectSizeY, uConv.GetUnitToTwips (cnObj.Height, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartX, uConv.GetUnitToTwips (cnObj.StartX, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectStartY, uConv.GetUnitToTwips (cnObj.StartY, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectWidth, uConv.GetUnitToTwips (cnObj.Width, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectHeight, uConv.GetUnitToTwips (cnObj.Height, unitType, false));
             }
             // Every type except barcodes is cast to CnGraphic to get its line width, so a new
             // non-graphic object type would throw here. Barcodes get a minimum bar width instead
@@ -705,13 +703,13 @@ namespace Alvovia.CnDraw
             if (!(cnObj is CnBarcode))
             {
                 CnGraphic cnGraph = (CnGraphic) cnObj;
-                PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectWidth, uConv.GetUnitToTwips (cnGraph.LineWidth, unitType, false));
+                PropertyControl.ChangeProperty (obj, EmPropertyId.BorderLineWidth, uConv.GetUnitToTwips (cnGraph.LineWidth, unitType, false));
             }
             else
             {
                 /* 線の太さは設定しないが、最小バーコード幅は設定する */
                 CnBarcode cnBarcode = (CnBarcode) cnObj;
-                PropertyControl.ChangeProperty (obj, EmPropertyId.BarcodeMinBarWidth, cnBarcode.MinimumBarWidth);
+                PropertyControl.ChangeProperty (obj, EmPropertyId.BarcodeBarWidth, cnBarcode.MinimumBarWidth);
             }
             // Logging is switched off at the start of this method and switched back on here. If an
             // exception is thrown earlier, logging stays off.

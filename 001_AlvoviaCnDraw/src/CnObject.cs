@@ -22,19 +22,19 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public string Name
 		{
-			get { return (string)GetProperty( EmPropertyId.ObjectName ); }
+			get { return (string)GetProperty( EmPropertyId.BaseName ); }
 		}
 		/// <summary>
 		/// オブジェクトの表示・非表示設定を取得・設定します。
 		/// </summary>
 		public virtual bool Visible
 		{
-			get { return (bool)GetProperty( EmPropertyId.Visible ); }
+			get { return (bool)GetProperty( EmPropertyId.ObjectVisible ); }
 			set
 			{
 				if ( !isListCell )
 				{
-					ChangeProperty( EmPropertyId.Visible, value );
+					ChangeProperty( EmPropertyId.ObjectVisible, value );
 				}
 			}
 		}
@@ -43,8 +43,8 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public virtual Color BackColor
 		{
-			get { return (Color)GetProperty( EmPropertyId.IMG_BackColor ); }
-			set { ChangeProperty( EmPropertyId.IMG_BackColor, value ); }
+			get { return (Color)GetProperty( EmPropertyId.GraphicBackColor ); }
+			set { ChangeProperty( EmPropertyId.GraphicBackColor, value ); }
 		}
 		/// <summary>
 		/// オブジェクトの印刷黒塗り防止[背景部]を取得・設定します。
@@ -60,12 +60,12 @@ namespace Alvovia.CnDraw
 				// afterwards.
 				if ( !CoReports.Logger.outLogFlg )
 				{
-					lData = (int)GetProperty( EmPropertyId.IMG_BackTransparent );
+					lData = (int)GetProperty( EmPropertyId.GraphicTransparent );
 				}
 				else
 				{
 					CoReports.Logger.outLogFlg = false;
-					lData = (int)GetProperty( EmPropertyId.IMG_BackTransparent );
+					lData = (int)GetProperty( EmPropertyId.GraphicTransparent );
 					CoReports.Logger.outLogFlg = true;
 				}
 				// Any nonzero stored level counts as transparent, not just 100.
@@ -81,7 +81,7 @@ namespace Alvovia.CnDraw
 				// Stored as an integer level, 100 when transparent and 0 when not, while the bool
 				// is passed separately so the log shows the value the caller gave.
 				int fData = value == true ? 100 : 0;
-				ChangeProperty( EmPropertyId.IMG_BackTransparent, fData, value );
+				ChangeProperty( EmPropertyId.GraphicTransparent, fData, value );
 			}
 		}
 		/// <summary>
@@ -89,10 +89,10 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public virtual long StartX
 		{
-			get { return (long)GetProperty( EmPropertyId.LeftTop, Unit, EmUnit.U_mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.ObjectStartX, Unit, EmUnit.Mm100 ); }
 			set
 			{
-				ChangeProperty( EmPropertyId.LeftTop, value, Unit, EmUnit.U_mm100 );
+				ChangeProperty( EmPropertyId.ObjectStartX, value, Unit, EmUnit.Mm100 );
 			}
 		}
 		/// <summary>
@@ -100,10 +100,10 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public virtual long StartY
 		{
-			get { return (long)GetProperty( EmPropertyId.RightTop, Unit, EmUnit.U_mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.ObjectStartY, Unit, EmUnit.Mm100 ); }
 			set
 			{
-				ChangeProperty( EmPropertyId.RightTop, value, Unit, EmUnit.U_mm100 );
+				ChangeProperty( EmPropertyId.ObjectStartY, value, Unit, EmUnit.Mm100 );
 			}
 		}
 		/// <summary>
@@ -117,7 +117,7 @@ namespace Alvovia.CnDraw
 				// neither read nor changed.
 				if ( !isLpMode )
 				{
-					return (long)GetProperty( EmPropertyId.Width, Unit, EmUnit.U_mm100 );
+					return (long)GetProperty( EmPropertyId.ObjectWidth, Unit, EmUnit.Mm100 );
 				}
 				else
 				{
@@ -134,7 +134,7 @@ namespace Alvovia.CnDraw
 					{
 						IsValidTwips( value, Unit );
 					}
-					ChangeProperty( EmPropertyId.Width, value, Unit, EmUnit.U_mm100 );
+					ChangeProperty( EmPropertyId.ObjectWidth, value, Unit, EmUnit.Mm100 );
 				}
 				else
 				{
@@ -151,7 +151,7 @@ namespace Alvovia.CnDraw
 			{
 				if ( !isLpMode )
 				{
-					return (long)GetProperty( EmPropertyId.Height, Unit, EmUnit.U_mm100 );
+					return (long)GetProperty( EmPropertyId.ObjectHeight, Unit, EmUnit.Mm100 );
 				}
 				else
 				{
@@ -166,7 +166,7 @@ namespace Alvovia.CnDraw
 					{
 						IsValidTwips( value, Unit );
 					}
-					ChangeProperty( EmPropertyId.Height, value, Unit, EmUnit.U_mm100 );
+					ChangeProperty( EmPropertyId.ObjectHeight, value, Unit, EmUnit.Mm100 );
 				}
 				else
 				{
@@ -189,7 +189,7 @@ namespace Alvovia.CnDraw
 			// Each move takes the next value of the form-wide counter, so a later move always gets
 			// a larger sequence than an earlier one, whichever direction it went.
 			int seq = cnLayer.CnPage.CnForm.changeSeqObject++;
-			ChangeProperty( EmPropertyId.DrawSeqBottom, seq );
+			ChangeProperty( EmPropertyId.ObjectPositionBottom, seq );
 			// The layer's object list must be re-sorted after the sequence changes, or drawing
 			// keeps the old order.
 			cnLayer.CnObjects.ObjectDrawSeqChange();
@@ -204,7 +204,7 @@ namespace Alvovia.CnDraw
 				CoReports.WriteLogMethod( 1, "", new CnException( "Alvovia.CnDraw.Error.InvalIdMethods" ) );
 			}
 			int seq = cnLayer.CnPage.CnForm.changeSeqObject++;
-			ChangeProperty( EmPropertyId.DrawSeqTop, seq );
+			ChangeProperty( EmPropertyId.ObjectPositionTop, seq );
 			cnLayer.CnObjects.ObjectDrawSeqChange();
 		}
 		/// <summary>
@@ -575,7 +575,7 @@ namespace Alvovia.CnDraw
 					for ( short row = 0; row < current.Rows; row++ )
 					{
 						CxObject cell = current.GetCellData( col, row );
-						PropertyControl.DeleteChangeData( cell.ObjectID, UpdateDataList );
+						PropertyControl.DeleteChangeData( (long)cell.ObjectID, UpdateDataList );
 					}
 				}
 			}
@@ -583,8 +583,8 @@ namespace Alvovia.CnDraw
 			{
 				// The recorded move is fetched first and handed to the delete, so it is treated
 				// apart from the other changes for this object.
-				PropChange bkCh = PropertyControl.GetMoveChangeData( cxObject.ObjectID, UpdateDataList );
-				PropertyControl.DeleteChangeData( cxObject.ObjectID, UpdateDataList, bkCh );
+				PropChange bkCh = PropertyControl.GetMoveChangeData( (long)cxObject.ObjectID, UpdateDataList );
+				PropertyControl.DeleteChangeData( (long)cxObject.ObjectID, UpdateDataList, bkCh );
 				// The design state is restored from the form's original object with the same
 				// index.
 				CxObject original = (CxObject)cnLayer.CnPage.CnForm.FedObjectOrg.FindIndexClass( cxObject.Index );
@@ -592,7 +592,7 @@ namespace Alvovia.CnDraw
 			}
 			else
 			{
-				PropertyControl.DeleteChangeData( cxObject.ObjectID, UpdateDataList );
+				PropertyControl.DeleteChangeData( (long)cxObject.ObjectID, UpdateDataList );
 			}
 		}
 		/// <summary>

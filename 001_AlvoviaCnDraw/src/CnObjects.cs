@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.ExceptionInfo;
 using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.Fed.Object;
@@ -179,21 +180,21 @@ namespace Alvovia.CnDraw
                     case EmObjectType.Arc:
                         cn = new CnArc();
                         break;
-                    case EmObjectType.Text1:
-                    case EmObjectType.Text2:
+                    case EmObjectType.Text:
+                    case EmObjectType.Label:
                         cn = new CnText();
                         break;
-                    case EmObjectType.TextField:
+                    case EmObjectType.LabelField:
                         cn = new CnTextField();
                         break;
-                    case EmObjectType.ListField:
+                    case EmObjectType.List:
                         cn = new CnListField();
                         break;
-                    case EmObjectType.DataFieldH:
-                    case EmObjectType.DataFieldV:
+                    case EmObjectType.Data:
+                    case EmObjectType.DataField:
                         cn = new CnDataField();
                         break;
-                    case EmObjectType.Polygon:
+                    case EmObjectType.Poly:
                         cn = new CnPolygon();
                         break;
                     case EmObjectType.Image:
@@ -208,8 +209,8 @@ namespace Alvovia.CnDraw
                     case EmObjectType.BarcodeField:
                         cn = new CnBarcodeField();
                         break;
-                    case EmObjectType.BarcodeQR:
-                    case EmObjectType.BarcodeQRField:
+                    case EmObjectType.QR:
+                    case EmObjectType.QRField:
                         // A QR object that is divided becomes a parent QR; otherwise it is handled
                         // as a single QR field.
                         if (((CxQR)o).Divide)

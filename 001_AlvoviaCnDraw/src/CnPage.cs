@@ -84,7 +84,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (string)GetProperty(EmPropertyId.CxBase_Name);
+				return (string)GetProperty(EmPropertyId.BaseName);
 			}
 		}
 
@@ -97,7 +97,7 @@ namespace Alvovia.CnDraw
 			{
 				// The stored value is converted to int first and then to the enum, because a boxed
 				// value cannot be unboxed straight to an enum.
-				return EnumConv.PaperSizeToEnum((EmPaperSize)(int)GetProperty(EmPropertyId.PaperSize));
+				return EnumConv.PaperSizeToEnum((EmPaperSize)(int)GetProperty(EmPropertyId.PagePaperNo));
 			}
 		}
 
@@ -108,7 +108,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PaperLength, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PagePaperLength, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -119,7 +119,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PaperWidth, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PagePaperWidth, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -130,7 +130,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return EnumConv.OrientToEnum((EmOrientation)(int)GetProperty(EmPropertyId.Orientation));
+				return EnumConv.OrientToEnum((EmOrientation)(int)GetProperty(EmPropertyId.PageOrientation));
 			}
 		}
 
@@ -141,7 +141,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.MarginBottom, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageBottomMargin, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -152,7 +152,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.MarginLeft, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageLeftMargin, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -163,7 +163,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.MarginRight, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageRightMargin, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -174,7 +174,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.MarginTop, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageTopMargin, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -185,13 +185,13 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.OffsetX, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageOffsetX, Unit, EmUnit.Twips);
 			}
 			set
 			{
 				// Offset changes are sent to the form's page change list, not only to the page
 				// object.
-				ChangeProperty(EmPropertyId.OffsetX, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.PageOffsetX, value, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -202,11 +202,11 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.OffsetY, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageOffsetY, Unit, EmUnit.Twips);
 			}
 			set
 			{
-				ChangeProperty(EmPropertyId.OffsetY, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.PageOffsetY, value, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -350,9 +350,9 @@ namespace Alvovia.CnDraw
 
 			// Get the original page information
 			// MoveChange information preservation
-			PropChange moveChange = PropertyControl.GetMoveChangeData(cxPage.ObjectID, UpdateDataList);
+			PropChange moveChange = PropertyControl.GetMoveChangeData((long)cxPage.ObjectID, UpdateDataList);
 
-			PropertyControl.DeleteChangeData(cxPage.ObjectID, UpdateDataList, moveChange);
+			PropertyControl.DeleteChangeData((long)cxPage.ObjectID, UpdateDataList, moveChange);
 
 			// The page is found in the original document by name; if the name is not there, the
 			// page keeps its current values.

@@ -142,9 +142,9 @@ namespace Alvovia.CnDraw
 
 			set
 			{
-				// The print method cannot be changed once the document is closed; the value is
+				// The print method cannot be changed while the job is running; the value is
 				// ignored silently.
-				if (this.Status == ConDocumentStatus.Close)
+				if (this.Status == ConJobStatus.Start)
 				{
 					return;
 				}

@@ -126,7 +126,7 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (string)GetProperty(EmPropertyId.Name);
+                return (string)GetProperty(EmPropertyId.BaseName);
             }
         }
 
@@ -139,7 +139,7 @@ namespace Alvovia.CnDraw
                 // With a dummy printer there are no paper sources, and the name is empty.
                 if (!this.cxPrinter.DummyPrinter)
                 {
-                    PaperSource paperSource = CxPrinter.CovPrinter.GetPaperSource((int)GetProperty(EmPropertyId.PaperSourceNo), printDoc.PrinterSettings);
+                    PaperSource paperSource = CxPrinter.CovPrinter.GetPaperSource((int)GetProperty(EmPropertyId.PrinterDefaultSource), printDoc.PrinterSettings);
                     if (paperSource != null)
                     {
                         binName = paperSource.SourceName;
@@ -154,11 +154,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return EnumConv.CollateToEnum((EmCollate)GetProperty(EmPropertyId.Collate));
+                return EnumConv.CollateToEnum((EmCollate)GetProperty(EmPropertyId.PrinterCollate));
             }
             set
             {
-                ChangeProperty(EmPropertyId.Collate, EnumConv.EnumToCollate(value));
+                ChangeProperty(EmPropertyId.PrinterCollate, EnumConv.EnumToCollate(value));
             }
         }
 
@@ -167,11 +167,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return EnumConv.ColorModeToEnum((EmColorMode)GetProperty(EmPropertyId.ColorMode));
+                return EnumConv.ColorModeToEnum((EmColorMode)GetProperty(EmPropertyId.PrinterColorMode));
             }
             set
             {
-                ChangeProperty(EmPropertyId.ColorMode, EnumConv.EnumToColorMode(value));
+                ChangeProperty(EmPropertyId.PrinterColorMode, EnumConv.EnumToColorMode(value));
             }
         }
 
@@ -180,11 +180,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (int)GetProperty(EmPropertyId.Copies);
+                return (int)GetProperty(EmPropertyId.PrinterCopies);
             }
             set
             {
-                ChangeProperty(EmPropertyId.Copies, value);
+                ChangeProperty(EmPropertyId.PrinterCopies, value);
             }
         }
 
@@ -193,11 +193,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (int)GetProperty(EmPropertyId.PaperSourceNo);
+                return (int)GetProperty(EmPropertyId.PrinterDefaultSource);
             }
             set
             {
-                ChangeProperty(EmPropertyId.PaperSourceNo, value);
+                ChangeProperty(EmPropertyId.PrinterDefaultSource, value);
                 
 
                 // Changing the tray also stores that tray's name as BinName, when the printer
@@ -205,10 +205,10 @@ namespace Alvovia.CnDraw
                 CreatePrintDocument();
                 if (!cxPrinter.DummyPrinter)
                 {
-                    PaperSource paperSource = CxPrinter.CovPrinter.GetPaperSource((int)GetProperty(EmPropertyId.PaperSourceNo), printDoc.PrinterSettings);
+                    PaperSource paperSource = CxPrinter.CovPrinter.GetPaperSource((int)GetProperty(EmPropertyId.PrinterDefaultSource), printDoc.PrinterSettings);
                     if (paperSource != null)
                     {
-                        ChangeProperty(EmPropertyId.BinName, paperSource.SourceName);
+                        ChangeProperty(EmPropertyId.PrinterBinName, paperSource.SourceName);
                     }
                 }
             }
@@ -219,11 +219,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return EnumConv.DuplexToEnum((EmDuplex)GetProperty(EmPropertyId.Duplex));
+                return EnumConv.DuplexToEnum((EmDuplex)GetProperty(EmPropertyId.PrinterDuplex));
             }
             set
             {
-                ChangeProperty(EmPropertyId.Duplex, EnumConv.EnumToDuplex(value));
+                ChangeProperty(EmPropertyId.PrinterDuplex, EnumConv.EnumToDuplex(value));
             }
         }
 
@@ -232,11 +232,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return EnumConv.OrientToEnum((EmOrientation)GetProperty(EmPropertyId.Orientation));
+                return EnumConv.OrientToEnum((EmOrientation)GetProperty(EmPropertyId.PrinterOrientation));
             }
             set
             {
-                ChangeProperty(EmPropertyId.Orientation, EnumConv.EnumToOrientation(value));
+                ChangeProperty(EmPropertyId.PrinterOrientation, EnumConv.EnumToOrientation(value));
             }
         }
 
@@ -245,7 +245,7 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (string)GetProperty(EmPropertyId.FormName);
+                return (string)GetProperty(EmPropertyId.PrinterPaperName);
             }
         }
 
@@ -280,11 +280,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return EnumConv.PaperSizeToEnum((EmPaperSize)GetProperty(EmPropertyId.PaperSize));
+                return EnumConv.PaperSizeToEnum((EmPaperSize)GetProperty(EmPropertyId.PrinterPaperSize));
             }
             set
             {
-                ChangeProperty(EmPropertyId.PaperSize, EnumConv.EnumToPaperSize(value));
+                ChangeProperty(EmPropertyId.PrinterPaperSize, EnumConv.EnumToPaperSize(value));
                 // Logging is paused for the internal property changes that follow and turned back
                 // on at the end.
                 CoReports.Logger.outLogFlg = false;
@@ -308,15 +308,15 @@ namespace Alvovia.CnDraw
                         paperSize = CxPrinter.CovPrinter.GetPaperSize(cxPrinter.GetPaperKind(), printDoc.PrinterSettings);
                     }
                 }
-                ChangeProperty(EmPropertyId.FormName, paperSize.PaperName);
+                ChangeProperty(EmPropertyId.PrinterPaperName, paperSize.PaperName);
                 
                 // The printer reports sizes in its own unit, and these are converted to the
                 // CoReports unit before being stored.
-                long work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.EmUnitCoReportsX, paperSize.Height, EmUnit.EmUnitPrinter);
-                ChangeProperty(EmPropertyId.PaperLength, work1);
+                long work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Height, EmUnit.Inch100);
+                ChangeProperty(EmPropertyId.PrinterPaperLength, work1);
 
-                work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.EmUnitCoReportsX, paperSize.Width, EmUnit.EmUnitPrinter);
-                ChangeProperty(EmPropertyId.PaperWidth, work1);
+                work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Width, EmUnit.Inch100);
+                ChangeProperty(EmPropertyId.PrinterPaperWidth, work1);
                 CoReports.Logger.outLogFlg = true;
             }
 		}
@@ -326,11 +326,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (long)GetProperty(EmPropertyId.PaperLength, Unit, EmUnit.EmUnitCoReportsX);
+                return (long)GetProperty(EmPropertyId.PrinterPaperLength, Unit, EmUnit.Mm10);
             }
             set
             {
-                ChangeProperty(EmPropertyId.PaperLength, value, cnDraw.Unit, EmUnit.EmUnitCoReportsX);
+                ChangeProperty(EmPropertyId.PrinterPaperLength, value, cnDraw.Unit, EmUnit.Mm10);
             }
         }
 
@@ -339,11 +339,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (long)GetProperty(EmPropertyId.PaperWidth, Unit, EmUnit.EmUnitCoReportsX);
+                return (long)GetProperty(EmPropertyId.PrinterPaperWidth, Unit, EmUnit.Mm10);
             }
             set
             {
-                ChangeProperty(EmPropertyId.PaperWidth, value, cnDraw.Unit, EmUnit.EmUnitCoReportsX);
+                ChangeProperty(EmPropertyId.PrinterPaperWidth, value, cnDraw.Unit, EmUnit.Mm10);
             }
         }
 
@@ -352,7 +352,7 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return Convert.ToInt64(GetProperty(EmPropertyId.PrintQuality));
+                return Convert.ToInt64(GetProperty(EmPropertyId.PrinterPrintQuality));
             }
             set
             {
@@ -360,12 +360,12 @@ namespace Alvovia.CnDraw
                 // EnumConv. Zero and positive values are stored as given.
                 if (value < 0)
                 {
-                    ChangeProperty(EmPropertyId.PrintQuality, EnumConv.EnumToPrintQuality((ConPrintQuality)(int)value));
+                    ChangeProperty(EmPropertyId.PrinterPrintQuality, EnumConv.EnumToPrintQuality((ConPrintQuality)(int)value));
 
                 }
                 else
                 {
-                    ChangeProperty(EmPropertyId.PrintQuality, Convert.ToInt32(value));
+                    ChangeProperty(EmPropertyId.PrinterPrintQuality, Convert.ToInt32(value));
                 }
             }
         }
@@ -377,11 +377,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (int)GetProperty(EmPropertyId.PrintScale);
+                return (int)GetProperty(EmPropertyId.PrinterPrintScale);
             }
             set
             {
-                ChangeProperty(EmPropertyId.PrintScale, value);
+                ChangeProperty(EmPropertyId.PrinterPrintScale, value);
             }
         }
 
@@ -390,11 +390,11 @@ namespace Alvovia.CnDraw
 		{
             get
             {
-                return (long)GetProperty(EmPropertyId.YResolution);
+                return (long)GetProperty(EmPropertyId.PrinterYResolution);
             }
             set
             {
-                ChangeProperty(EmPropertyId.YResolution, value);
+                ChangeProperty(EmPropertyId.PrinterYResolution, value);
             }
         }
         #endregion
@@ -410,13 +410,13 @@ namespace Alvovia.CnDraw
         {
             CoReports.NullCheck(form);
             CoReports.Logger.outLogFlg = false;
-            long wkInsert = CnDraw.unitConvert.GetUnitToUnit(EmUnit.EmUnitCoReportsX, form.PaperLength, EnumConv.EnumToUnit(cnDraw.Unit));
-            ChangeProperty(EmPropertyId.PaperLength, wkInsert);
-            wkInsert = CnDraw.unitConvert.GetUnitToUnit(EmUnit.EmUnitCoReportsX, form.PaperWidth, EnumConv.EnumToUnit(cnDraw.Unit));
-            ChangeProperty(EmPropertyId.PaperWidth, wkInsert);
-            ChangeProperty(EmPropertyId.PaperSize, EnumConv.EnumToPaperSize(form.PaperSize));
-            ChangeProperty(EmPropertyId.Orientation, form.Orientation);
-            ChangeProperty(EmPropertyId.FormName, ((object)form.PaperSize).ToString());
+            long wkInsert = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, form.PaperLength, EnumConv.EnumToUnit(cnDraw.Unit));
+            ChangeProperty(EmPropertyId.PrinterPaperLength, wkInsert);
+            wkInsert = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, form.PaperWidth, EnumConv.EnumToUnit(cnDraw.Unit));
+            ChangeProperty(EmPropertyId.PrinterPaperWidth, wkInsert);
+            ChangeProperty(EmPropertyId.PrinterPaperSize, EnumConv.EnumToPaperSize(form.PaperSize));
+            ChangeProperty(EmPropertyId.PrinterOrientation, form.Orientation);
+            ChangeProperty(EmPropertyId.PrinterPaperName, ((object)form.PaperSize).ToString());
             CoReports.WriteLogMethod(Logger.CONTROL, "", null);
         }
 
@@ -618,11 +618,11 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                return (int)GetProperty(EmPropertyId.PrintScale);
+                return (int)GetProperty(EmPropertyId.PrinterPrintScale);
             }
             set
             {
-                ChangeProperty(EmPropertyId.PrintScale, value);
+                ChangeProperty(EmPropertyId.PrinterPrintScale, value);
             }
         }
         #endregion
@@ -648,7 +648,7 @@ namespace Alvovia.CnDraw
                 try
                 {
                     printDoc = new PrintDocument();
-                    // PrinterName reads EmPropertyId.Name, which GetProperty exempts from
+                    // PrinterName reads EmPropertyId.BaseName, which GetProperty exempts from
                     // CreatePrintDocument. This exemption avoids recursing while printDoc is still
                     // null.
                     printDoc.PrinterSettings.PrinterName = PrinterName;
@@ -725,7 +725,7 @@ namespace Alvovia.CnDraw
 
             // Reading any property other than Name first makes sure the print document exists, so
             // the printer information behind it is loaded.
-            if (this.synchronizing && changeId != EmPropertyId.Name)
+            if (this.synchronizing && changeId != EmPropertyId.BaseName)
             {
                 CreatePrintDocument();
             }
@@ -809,12 +809,16 @@ namespace Alvovia.CnDraw
             IntPtr pDevMode = IntPtr.Zero;
             IntPtr pDevNames = IntPtr.Zero;
             try {
-                pDevMode = printDoc.PrinterSettings.GetHdevmode();
-                pDevNames = printDoc.PrinterSettings.GetHdevnames();
-                printDoc.DefaultPageSettings.SetHdevmode(pDevMode);
-                printDoc.DefaultPageSettings.PrinterSettings.SetHdevnames(pDevNames);
-                printDoc.PrinterSettings.SetHdevmode(pDevMode);
-			    printDoc.PrinterSettings.SetHdevnames(pDevNames);
+                // The DEVMODE copy is a Win32 call; elsewhere (Mono, printing through CUPS) it is
+                // not implemented, and the page settings already follow PrinterSettings.
+                if (Environment.OSVersion.Platform == PlatformID.Win32NT) {
+                    pDevMode = printDoc.PrinterSettings.GetHdevmode();
+                    pDevNames = printDoc.PrinterSettings.GetHdevnames();
+                    printDoc.DefaultPageSettings.SetHdevmode(pDevMode);
+                    printDoc.DefaultPageSettings.PrinterSettings.SetHdevnames(pDevNames);
+                    printDoc.PrinterSettings.SetHdevmode(pDevMode);
+                    printDoc.PrinterSettings.SetHdevnames(pDevNames);
+                }
                 printDoc.DocumentName = printPageList.DocumentName;
                 CxFedObject fObj = printPageList[GetPrintOutIndex()];
                 printingCxPrinter = null;
@@ -1010,13 +1014,13 @@ namespace Alvovia.CnDraw
             // The paper size the printer actually ended up with is written back into the page,
             // converted to twips, so the drawing uses the real sheet rather than the stored size.
             System.Drawing.Printing.PaperSize paperSize = printDoc.DefaultPageSettings.PaperSize;
-            long paperLength = CnDraw.unitConvert.GetUnitToTwips(paperSize.Height, EmUnit.EmUnitPrinter, true);
-            long paperWidth = CnDraw.unitConvert.GetUnitToTwips(paperSize.Width, EmUnit.EmUnitPrinter, true);
+            long paperLength = CnDraw.unitConvert.GetUnitToTwips(paperSize.Height, EmUnit.Inch100, true);
+            long paperWidth = CnDraw.unitConvert.GetUnitToTwips(paperSize.Width, EmUnit.Inch100, true);
 
             fedObj.PageList[0].PaperWidth = paperWidth;
             fedObj.PageList[0].PaperLength = paperLength;
 
-            fedObj.PageList[0].Orientation = printDoc.DefaultPageSettings.Landscape ? EmOrientation.EmOrientation_Landscape : EmOrientation.EmOrientation_Portrait;
+            fedObj.PageList[0].Orientation = printDoc.DefaultPageSettings.Landscape ? EmOrientation.Horizontal : EmOrientation.Vertical;
         }
 
         private void SetPrintInfo(CxFedObject fedObj)
@@ -1376,7 +1380,7 @@ namespace Alvovia.CnDraw
                     else
                     {
                         // 途中に体験版切れの時は体験版切れの表記を最後に印刷する。
-                        bool isTrial = cnDraw.ProductFlags == Alvovia.CxCommon.Fed.EmProductFlags.Trial2;
+                        bool isTrial = cnDraw.ProductFlags == Alvovia.CxCommon.Fed.EmProductFlags.Trial;
                         // In the trial state, the trial marking is turned off for the first
                         // entries and switched on only for the last entry of the range, so it is
                         // printed once, at the end.
@@ -1540,6 +1544,7 @@ namespace Alvovia.CnDraw
     }
 
     #region /**** 印刷状態変更イベントクラス ****/
+#if false // Duplicate of PrintingEventArgs.cs, which is the copy built; this one stays out of the build.
     /// <summary>
     /// 印刷状態変更イベントクラス
     /// </summary>
@@ -1578,5 +1583,6 @@ namespace Alvovia.CnDraw
         }
         #endregion
     }
+#endif
     #endregion
 }

@@ -39,7 +39,7 @@ namespace Alvovia.CnDraw
             // any output object exists.
             CoReports.NullCheck(stream);
             CoReports.Logger.outLogFlg = false;
-            // An unknown type leaves cnDocument null, and the later calls on it then throw.
+            // An unknown type is reported as unsupported by CreateCnDocument.
             this.CreateCnDocument(type);
             CoReports.WriteLogConstructor();
             // The stream is stored after the constructor log line, so the log does not include it.
@@ -99,7 +99,10 @@ namespace Alvovia.CnDraw
                 case ConFileType.Tiff:
                     this.cnDocument = new CnTiffDocument(this);
                     break;
-
+                default:
+                    // Frame 2 is the constructor that was given the type.
+                    CoReports.WriteLogMethod(2, type, new Alvovia.CnDraw.ExceptionInfo.Supported.CnUnsupportedException());
+                    break;
             }
         }
 

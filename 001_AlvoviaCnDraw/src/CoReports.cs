@@ -39,9 +39,9 @@ namespace Alvovia.CnDraw {
 				// is never null.
 				if (value != null) {
 					logger = value;
-					// Version information is written once, on assignment, and only at Debug level
+					// Version information is written once, on assignment, and only at Fine level
 					// or more verbose.
-					if(ConLoggingLevel.Debug <= logger.LogLevel)
+					if(ConLoggingLevel.Fine <= logger.LogLevel)
 						logger.WriteLogVersionInfo();
 				} else {
 					logger = new CnLogger();
@@ -139,7 +139,7 @@ namespace Alvovia.CnDraw {
 		//プロパティログ出力
 		//--------------------------------------
 		[EditorBrowsable(EditorBrowsableState.Never)]
-		public static void WriteLogProperty(int frameNo, object valueData, System.Exception ex)
+		public static void WriteLogProperty(int frameNo, object valueData, System.Exception ex = null)
 		{
 			//exが起きてもログだす
 
@@ -169,7 +169,7 @@ namespace Alvovia.CnDraw {
 		//メソッドログ
 		//--------------------------------------
 		[EditorBrowsable(EditorBrowsableState.Never)]
-		public static void WriteLogMethod(int frameNo,object valueData,System.Exception ex)
+		public static void WriteLogMethod(int frameNo,object valueData = null,System.Exception ex = null)
 		{
 			logger.outLogFlg = true;
 

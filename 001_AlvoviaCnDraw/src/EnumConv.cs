@@ -3,6 +3,7 @@ using Alvovia.CxCommon;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Fed.Printer;
+using Util = Alvovia.CxCommon.Util;
 
 namespace Alvovia.CnDraw {
     /// <summary>
@@ -61,9 +62,9 @@ namespace Alvovia.CnDraw {
         // EmLayerMode
         internal static Constants.ConLayerMode LayerModeToEnum(EmLayerMode layerMode) {
             switch ( layerMode ) {
-            case EmLayerMode.AP:
+            case EmLayerMode.Ap:
                 return Constants.ConLayerMode.Ap;
-            case EmLayerMode.LP:
+            case EmLayerMode.Lp:
                 return Constants.ConLayerMode.Lp;
             }
             return Constants.ConLayerMode.Ap;
@@ -277,17 +278,17 @@ namespace Alvovia.CnDraw {
         // EmArrowType
         internal static Constants.ConArrowType ArrowTypeToEnum(EmArrowType arrowType) {
             switch ( arrowType ) {
-            case EmArrowType.None:
+            case EmArrowType.NoArrow:
                 return Constants.ConArrowType.None;
             case EmArrowType.Arrow:
                 return Constants.ConArrowType.Arrow;
-            case EmArrowType.Open:
+            case EmArrowType.OpenArrow:
                 return Constants.ConArrowType.Open;
-            case EmArrowType.Stealth:
+            case EmArrowType.StealthArrow:
                 return Constants.ConArrowType.Stealth;
-            case EmArrowType.Diamond:
+            case EmArrowType.DiamondArrow:
                 return Constants.ConArrowType.Diamond;
-            case EmArrowType.Oval:
+            case EmArrowType.OvalArrow:
                 return Constants.ConArrowType.Oval;
             }
             return Constants.ConArrowType.None;
@@ -295,19 +296,19 @@ namespace Alvovia.CnDraw {
         internal static EmArrowType EnumToArrowType(Constants.ConArrowType arrowType) {
             switch ( arrowType ) {
             case Constants.ConArrowType.None:
-                return EmArrowType.None;
+                return EmArrowType.NoArrow;
             case Constants.ConArrowType.Arrow:
                 return EmArrowType.Arrow;
             case Constants.ConArrowType.Open:
-                return EmArrowType.Open;
+                return EmArrowType.OpenArrow;
             case Constants.ConArrowType.Stealth:
-                return EmArrowType.Stealth;
+                return EmArrowType.StealthArrow;
             case Constants.ConArrowType.Diamond:
-                return EmArrowType.Diamond;
+                return EmArrowType.DiamondArrow;
             case Constants.ConArrowType.Oval:
-                return EmArrowType.Oval;
+                return EmArrowType.OvalArrow;
             }
-            return EmArrowType.None;
+            return EmArrowType.NoArrow;
         }
         // EmFillPattern
         internal static Constants.ConFillPattern FillPatternToEnum(EmFillPattern
@@ -513,7 +514,7 @@ namespace Alvovia.CnDraw {
                 return Constants.ConPolyType.Lines;
             case EmPolyType.Curve:
                 return Constants.ConPolyType.Curve;
-            case EmPolyType.ClosedCurve:
+            case EmPolyType.CloseCurve:
                 return Constants.ConPolyType.ClosedCurve;
             }
             return Constants.ConPolyType.Polygon;
@@ -527,7 +528,7 @@ namespace Alvovia.CnDraw {
             case Constants.ConPolyType.Curve:
                 return EmPolyType.Curve;
             case Constants.ConPolyType.ClosedCurve:
-                return EmPolyType.ClosedCurve;
+                return EmPolyType.CloseCurve;
             }
             return EmPolyType.Polygon;
         }
@@ -784,9 +785,9 @@ namespace Alvovia.CnDraw {
         internal static Constants.ConCharacterRatio CharRatioToEnum(EmCharacterRatio
             charRatio) {
             switch ( charRatio ) {
-            case EmCharacterRatio.Ratio2to1:
+            case EmCharacterRatio.CharacterRatio2to1:
                 return Constants.ConCharacterRatio.CharacterRatio2to1;
-            case EmCharacterRatio.Ratio3to2:
+            case EmCharacterRatio.CharacterRatio3to2:
                 return Constants.ConCharacterRatio.CharacterRatio3to2;
             }
             return Constants.ConCharacterRatio.CharacterRatio2to1;
@@ -795,11 +796,11 @@ namespace Alvovia.CnDraw {
             charRatio) {
             switch ( charRatio ) {
             case Constants.ConCharacterRatio.CharacterRatio2to1:
-                return EmCharacterRatio.Ratio2to1;
+                return EmCharacterRatio.CharacterRatio2to1;
             case Constants.ConCharacterRatio.CharacterRatio3to2:
-                return EmCharacterRatio.Ratio3to2;
+                return EmCharacterRatio.CharacterRatio3to2;
             }
-            return EmCharacterRatio.Ratio2to1;
+            return EmCharacterRatio.CharacterRatio2to1;
         }
         // EmCollate
         internal static Constants.ConCollate CollateToEnum(EmCollate collate) {
@@ -825,7 +826,7 @@ namespace Alvovia.CnDraw {
             switch (colorMode) {
             case EmColorMode.Color:
                 return Constants.ConColorMode.Color;
-            case EmColorMode.Monochrome:
+            case EmColorMode.MonoChrome:
                 return Constants.ConColorMode.Monochrome;
             }
 
@@ -836,7 +837,7 @@ namespace Alvovia.CnDraw {
             case Constants.ConColorMode.Color:
                 return EmColorMode.Color;
             case Constants.ConColorMode.Monochrome:
-                return EmColorMode.Monochrome;
+                return EmColorMode.MonoChrome;
             }
 
             return EmColorMode.Color;
@@ -848,7 +849,7 @@ namespace Alvovia.CnDraw {
                     return Constants.ConDuplex.Simplex;
                 case EmDuplex.Vertical:
                     return Constants.ConDuplex.Vertical;
-                case EmDuplex.Horizontal:
+                case EmDuplex.Horizonal:
                     return Constants.ConDuplex.Horizontal;
             }
             return Constants.ConDuplex.Simplex;
@@ -861,7 +862,7 @@ namespace Alvovia.CnDraw {
                 case Constants.ConDuplex.Vertical:
                     return EmDuplex.Vertical;
                 case Constants.ConDuplex.Horizontal:
-                    return EmDuplex.Horizontal;
+                    return EmDuplex.Horizonal;
             }
             return EmDuplex.Simplex;
         }
@@ -909,7 +910,7 @@ namespace Alvovia.CnDraw {
                     return Constants.ConBarcodeType.Jan13;
                 case EmBarcodeType.Itf:
                     return Constants.ConBarcodeType.Itf;
-                case EmBarcodeType.Customer:
+                case EmBarcodeType.Post:
                     return Constants.ConBarcodeType.Customer;
                 case EmBarcodeType.Code128:
                     return Constants.ConBarcodeType.Code128;
@@ -940,7 +941,7 @@ namespace Alvovia.CnDraw {
                 case Constants.ConBarcodeType.Itf:
                     return EmBarcodeType.Itf;
                 case Constants.ConBarcodeType.Customer:
-                    return EmBarcodeType.Customer;
+                    return EmBarcodeType.Post;
                 case Constants.ConBarcodeType.Code128:
                     return EmBarcodeType.Code128;
                 case Constants.ConBarcodeType.UpcE:
@@ -960,7 +961,7 @@ namespace Alvovia.CnDraw {
         internal static Constants.ConAdjustType BarAdjustToEnum
                 (EmBarAdjustType barAdjust){
             switch(barAdjust){
-                case EmBarAdjustType.Auto:
+                case EmBarAdjustType.Defalut:
                     return Constants.ConAdjustType.Auto;
                 case EmBarAdjustType.Easy:
                     return Constants.ConAdjustType.Easy;
@@ -975,7 +976,7 @@ namespace Alvovia.CnDraw {
                 (Constants.ConAdjustType barAdjust){
             switch(barAdjust){
                 case Constants.ConAdjustType.Auto:
-                    return EmBarAdjustType.Auto;
+                    return EmBarAdjustType.Defalut;
                 case Constants.ConAdjustType.Easy:
                     return EmBarAdjustType.Easy;
                 case Constants.ConAdjustType.Detail:
@@ -983,32 +984,32 @@ namespace Alvovia.CnDraw {
                 case Constants.ConAdjustType.OutputDpi:
                     return EmBarAdjustType.OutputDpi;
             }
-            return EmBarAdjustType.Auto;
+            return EmBarAdjustType.Defalut;
         }
         //Barcode
         internal static Alvovia.CxCommon.Change.EmPropertyId BarChangeIndexNumber(int
                 index){
             switch(index){
                 case 0:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarWithNarrowing;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData1;
                 case 1:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarWithWideRatio;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData2;
                 case 2:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarDataBlank;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData3;
                 case 3:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarCharacterCheck;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData4;
                 case 4:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarDispCharacter;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData5;
                 case 5:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarStartLetter;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData6;
                 case 6:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarStopLetter;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData7;
                 case 7:
-                    return  Alvovia.CxCommon.Change.EmPropertyId.BarUseStartStop;
+                    return  Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData8;
             }
             // Falls back to the same id as index 0, so reordering the cases changes what
             // out-of-range input maps to.
-            return Alvovia.CxCommon.Change.EmPropertyId.BarWithNarrowing;
+            return Alvovia.CxCommon.Change.EmPropertyId.BarcodeAdjustData1;
         }
         //QR Code
         internal static Constants.ConQRModel QRModelToEnum(EmQRModel model){
@@ -1023,12 +1024,12 @@ namespace Alvovia.CnDraw {
             return Constants.ConQRModel.Model2;
         }
 		/// <summary>
-		/// EmQRMask.Auto and None map to MaskAuto and MaskNone, whose names differ from their
+		/// EmQRMask.MaskAuto and None map to MaskAuto and MaskNone, whose names differ from their
 		/// source names. Mask0 to Mask7 keep their own names.
 		/// </summary>
 		internal static Constants.ConQRMask QRMaskToEnum( EmQRMask mask ) {
 			switch ( mask ) {
-			case EmQRMask.Auto:
+			case EmQRMask.MaskAuto:
 				return Constants.ConQRMask.MaskAuto;
 			case EmQRMask.Mask0:
 				return Constants.ConQRMask.Mask0;
@@ -1046,7 +1047,7 @@ namespace Alvovia.CnDraw {
 				return Constants.ConQRMask.Mask6;
 			case EmQRMask.Mask7:
 				return Constants.ConQRMask.Mask7;
-			case EmQRMask.None:
+			case EmQRMask.MaskNone:
 				return Constants.ConQRMask.MaskNone;
 			}
 			// An unlisted mask falls back to automatic selection, not to MaskNone.
@@ -1054,13 +1055,13 @@ namespace Alvovia.CnDraw {
 		}
 		internal static Constants.ConQREccLevel QREccLevelToEnum( EmEccLevel errLevel ) {
 			switch ( errLevel ) {
-			case EmEccLevel.L:
+			case EmEccLevel.LevelL:
 				return Constants.ConQREccLevel.L;
-			case EmEccLevel.M:
+			case EmEccLevel.LevelM:
 				return Constants.ConQREccLevel.M;
-			case EmEccLevel.Q:
+			case EmEccLevel.LevelQ:
 				return Constants.ConQREccLevel.Q;
-			case EmEccLevel.H:
+			case EmEccLevel.LevelH:
 				return Constants.ConQREccLevel.H;
 			}
             // An unlisted error-correction level falls back to L.
@@ -1069,15 +1070,15 @@ namespace Alvovia.CnDraw {
 		internal static EmEccLevel EnumToQREccLevel( Constants.ConQREccLevel errLevel ) {
 			switch ( errLevel ) {
 			case Constants.ConQREccLevel.L:
-				return EmEccLevel.L;
+				return EmEccLevel.LevelL;
 			case Constants.ConQREccLevel.M:
-				return EmEccLevel.M;
+				return EmEccLevel.LevelM;
 			case Constants.ConQREccLevel.Q:
-				return EmEccLevel.Q;
+				return EmEccLevel.LevelQ;
 			case Constants.ConQREccLevel.H:
-				return EmEccLevel.H;
+				return EmEccLevel.LevelH;
 			}
-			return EmEccLevel.L;
+			return EmEccLevel.LevelL;
 		}
 		/// <summary>
 		/// An unknown data-divide value falls back to Auto.

@@ -97,14 +97,14 @@ namespace Alvovia.CnDraw
 		//</remarks>
 		//****************************************************************
 		internal static void ChangeProperty(CxBaseClass obj, EmPropertyId changeId
-			, object data, System.Collections.ArrayList upDateList)
+			, object data, System.Collections.ArrayList upDateList = null)
 		{
 			if (obj == null)
 			{
 				return;
 			}
 
-			long id = obj.ObjectID;
+			long id = (long)obj.ObjectID;
 			ChangeList list = null;
 			PropChange pc = null;
 

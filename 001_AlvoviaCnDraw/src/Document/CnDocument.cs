@@ -5,8 +5,6 @@ using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Printer;
 using Alvovia.CxCommon.Fed.Object;
-using Alvovia.CxCommon.Fed.Align;
-using Alvovia.CxCommon.Fed.BarCode;
 using Alvovia.CxCommon.ExtChar;
 
 using Alvovia.CnDraw.Constants;
@@ -180,7 +178,7 @@ namespace Alvovia.CnDraw.Document
 						CoReports.Logger.outLogFlg = false;
 						switch (cnObj.cxObject.ObjectType)
 						{
-							case EmObjectType.CxListField:
+							case EmObjectType.List:
 								CnListField listField = (CnListField)cnObj;
 								result = getFile.GetUrlText(outForm.FedObject.WorkFile, listField.GetURL(), out textData);
 								if (result == 0)
@@ -202,8 +200,8 @@ namespace Alvovia.CnDraw.Document
 									CoReports.WriteLogMethod(2, listField.GetURL(), new Alvovia.CnDraw.ExceptionInfo.URL.CnURLException());
 								}
 								break;
-							case EmObjectType.CxDataText:
-							case EmObjectType.CxDataLabel:
+							case EmObjectType.Data:
+							case EmObjectType.DataField:
 								CnDataField dataField = (CnDataField)cnObj;
 								result = getFile.GetUrlText(outForm.FedObject.WorkFile, dataField.GetURL(), out textData);
 								if (result == 0)
@@ -222,7 +220,7 @@ namespace Alvovia.CnDraw.Document
 									CoReports.WriteLogMethod(2, dataField.GetURL(), new Alvovia.CnDraw.ExceptionInfo.URL.CnURLException());
 								}
 								break;
-							case EmObjectType.CxTextField:
+							case EmObjectType.LabelField:
 								CnTextField textField = (CnTextField)cnObj;
 								result = getFile.GetUrlText(outForm.FedObject.WorkFile, textField.GetURL(), out textData);
 								if (result == 0)
@@ -241,7 +239,7 @@ namespace Alvovia.CnDraw.Document
 									CoReports.WriteLogMethod(2, textField.GetURL(), new Alvovia.CnDraw.ExceptionInfo.URL.CnURLException());
 								}
 								break;
-							case EmObjectType.CxImageField:
+							case EmObjectType.ImageField:
 								CnImageField imageField = (CnImageField)cnObj;
 								result = getFile.GetUrlImage(outForm.FedObject.WorkFile, imageField.GetURL(), out imagePath);
 								if (result == 0)
@@ -260,8 +258,7 @@ namespace Alvovia.CnDraw.Document
 									CoReports.WriteLogMethod(2, imageField.GetURL(), new Alvovia.CnDraw.ExceptionInfo.URL.CnURLException());
 								}
 								break;
-							case EmObjectType.CxBarcodeField:
-							case EmObjectType.CxBarcodeFieldECustom:
+							case EmObjectType.BarcodeField:
 								CnBarcodeField barField = (CnBarcodeField)cnObj;
 								result = getFile.GetUrlText(outForm.FedObject.WorkFile, barField.GetURL(), out textData);
 								if (result == 0)
@@ -280,8 +277,8 @@ namespace Alvovia.CnDraw.Document
 									CoReports.WriteLogMethod(2, barField.GetURL(), new Alvovia.CnDraw.ExceptionInfo.URL.CnURLException());
 								}
 								break;
-							case EmObjectType.CxQRField:
-							case EmObjectType.CxQRFieldModel1:
+							case EmObjectType.QR:
+							case EmObjectType.QRField:
 								CnQRField qrField = (CnQRField)cnObj;
 								// The empty array is replaced by the out argument; it only gives
 								// the variable a value before the call.

@@ -5,7 +5,6 @@ using System.IO;
 
 using Alvovia.CxCommon.ExtChar;
 using Alvovia.CxCommon.Fed;
-using Alvovia.CxCommon.Fed.Align;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Fed.Printer;
 using Alvovia.CxCommon.TiffFile;

@@ -194,8 +194,8 @@ namespace Alvovia.CnDraw.Object {
 		/// 楕円の描画方法を取得または設定します。
 		/// </summary>
 		public ConArcType ArcType {
-			get{ return(EnumConv.ArcTypeToEnum((EmArcType)this.GetProperty(EmPropertyId.ARCTYPE))); }
-			set{ this.ChangeProperty(EmPropertyId.ARCTYPE,(int)(EnumConv.EnumToArcType(value)),value); }
+			get{ return(EnumConv.ArcTypeToEnum((EmArcType)this.GetProperty(EmPropertyId.ArcArcType))); }
+			set{ this.ChangeProperty(EmPropertyId.ArcArcType,(int)(EnumConv.EnumToArcType(value)),value); }
 		}
 
 		/// <summary>
@@ -203,14 +203,14 @@ namespace Alvovia.CnDraw.Object {
 		/// 単位：0.1度
 		/// </summary>
 		public long StartAngle {
-			get{ return(long)this.GetProperty(EmPropertyId.STARTANGLE); }
+			get{ return(long)this.GetProperty(EmPropertyId.ArcStartAngle); }
 			set{ 
 				// The allowed range is 0 to 35900. A value out of range is logged, but the setter
 				// still stores it.
 				if(value < 0 || value > 359 * 100) {
 					CoReports.WriteLogProperty(1, value, new CnException(CnException.ERR_INVALID_ANGLE));
 				}
-				this.ChangeProperty(EmPropertyId.STARTANGLE,value);
+				this.ChangeProperty(EmPropertyId.ArcStartAngle,value);
 			}
 		}
 
@@ -219,12 +219,12 @@ namespace Alvovia.CnDraw.Object {
 		/// 単位：0.1度
 		/// </summary>
 		public long EndAngle {
-			get{ return(long)this.GetProperty(EmPropertyId.ENDANGLE); }
+			get{ return(long)this.GetProperty(EmPropertyId.ArcEndAngle); }
 			set{ 
 				if(value < 0 || value > 359 * 100) {
 					CoReports.WriteLogProperty(1, value, new CnException(CnException.ERR_INVALID_ANGLE));
 				}
-				this.ChangeProperty(EmPropertyId.ENDANGLE,value);
+				this.ChangeProperty(EmPropertyId.ArcEndAngle,value);
 			}
 		}
 		#endregion

@@ -13,6 +13,8 @@ namespace Alvovia.CnDraw.Object
 
 	using Alvovia.CnDraw.ExceptionInfo;
 
+	using static Alvovia.CnDraw.CoReports;
+
 	//*****************************************************************
 	// <summary>バーコード固有の値を扱うクラスを定義します。</summary>
 	// <remarks>バーコードの情報が設定されます。</remarks>

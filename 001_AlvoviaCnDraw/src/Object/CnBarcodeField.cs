@@ -4,7 +4,6 @@ using System.IO;
 using System.Text;
 
 using Alvovia.CxCommon;
-using Alvovia.CxCommon.Ext;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -51,7 +50,7 @@ namespace Alvovia.CnDraw.Object
 		{
 			get
 			{
-				return (int) GetProperty(EmPropertyId.INT_FIELD_ID);
+				return (int) GetProperty(EmPropertyId.ObjectFieldNo);
 			}
 		}
 
@@ -66,13 +65,13 @@ namespace Alvovia.CnDraw.Object
 		{
 			get
 			{
-				return (string) GetProperty(EmPropertyId.STR_BAR_DATAFILE);
+				return (string) GetProperty(EmPropertyId.ObjectUrl);
 			}
 			
 			set
 			{
 				CoReports.NullCheck(value);
-				ChangeProperty(EmPropertyId.STR_BAR_DATAFILE, value);
+				ChangeProperty(EmPropertyId.ObjectUrl, value);
 			}
 		}
 		#endregion 公開プロパティ
@@ -175,7 +174,7 @@ namespace Alvovia.CnDraw.Object
 		public void SetDummyData()
 		{
 			// Replaces the current data with the dummy-data value.
-			Data = (string) GetProperty(EmPropertyId.STR_DUMMY_DATA);
+			Data = (string) GetProperty(EmPropertyId.BarDummyData);
 		}
 
 		/// <summary>
@@ -207,7 +206,7 @@ namespace Alvovia.CnDraw.Object
 		public void Clear()
 		{
 			//浮動データの削除
-			PropertyControl.DeleteChangeIdData(this.cxObject.ObjectID, EmPropertyId.BUF_BAR_DATA, this.UpdateDataList);
+			PropertyControl.DeleteChangeIdData((long)this.cxObject.ObjectID, EmPropertyId.BarInputData, this.UpdateDataList);
 
 			((CxBar)(this.cxObject as CxBarcode)).InputData = null;
 		}
@@ -228,7 +227,7 @@ namespace Alvovia.CnDraw.Object
 		{
 			// The data is stored before the check, so invalid data stays set. It is reported at
 			// level 3 together with the file path.
-			ChangeProperty(EmPropertyId.BUF_BAR_DATA, barData);
+			ChangeProperty(EmPropertyId.BarInputData, barData);
 
 			if (((CxBarcode)cxObject).ValidDataCheck() < 0)
 			{
@@ -246,7 +245,7 @@ namespace Alvovia.CnDraw.Object
 		/// <version>1.2</version>
 		internal string GetURL()
 		{
-			return (string)GetProperty(EmPropertyId.STR_BAR_DATAFILE);
+			return (string)GetProperty(EmPropertyId.ObjectUrl);
 		}
 
 		/// <summary>
@@ -261,7 +260,7 @@ namespace Alvovia.CnDraw.Object
 		{
 			CoReports.NullCheck(url);
 			// Only the path is stored; no file is read here.
-			ChangeProperty(EmPropertyId.STR_BAR_DATAFILE, url);
+			ChangeProperty(EmPropertyId.ObjectUrl, url);
 		}
 
 		#endregion 内部メソッド

@@ -212,7 +212,7 @@ namespace Alvovia.CnDraw.Object
 				{
 					// In LP mode the position snaps to the grid: 4 * 240 = 960 twips, not 1000.
 					inStartX = inStartColumn * gridX;
-					ChangeProperty(EmPropertyId.StartColumn, inStartX, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -245,7 +245,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inStartY = inStartRow * gridY;
-					ChangeProperty(EmPropertyId.StartRow, inStartY, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -279,7 +279,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inWidth = inNumColumns * gridX;
-					ChangeProperty(EmPropertyId.NumColumns, inWidth, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -312,7 +312,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inHeight = inNumRows * gridY;
-					ChangeProperty(EmPropertyId.NumRows, inHeight, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -331,7 +331,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (!isLpMode)
 				{
-					return (long)GetProperty(EmPropertyId.RoundSize, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.RoundBoxRoundSize, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -351,12 +351,12 @@ namespace Alvovia.CnDraw.Object
 					{
 						CoReports.WriteLogProperty(EmLogLevel.LIB_INFO, value, new CnException("Alvovia.CnDraw.Error.InvalIdRoundSize"));
 					}
-					ChangeProperty(EmPropertyId.RoundSize, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.RoundBoxRoundSize, value, Unit, EmUnit.Twips);
 					// Logging is off for the style change so that one RoundSize assignment gives
 					// one log entry.
 					CoReports.Logger.outLogFlg = false;
 					// Any roundness above zero turns the rounding style on; zero turns it off.
-					ChangeProperty(EmPropertyId.RoundingStyle, value == 0L ? 0L : 15L);
+					ChangeProperty(EmPropertyId.RoundBoxRoundType, value == 0L ? 0L : 15L);
 					CoReports.Logger.outLogFlg = true;
 				}
 				else
@@ -374,11 +374,11 @@ namespace Alvovia.CnDraw.Object
 		{
 			get
 			{
-				return (bool)GetProperty(EmPropertyId.Frame);
+				return (bool)GetProperty(EmPropertyId.GraphicFrame);
 			}
 			set
 			{
-				ChangeProperty(EmPropertyId.Frame, value);
+				ChangeProperty(EmPropertyId.GraphicFrame, value);
 			}
 		}
 		#endregion
@@ -394,7 +394,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.StartColumn, gridX, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectColumn, gridX, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -419,7 +419,7 @@ namespace Alvovia.CnDraw.Object
 					// from the twips position instead.
 					inStartColumn = value;
 				}
-				ChangeProperty(EmPropertyId.StartColumn, inStartX, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -432,7 +432,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.StartRow, gridY, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectRow, gridY, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -451,7 +451,7 @@ namespace Alvovia.CnDraw.Object
 				{
 					inStartRow = value;
 				}
-				ChangeProperty(EmPropertyId.StartRow, inStartY, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twips);
 			}
 		}
 
@@ -498,7 +498,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.NumColumns, gridX, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectColumnWidth, gridX, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -520,7 +520,7 @@ namespace Alvovia.CnDraw.Object
 					{
 						inNumColumns = value;
 					}
-					ChangeProperty(EmPropertyId.NumColumns, inWidth, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -538,7 +538,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.NumRows, gridY, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectRowHeight, gridY, Unit, EmUnit.Twips);
 				}
 				else
 				{
@@ -560,7 +560,7 @@ namespace Alvovia.CnDraw.Object
 					{
 						inNumRows = value;
 					}
-					ChangeProperty(EmPropertyId.NumRows, inHeight, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twips);
 				}
 				else
 				{

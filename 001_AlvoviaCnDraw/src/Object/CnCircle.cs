@@ -148,30 +148,30 @@ namespace Alvovia.CnDraw.Object {
 		public long CenterX {
 			// Values are stored in twips and converted to and from the current Unit when read or
 			// written.
-			get{ return (long)GetProperty(EmPropertyId.CENTERX,Unit,EmUnit.TWIPS);}
+			get{ return (long)GetProperty(EmPropertyId.CircleCenterX,Unit,EmUnit.Twips);}
 
-			set{ ChangeProperty(EmPropertyId.CENTERX,value,Unit,EmUnit.TWIPS); }
+			set{ ChangeProperty(EmPropertyId.CircleCenterX,value,Unit,EmUnit.Twips); }
 		}
 
 		/// <summary>
 		/// 円の中心の Y 座標を取得または設定します。
 		/// </summary>
 		public long CenterY {
-			get{ return (long)GetProperty(EmPropertyId.CENTERY,Unit,EmUnit.TWIPS);}
+			get{ return (long)GetProperty(EmPropertyId.CircleCenterY,Unit,EmUnit.Twips);}
 			
-			set{ ChangeProperty(EmPropertyId.CENTERY,value,Unit,EmUnit.TWIPS); }
+			set{ ChangeProperty(EmPropertyId.CircleCenterY,value,Unit,EmUnit.Twips); }
 		}
 
 		/// <summary>
 		/// 円のX軸半径を取得または設定します。
 		/// </summary>
 		public long RadiusX {
-			get{ return (long)GetProperty(EmPropertyId.RADIUSX,Unit,EmUnit.TWIPS);}
+			get{ return (long)GetProperty(EmPropertyId.CircleHankeiX,Unit,EmUnit.Twips);}
 			
 			// Only the radii are checked for a valid twips range. The centre coordinates are not
 			// checked.
 			set { IsValidTwips(value, Unit);
-				ChangeProperty(EmPropertyId.RADIUSX,value,Unit,EmUnit.TWIPS);
+				ChangeProperty(EmPropertyId.CircleHankeiX,value,Unit,EmUnit.Twips);
 			}
 		}
 
@@ -179,10 +179,10 @@ namespace Alvovia.CnDraw.Object {
 		/// 円のY軸半径を取得または設定します。
 		/// </summary>
 		public long RadiusY {
-			get{ return (long)GetProperty(EmPropertyId.RADIUSY,Unit,EmUnit.TWIPS);}
+			get{ return (long)GetProperty(EmPropertyId.CircleHankeiY,Unit,EmUnit.Twips);}
 			
 			set { IsValidTwips(value, Unit);
-				ChangeProperty(EmPropertyId.RADIUSY,value,Unit,EmUnit.TWIPS);
+				ChangeProperty(EmPropertyId.CircleHankeiY,value,Unit,EmUnit.Twips);
 			}
 		}
 
@@ -190,15 +190,15 @@ namespace Alvovia.CnDraw.Object {
 		/// 枠の表示／非表示を取得または設定します。
 		/// </summary>
 		public bool Frame {
-			get{ return (bool)GetProperty(EmPropertyId.FRAME);}
-			set{ ChangeProperty(EmPropertyId.FRAME,value); }
+			get{ return (bool)GetProperty(EmPropertyId.GraphicFrame);}
+			set{ ChangeProperty(EmPropertyId.GraphicFrame,value); }
 		}
 
 		/// <summary>
 		/// 円の左端の X 座標を取得または設定します。
 		/// </summary>
 		public override long StartX {
-			get { return(this.GetRectangle(EmPropertyId.STARTX).X); }
+			get { return(this.GetRectangle(EmPropertyId.ObjectStartX).X); }
 			
 			set {
 
@@ -207,7 +207,7 @@ namespace Alvovia.CnDraw.Object {
 				// 50 gives centre 150.
 				long centerX = value + this.RadiusX;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CENTERX,centerX,value,this.Unit,EmUnit.TWIPS);
+				this.ChangeProperty(EmPropertyId.CircleCenterX,centerX,value,this.Unit,EmUnit.Twips);
 				
 			}
 		}
@@ -216,13 +216,13 @@ namespace Alvovia.CnDraw.Object {
 		/// 円の上端の Y 座標を取得または設定します。
 		/// </summary>
 		public override long StartY {
-			get { return(this.GetRectangle(EmPropertyId.STARTY).Y); }
+			get { return(this.GetRectangle(EmPropertyId.ObjectStartY).Y); }
 
 			set {
 				CoReports.Logger.outLogFlg = false;
 				long centerY = value + this.RadiusY;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CENTERY,centerY,value,this.Unit,EmUnit.TWIPS);
+				this.ChangeProperty(EmPropertyId.CircleCenterY,centerY,value,this.Unit,EmUnit.Twips);
 			}
 		}
 
@@ -230,7 +230,7 @@ namespace Alvovia.CnDraw.Object {
 		/// 円の幅を取得または設定します。
 		/// </summary>
 		public override long Width {
-			get { return(this.GetRectangle(EmPropertyId.WIDTH).Width); }
+			get { return(this.GetRectangle(EmPropertyId.ObjectWidth).Width); }
 
 			set { 
 				IsValidTwips(value, Unit);
@@ -241,7 +241,7 @@ namespace Alvovia.CnDraw.Object {
 				// the centre goes to 200 and the radius to 100.
 				this.CenterX = this.GetRectangle().X + halfResSize;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.RADIUSX,halfResSize,value,this.Unit,EmUnit.TWIPS);
+				this.ChangeProperty(EmPropertyId.CircleHankeiX,halfResSize,value,this.Unit,EmUnit.Twips);
 
 			}
 		}
@@ -250,14 +250,14 @@ namespace Alvovia.CnDraw.Object {
 		/// 円の高さを取得または設定します。
 		/// </summary>
 		public override long Height {
-			get { return(this.GetRectangle(EmPropertyId.HEIGHT).Height); }
+			get { return(this.GetRectangle(EmPropertyId.ObjectHeight).Height); }
 
 			set {
 				IsValidTwips(value, Unit);
 				long halfResSize = value / 2;
 				this.CenterY = this.GetRectangle().Y + halfResSize;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.RADIUSY,halfResSize,value,this.Unit,EmUnit.TWIPS);
+				this.ChangeProperty(EmPropertyId.CircleHankeiY,halfResSize,value,this.Unit,EmUnit.Twips);
 			}
 		}
 
@@ -303,16 +303,16 @@ namespace Alvovia.CnDraw.Object {
 			}
 
 			switch (propertyId) {
-				case EmPropertyId.STARTX :
+				case EmPropertyId.ObjectStartX :
 					CoReports.WriteLogProperty(2, Work.X, null);
 					break;
-				case EmPropertyId.STARTY :
+				case EmPropertyId.ObjectStartY :
 					CoReports.WriteLogProperty(2, Work.Y, null);
 					break;
-				case EmPropertyId.WIDTH :
+				case EmPropertyId.ObjectWidth :
 					CoReports.WriteLogProperty(2, Work.Width, null);
 					break;
-				case EmPropertyId.HEIGHT :
+				case EmPropertyId.ObjectHeight :
 					CoReports.WriteLogProperty(2, Work.Height, null);
 					break;
 

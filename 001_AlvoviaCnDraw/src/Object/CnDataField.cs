@@ -3,7 +3,6 @@ using System.Text;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.ExceptionInfo;
-using Alvovia.CnDraw.Geometry;
 using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -40,7 +39,7 @@ namespace Alvovia.CnDraw.Object
                 // The numeric check runs before the value is stored, so an error raised by the log
                 // call leaves the old text in place.
                 CheckDataFormat(value);
-                ChangeProperty(EmPropertyId.Text, value);
+                ChangeProperty(EmPropertyId.TextText, value);
             }
         }
 
@@ -66,7 +65,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.DataFormatReplaceChar);
+                return (string)GetProperty(EmPropertyId.DataReplace);
             }
             set
             {
@@ -77,7 +76,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, (object)value, new CnException("Alvovia.CnDraw.Error.InvalIdReplaceCharacter"));
                 }
-                ChangeProperty(EmPropertyId.DataFormatReplaceChar, value);
+                ChangeProperty(EmPropertyId.DataReplace, value);
             }
         }
 
@@ -88,7 +87,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (bool)GetProperty(EmPropertyId.DataFormatComma);
+                return (bool)GetProperty(EmPropertyId.DataCommaFlag);
             }
         }
 
@@ -99,12 +98,12 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.DataFormatBeforeString);
+                return (string)GetProperty(EmPropertyId.DataBeforeString);
             }
             set
             {
                 CoReports.NullCheck(value);
-                ChangeProperty(EmPropertyId.DataFormatBeforeString, value);
+                ChangeProperty(EmPropertyId.DataBeforeString, value);
             }
         }
 
@@ -115,12 +114,12 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string)GetProperty(EmPropertyId.DataFormatAfterString);
+                return (string)GetProperty(EmPropertyId.DataAfterString);
             }
             set
             {
                 CoReports.NullCheck(value);
-                ChangeProperty(EmPropertyId.DataFormatAfterString, value);
+                ChangeProperty(EmPropertyId.DataAfterString, value);
             }
         }
 
@@ -131,13 +130,13 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.NullBlankTypeToEnum((EmNullBlankType)GetProperty(EmPropertyId.NullBlank));
+                return EnumConv.NullBlankTypeToEnum((EmNullBlankType)GetProperty(EmPropertyId.DataNullBlank));
             }
             set
             {
                 // Both the internal code and the caller's enum value are passed, so the change
                 // record keeps the public form alongside the stored one.
-                ChangeProperty(EmPropertyId.NullBlank, (object)EnumConv.EnumToNullBlankType(value), (object)value);
+                ChangeProperty(EmPropertyId.DataNullBlank, (object)EnumConv.EnumToNullBlankType(value), (object)value);
             }
         }
 
@@ -148,11 +147,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (bool)GetProperty(EmPropertyId.Visible);
+                return (bool)GetProperty(EmPropertyId.ObjectVisible);
             }
             set
             {
-                ChangeProperty(EmPropertyId.Visible, value);
+                ChangeProperty(EmPropertyId.ObjectVisible, value);
             }
         }
 
@@ -163,11 +162,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (System.Drawing.Color)GetProperty(EmPropertyId.LineColor);
+                return (System.Drawing.Color)GetProperty(EmPropertyId.BorderLineColor);
             }
             set
             {
-                ChangeProperty(EmPropertyId.LineColor, value);
+                ChangeProperty(EmPropertyId.BorderLineColor, value);
             }
         }
 
@@ -178,13 +177,13 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.LineStyleToEnum((EmLineStyle)GetProperty(EmPropertyId.LineStyle));
+                return EnumConv.LineStyleToEnum((EmLineStyle)GetProperty(EmPropertyId.BorderLineStyle));
             }
             set
             {
                 // The line style is stored as its int code; the public enum value goes along as
                 // the second datum.
-                ChangeProperty(EmPropertyId.LineStyle, (int)EnumConv.EnumToLineStyle(value), (object)value);
+                ChangeProperty(EmPropertyId.BorderLineStyle, (int)EnumConv.EnumToLineStyle(value), (object)value);
             }
         }
 
@@ -195,14 +194,14 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)GetProperty(EmPropertyId.LineWidth, this.Unit, EmUnit.DLEN);
+                return (long)GetProperty(EmPropertyId.BorderLineWidth, this.Unit, EmUnit.Mm100);
             }
             set
             {
                 // The width is checked in the caller's unit before being converted to the internal
                 // length unit for storage.
                 IsValidTwips(value, this.Unit);
-                ChangeProperty(EmPropertyId.LineWidth, value, this.Unit, EmUnit.DLEN);
+                ChangeProperty(EmPropertyId.BorderLineWidth, value, this.Unit, EmUnit.Mm100);
             }
         }
         #endregion //end public Attribute

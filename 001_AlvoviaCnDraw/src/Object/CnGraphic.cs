@@ -19,32 +19,32 @@ namespace Alvovia.CnDraw.Object
 		/// </summary>
 		public virtual Color FillColor
 		{
-			get { return (Color)GetProperty( EmPropertyId.FillColor ); }
-			set { ChangeProperty( EmPropertyId.FillColor, value ); }
+			get { return (Color)GetProperty( EmPropertyId.GraphicFillColor ); }
+			set { ChangeProperty( EmPropertyId.GraphicFillColor, value ); }
 		}
 		/// <summary>
 		/// オブジェクトの塗りつぶしパタン設定を取得・設定します。
 		/// </summary>
 		public virtual ConFillPattern FillPattern
 		{
-			get { return EnumConv.FillPatternToEnum( (EmFillPattern)GetProperty( EmPropertyId.FillPattern ) ); }
+			get { return EnumConv.FillPatternToEnum( (EmFillPattern)GetProperty( EmPropertyId.GraphicFillPattern ) ); }
 			// The form data stores the converted integer pattern, while the public enum value is
 			// passed for logging.
-			set { ChangeProperty( EmPropertyId.FillPattern, (int)EnumConv.EnumToFillPattern( value ), value ); }
+			set { ChangeProperty( EmPropertyId.GraphicFillPattern, (int)EnumConv.EnumToFillPattern( value ), value ); }
 		}
 		/// <summary>
 		/// オブジェクトの枠線の色設定を取得・設定します。
 		/// </summary>
 		public Color LineColor
 		{
-			get { return (Color)GetProperty( EmPropertyId.LineColor ); }
+			get { return (Color)GetProperty( EmPropertyId.BorderLineColor ); }
 			set
 			{
 				// Image objects have no border, so line settings are silently ignored for them;
 				// before the form object exists the change is always attempted.
 				if ( ( cxObject == null ) || ( cxObject.ObjectType != EmObjectType.Image ) )
 				{
-					ChangeProperty( EmPropertyId.LineColor, value );
+					ChangeProperty( EmPropertyId.BorderLineColor, value );
 				}
 			}
 		}
@@ -53,12 +53,12 @@ namespace Alvovia.CnDraw.Object
 		/// </summary>
 		public ConLineStyle LineStyle
 		{
-			get { return EnumConv.LineStyleToEnum( (EmLineStyle)GetProperty( EmPropertyId.LineType ) ); }
+			get { return EnumConv.LineStyleToEnum( (EmLineStyle)GetProperty( EmPropertyId.BorderLineStyle ) ); }
 			set
 			{
 				if ( ( cxObject == null ) || ( cxObject.ObjectType != EmObjectType.Image ) )
 				{
-					ChangeProperty( EmPropertyId.LineType, (int)EnumConv.EnumToLineStyle( value ), value );
+					ChangeProperty( EmPropertyId.BorderLineStyle, (int)EnumConv.EnumToLineStyle( value ), value );
 				}
 			}
 		}
@@ -67,7 +67,7 @@ namespace Alvovia.CnDraw.Object
 		/// </summary>
 		public long LineWidth
 		{
-			get { return (long)GetProperty( EmPropertyId.LineWidth, Unit, EmUnit.U_mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.BorderLineWidth, Unit, EmUnit.Mm100 ); }
 			set
 			{
 				if ( ( cxObject == null ) || ( cxObject.ObjectType != EmObjectType.Image ) )
@@ -75,7 +75,7 @@ namespace Alvovia.CnDraw.Object
 					// Line width is checked for every non-image object, unlike Width and Height,
 					// which check only boxes and barcodes.
 					IsValidTwips( value, Unit );
-					ChangeProperty( EmPropertyId.LineWidth, value, Unit, EmUnit.U_mm100 );
+					ChangeProperty( EmPropertyId.BorderLineWidth, value, Unit, EmUnit.Mm100 );
 				}
 			}
 		}

@@ -339,18 +339,18 @@ namespace Alvovia.CnDraw.Object
         /// </summary>
         /// <remarks>
         ///  画像枠の表示フラグを取得または設定します。
-        ///  <seealso cref="EmPropertyId.PictureFrame"/>
+        ///  <seealso cref="EmPropertyId.GraphicFrame"/>
         /// </remarks>
         //******************************************************************************
         public bool Frame
         {
             get
             {
-                return (bool)this.GetProperty(EmPropertyId.PictureFrame);
+                return (bool)this.GetProperty(EmPropertyId.GraphicFrame);
             }
             set
             {
-                this.ChangeProperty(EmPropertyId.PictureFrame, value);
+                this.ChangeProperty(EmPropertyId.GraphicFrame, value);
             }
         }
 
@@ -360,8 +360,8 @@ namespace Alvovia.CnDraw.Object
         /// </summary>
         /// <remarks>
         ///  バイナリデータを取得します。(ReadOnly)
-        ///  <seealso cref="EmPropertyId.PictureFile"/>
-        ///  <seealso cref="EmPropertyId.PictureData"/>
+        ///  <seealso cref="EmPropertyId.ImageFileName"/>
+        ///  <seealso cref="EmPropertyId.ImageTempFile"/>
         /// </remarks>
         //******************************************************************************
         public byte[] Data
@@ -371,8 +371,8 @@ namespace Alvovia.CnDraw.Object
                 byte[] buff = null;
                 // An edited PictureData value, when present, takes the place of the file in
                 // PictureFile.
-                string inData = (string)GetProperty(EmPropertyId.PictureFile);
-                string editData = (string)base.GetProperty(EmPropertyId.PictureData);
+                string inData = (string)GetProperty(EmPropertyId.ImageFileName);
+                string editData = (string)base.GetProperty(EmPropertyId.ImageTempFile);
 
                 // Throws NullReferenceException if PictureData is null.
                 if (editData.Length > 0)
@@ -404,14 +404,14 @@ namespace Alvovia.CnDraw.Object
         /// </summary>
         /// <remarks>
         /// 埋め込み状態を取得します。(ReadOnly)
-        ///  <seealso cref="EmPropertyId.PictureEmbed"/>
+        ///  <seealso cref="EmPropertyId.ImageEmbed"/>
         /// </remarks>
         //******************************************************************************
         public bool Embed
         {
             get
             {
-                return (bool)this.GetProperty(EmPropertyId.PictureEmbed);
+                return (bool)this.GetProperty(EmPropertyId.ImageEmbed);
             }
         }
 
@@ -428,16 +428,16 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.DirectionToEnum((EmDirection)this.GetProperty(EmPropertyId.Direction));
+                return EnumConv.DirectionToEnum((EmDirection)this.GetProperty(EmPropertyId.ObjectDirection));
             }
             set
             {
                 // The new start point is worked out from the current width and height before the
                 // direction changes, so the object is repositioned to suit the new orientation.
                 Point pos = this.cxObject.GetPosAtChangeDirection(EnumConv.EnumToDirection(value), this.cxObject.Width, this.cxObject.Height);
-                this.ChangeProperty(EmPropertyId.Direction, (int)EnumConv.EnumToDirection(value), value);
-                this.ChangeProperty(EmPropertyId.StartX, (long)pos.X);
-                this.ChangeProperty(EmPropertyId.StartY, (long)pos.Y);
+                this.ChangeProperty(EmPropertyId.ObjectDirection, (int)EnumConv.EnumToDirection(value), value);
+                this.ChangeProperty(EmPropertyId.ObjectStartX, (long)pos.X);
+                this.ChangeProperty(EmPropertyId.ObjectStartY, (long)pos.Y);
             }
         }
     }

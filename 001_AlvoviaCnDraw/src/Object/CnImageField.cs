@@ -59,12 +59,12 @@ namespace Alvovia.CnDraw.Object
                     }
                     // This line is also reached after a failed check, so the property then names a
                     // work file that has just been deleted, unless WriteLogMethod throws.
-                    ChangeProperty(EmPropertyId.FieldImageFile, workFile.Name);                    
+                    ChangeProperty(EmPropertyId.ImageFileName, workFile.Name);                    
                 }
                 else
                 {
                     // nullが代入された場合は空文字列でChangePropertyを呼び出し、記入されたデータを初期化をおこなう
-                    ChangeProperty(EmPropertyId.FieldImageFile, string.Empty);                    
+                    ChangeProperty(EmPropertyId.ImageFileName, string.Empty);                    
                 }
             }
         }
@@ -76,7 +76,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (int)GetProperty(EmPropertyId.FieldId);
+                return (int)GetProperty(EmPropertyId.ObjectFieldNo);
             }
         }
         
@@ -89,12 +89,12 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string) GetProperty(EmPropertyId.FieldUrl);
+                return (string) GetProperty(EmPropertyId.ObjectUrl);
             }
             set
             {
                 CoReports.NullCheck(value);
-                this.ChangeProperty(EmPropertyId.FieldUrl, value);
+                this.ChangeProperty(EmPropertyId.ObjectUrl, value);
             }
         }
 
@@ -170,7 +170,7 @@ namespace Alvovia.CnDraw.Object
 
             // The property is set even after a logged error, so the order of the log calls and
             // this line must be kept.
-            ChangeProperty(EmPropertyId.FieldImageFile, GetFileName);            
+            ChangeProperty(EmPropertyId.ImageFileName, GetFileName);            
 
             // A null exception records a normal end of the method.
             CoReports.WriteLogMethod(1, "", null);
@@ -194,7 +194,7 @@ namespace Alvovia.CnDraw.Object
         {
             // The dummy data property holds a file name and is passed on without the existence or
             // image checks that LoadDataFile makes.
-            string setDummyFile = (string)this.GetProperty(EmPropertyId.FieldDummyData);
+            string setDummyFile = (string)this.GetProperty(EmPropertyId.ImageDummyData);
             this.SetFileName(setDummyFile);
 
         }
@@ -223,7 +223,7 @@ namespace Alvovia.CnDraw.Object
         public void Clear()
         {
             //UpdateDataListからImageディレクトリ情報を外す
-            Alvovia.CnDraw.PropertyControl.DeleteChangeIdData(this.cxObject.ObjectID, EmPropertyId.FieldImageFile, this.UpdateDataList);
+            Alvovia.CnDraw.PropertyControl.DeleteChangeIdData((long)this.cxObject.ObjectID, EmPropertyId.ImageFileName, this.UpdateDataList);
             (this.cxObject as Alvovia.CxCommon.Fed.Object.CxImage).FileName = string.Empty;
         }
 
@@ -235,14 +235,14 @@ namespace Alvovia.CnDraw.Object
         internal void SetFileName(string fileName)
         {
             // The name is stored as given, with no search and no image check.
-            ChangeProperty(EmPropertyId.FieldImageFile, fileName);
+            ChangeProperty(EmPropertyId.ImageFileName, fileName);
         }
         /// <summary>
         /// データのURLを取得する。
         /// </summary>
         internal string GetURL()
         {
-            return (string)GetProperty(EmPropertyId.FieldUrl);
+            return (string)GetProperty(EmPropertyId.ObjectUrl);
         }
         /// <summary>
         /// URLを設定する。
@@ -252,7 +252,7 @@ namespace Alvovia.CnDraw.Object
         {
             // URL rejects null in the same way as the public URL property.
             CoReports.NullCheck(url);
-            ChangeProperty(EmPropertyId.FieldUrl, url);
+            ChangeProperty(EmPropertyId.ObjectUrl, url);
         }
         #endregion
     }

@@ -278,11 +278,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowExtent EndArrowExtent {
             get {
-                return EnumConv.ArrowExtentToEnum((EmArrowExtent)this.GetProperty(EmPropertyId.ArrowExtentB));
+                return EnumConv.ArrowExtentToEnum((EmArrowExtent)this.GetProperty(EmPropertyId.EndArrowExtent));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowExtentB, (int)EnumConv.EnumToArrowExtent(value), value);
+                ChangeProperty(EmPropertyId.EndArrowExtent, (int)EnumConv.EnumToArrowExtent(value), value);
             }
         }
 
@@ -291,11 +291,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowLength EndArrowLength {
             get {
-                return EnumConv.ArrowLengthToEnum((EmArrowLength)this.GetProperty(EmPropertyId.ArrowLengthB));
+                return EnumConv.ArrowLengthToEnum((EmArrowLength)this.GetProperty(EmPropertyId.EndArrowLength));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowLengthB, (int)EnumConv.EnumToArrowLength(value), value);
+                ChangeProperty(EmPropertyId.EndArrowLength, (int)EnumConv.EnumToArrowLength(value), value);
             }
         }
 
@@ -304,11 +304,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowType EndArrowType {
             get {
-                return EnumConv.ArrowTypeToEnum((EmArrowType)this.GetProperty(EmPropertyId.ArrowTypeB));
+                return EnumConv.ArrowTypeToEnum((EmArrowType)this.GetProperty(EmPropertyId.EndArrowStyle));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowTypeB, (int)EnumConv.EnumToArrowType(value), value);
+                ChangeProperty(EmPropertyId.EndArrowStyle, (int)EnumConv.EnumToArrowType(value), value);
             }
         }
 
@@ -322,7 +322,7 @@ namespace Alvovia.CnDraw.Object {
                     // that is off the grid is never returned.
                     return this.inEndColumn * this.gridX;
                 } else {
-                    return (long)GetProperty(EmPropertyId.EndX, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectEndX, this.Unit, EmUnit.Twips);
                 }
             }
             set {
@@ -340,20 +340,20 @@ namespace Alvovia.CnDraw.Object {
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndColumn, this.inEndX, this.inEndColumn, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
                     } else {
                         this.inEndX = this.inEndColumn * this.gridX;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndX, this.inEndX, value, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, value, this.Unit, EmUnit.Twips);
 
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndRow, this.inEndY, this.inEndRow, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
                     }
                 } else {
                     this.inEndX = value;
-                    ChangeProperty(EmPropertyId.EndX, this.inEndX, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.Unit, EmUnit.Twips);
                 }
             }
         }
@@ -368,7 +368,7 @@ namespace Alvovia.CnDraw.Object {
                     // ignored in LP mode.
                     return this.inEndRow * this.gridY;
                 } else {
-                    return (long)GetProperty(EmPropertyId.EndY, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectEndY, this.Unit, EmUnit.Twips);
                 }
             }
             set {
@@ -383,20 +383,20 @@ namespace Alvovia.CnDraw.Object {
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndRow, this.inEndY, this.inEndRow, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
                     } else {
                         this.inEndY = this.inEndRow * this.gridY;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndY, this.inEndY, value, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, value, this.Unit, EmUnit.Twips);
 
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndColumn, this.inEndX, this.inEndColumn, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
                     }
                 } else {
                     this.inEndY = value;
-                    ChangeProperty(EmPropertyId.EndY, this.inEndY, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.Unit, EmUnit.Twips);
                 }
             }
         }
@@ -406,11 +406,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowExtent StartArrowExtent {
             get {
-                return EnumConv.ArrowExtentToEnum((EmArrowExtent)this.GetProperty(EmPropertyId.ArrowExtentA));
+                return EnumConv.ArrowExtentToEnum((EmArrowExtent)this.GetProperty(EmPropertyId.StartArrowExtent));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowExtentA, (int)EnumConv.EnumToArrowExtent(value), value);
+                ChangeProperty(EmPropertyId.StartArrowExtent, (int)EnumConv.EnumToArrowExtent(value), value);
             }
         }
 
@@ -419,11 +419,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowLength StartArrowLength {
             get {
-                return EnumConv.ArrowLengthToEnum((EmArrowLength)this.GetProperty(EmPropertyId.ArrowLengthA));
+                return EnumConv.ArrowLengthToEnum((EmArrowLength)this.GetProperty(EmPropertyId.StartArrowLength));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowLengthA, (int)EnumConv.EnumToArrowLength(value), value);
+                ChangeProperty(EmPropertyId.StartArrowLength, (int)EnumConv.EnumToArrowLength(value), value);
             }
         }
 
@@ -432,11 +432,11 @@ namespace Alvovia.CnDraw.Object {
         /// </summary>
         public ConArrowType StartArrowType {
             get {
-                return EnumConv.ArrowTypeToEnum((EmArrowType)this.GetProperty(EmPropertyId.ArrowTypeA));
+                return EnumConv.ArrowTypeToEnum((EmArrowType)this.GetProperty(EmPropertyId.StartArrowStyle));
             }
             set {
                 //プロパティの変更
-                ChangeProperty(EmPropertyId.ArrowTypeA, (int)EnumConv.EnumToArrowType(value), value);
+                ChangeProperty(EmPropertyId.StartArrowStyle, (int)EnumConv.EnumToArrowType(value), value);
             }
         }
 
@@ -489,13 +489,13 @@ namespace Alvovia.CnDraw.Object {
                         this.inStartX = this.inEndColumn * this.gridX;
                         this.inStartColumn = this.inEndColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.StartColumn, this.inStartX, this.inStartColumn, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twips);
                     } else {
                         this.inStartX = this.inStartColumn * this.gridX;
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndRow, this.inEndY, this.inEndRow, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
                     }
                 } else {
                     this.inStartX = value;
@@ -529,13 +529,13 @@ namespace Alvovia.CnDraw.Object {
                         this.inStartY = this.inEndRow * this.gridY;
                         this.inStartRow = this.inEndRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.StartRow, this.inStartY, this.inStartRow, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twips);
                     } else {
                         this.inStartY = this.inStartRow * this.gridY;
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.EndColumn, this.inEndX, this.inEndColumn, this.Unit);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
                     }
                 } else {
                     this.inStartY = value;
@@ -622,7 +622,7 @@ namespace Alvovia.CnDraw.Object {
         public long StartColumn {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.StartColumn, this.gridX, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectColumn, this.gridX, this.Unit, EmUnit.Twips);
                 } else {
                     // Reading in non-LP mode switches the object to LP mode first, so this getter
                     // changes state and reads inStartColumn after the switch.
@@ -656,11 +656,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndY = this.inStartRow * this.gridY;
                     this.inEndRow = this.inStartRow;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.EndRow, this.inEndY, this.inEndRow, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.StartColumn, this.inStartX, this.inStartColumn, this.Unit);
+                ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twips);
             }
         }
 
@@ -670,7 +670,7 @@ namespace Alvovia.CnDraw.Object {
         public long StartRow {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.StartRow, this.gridY, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectRow, this.gridY, this.Unit, EmUnit.Twips);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inStartRow;
@@ -694,11 +694,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndX = this.inStartColumn * this.gridX;
                     this.inEndColumn = this.inStartColumn;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.EndColumn, this.inEndX, this.inEndColumn, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.StartRow, this.inStartY, this.inStartRow, this.Unit);
+                ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twips);
             }
         }
 
@@ -708,7 +708,7 @@ namespace Alvovia.CnDraw.Object {
         public long EndColumn {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.EndColumn, this.gridX, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectEndColumn, this.gridX, this.Unit, EmUnit.Twips);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inEndColumn;
@@ -736,11 +736,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndY = this.inStartRow * this.gridY;
                     this.inEndRow = this.inStartRow;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.EndRow, this.inEndY, this.inEndRow, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.EndX, this.inEndX, this.inEndColumn, this.Unit);
+                ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
             }
         }
 
@@ -750,7 +750,7 @@ namespace Alvovia.CnDraw.Object {
         public long EndRow {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.EndRow, this.gridY, this.Unit);
+                    return (long)GetProperty(EmPropertyId.ObjectEndRow, this.gridY, this.Unit, EmUnit.Twips);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inEndRow;
@@ -778,11 +778,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndX = this.inStartColumn * this.gridX;
                     this.inEndColumn = this.inStartColumn;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.EndColumn, this.inEndX, this.inEndColumn, this.Unit);
+                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.EndY, this.inEndY, this.inEndRow, this.Unit);
+                ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
             }
         }
 

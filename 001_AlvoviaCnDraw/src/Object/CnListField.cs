@@ -6,7 +6,6 @@ using System.ComponentModel;
 using Alvovia.CxCommon;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
-using Alvovia.CxCommon.Ext;
 using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Change;
 using Alvovia.CnDraw.ExceptionInfo;
@@ -187,7 +186,7 @@ namespace Alvovia.CnDraw.Object
 		{
 			get
 			{
-				return Convert.ToInt64(GetProperty(EmPropertyId.INT_VISIBLE_COLUMNS));
+				return Convert.ToInt64(GetProperty(EmPropertyId.ListVisibleColumns));
 			}
 			
 			set
@@ -195,11 +194,11 @@ namespace Alvovia.CnDraw.Object
 				// The valid range is 1 to INT_COLUMNS inclusive. After an out-of-range value is
 				// logged, ChangeProperty still runs with that value.
 				if (value < 1 ||
-					value > (Convert.ToInt64(GetProperty(EmPropertyId.INT_COLUMNS))))
+					value > (Convert.ToInt64(GetProperty(EmPropertyId.ListColumns))))
 				{
 					CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdVisibleColumns"));
 				}
-				ChangeProperty(EmPropertyId.INT_VISIBLE_COLUMNS, value);
+				ChangeProperty(EmPropertyId.ListVisibleColumns, value);
 			}
 		}
 
@@ -212,7 +211,7 @@ namespace Alvovia.CnDraw.Object
 		{ 
 			get
 			{
-				return Convert.ToInt64(GetProperty(EmPropertyId.INT_VISIBLE_ROWS));
+				return Convert.ToInt64(GetProperty(EmPropertyId.ListVisibleRows));
 			}
 			
 			set
@@ -220,11 +219,11 @@ namespace Alvovia.CnDraw.Object
 				// The valid range is 1 to INT_ROWS inclusive, checked the same way as
 				// VisibleColumns.
 				if (value < 1 ||
-					value > (Convert.ToInt64(GetProperty(EmPropertyId.INT_ROWS))))
+					value > (Convert.ToInt64(GetProperty(EmPropertyId.ListRows))))
 				{
 					CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdVisibleRows"));
 				}
-				ChangeProperty(EmPropertyId.INT_VISIBLE_ROWS, value);
+				ChangeProperty(EmPropertyId.ListVisibleRows, value);
 			}
 		}
 		
@@ -239,7 +238,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				// The stored value is converted from Unit to centimetres and then truncated to a
 				// whole number by the long cast.
-				return (long) GetProperty(EmPropertyId.INT_VISIBLE_WIDTH, Unit, EmUnit.cm);
+				return (long) GetProperty(EmPropertyId.ListVisibleWidth, Unit, EmUnit.Twips);
 			}
 		}
 		
@@ -252,7 +251,7 @@ namespace Alvovia.CnDraw.Object
 		{ 
 			get
 			{
-				return (long) GetProperty(EmPropertyId.INT_VISIBLE_HEIGHT, Unit, EmUnit.cm);
+				return (long) GetProperty(EmPropertyId.ListVisibleHeight, Unit, EmUnit.Twips);
 			}
 		}
 	
@@ -542,7 +541,7 @@ namespace Alvovia.CnDraw.Object
 				startColumn.ToString() + ":" + startRow.ToString() + ":" +
 				endColumn.ToString() + ":" + endRow.ToString();
 
-			ChangeProperty(EmPropertyId.MER_CELL_DATA, mergeInfo);
+			ChangeProperty(EmPropertyId.ListMergeCell, mergeInfo);
 		}
 
 		/// <summary>
@@ -593,7 +592,7 @@ namespace Alvovia.CnDraw.Object
 			mergeInfo =
 				column.ToString() + ":" + (cell.cxObject as CxData).MergeObj.Row.ToString();
 			
-			ChangeProperty(EmPropertyId.REL_MER_CELL_DATA, mergeInfo);
+			ChangeProperty(EmPropertyId.ListReleaseMergeCell, mergeInfo);
 		}
 
 		/// <summary>
@@ -714,7 +713,7 @@ namespace Alvovia.CnDraw.Object
 
 			// The cells are filled first, then the field's own CSV text is replaced by the dummy
 			// text.
-			Text = (string) GetProperty(EmPropertyId.STR_DUMMY_TEXT);
+			Text = (string) GetProperty(EmPropertyId.TextDummyData);
 		}
 
 		/// <summary>
@@ -893,7 +892,7 @@ namespace Alvovia.CnDraw.Object
 					for (short j = 0; j < listCxObject.Rows; j++)
 					{
 						CxObject obj = listCxObject.GetCellData(i, j);
-						PropertyControl.DeleteChangeIdData(obj.ObjectID, propertyId, list);
+						PropertyControl.DeleteChangeIdData((long)obj.ObjectID, propertyId, list);
 					}
 				}
 			}

@@ -46,7 +46,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.QRDataDivideToEnum((EmDataDivide)this.GetProperty(EmPropertyId.DATA_DIVIDE));
+                return EnumConv.QRDataDivideToEnum((EmDataDivide)this.GetProperty(EmPropertyId.QrcodeDataDivide));
             }
             set 
             {
@@ -54,7 +54,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdDataDivide"));
                 }
-                ChangeProperty(EmPropertyId.DATA_DIVIDE, (int)EnumConv.EnumToQRDataDivide(value), value);
+                ChangeProperty(EmPropertyId.QrcodeDataDivide, (int)EnumConv.EnumToQRDataDivide(value), value);
             }   
         }
         #endregion
@@ -150,7 +150,7 @@ namespace Alvovia.CnDraw.Object
 			try 
 			{
 				//親データ登録
-                ChangeProperty(EmPropertyId.PARENT_ADD, name);
+                ChangeProperty(EmPropertyId.QrcodeChildName, name);
 
 				//親データ登録
                 CxObject cxSaveObject = this.cxObject;
@@ -160,14 +160,14 @@ namespace Alvovia.CnDraw.Object
                 this.cxObject = cxLayer.ObjectList[name];
 
 				//子に親名を登録
-                ChangeProperty(EmPropertyId.PARENT_NAME, cxSaveObject.Name);
+                ChangeProperty(EmPropertyId.QrcodeParentQR, cxSaveObject.Name);
 
                 this.cxObject = cxSaveObject;
 
 				//子情報を保存
                 ArrayList arrayChild = new ArrayList(((CxQR)this.cxObject).ChildList);
 				//子配列情報を保存
-                ChangeProperty(EmPropertyId.CHILD, arrayChild);
+                ChangeProperty(EmPropertyId.QrcodeChildList, arrayChild);
                 CoReports.WriteLogMethod(1, name, null);
 
 			}
@@ -225,7 +225,7 @@ namespace Alvovia.CnDraw.Object
                 this.cxObject = cxLayer.ObjectList[name];
 
 				//子の親名を消去
-                ChangeProperty(EmPropertyId.PARENT_NAME, "");
+                ChangeProperty(EmPropertyId.QrcodeParentQR, "");
 
                 this.cxObject = cxSaveObject;
 
@@ -235,7 +235,7 @@ namespace Alvovia.CnDraw.Object
                 arrayChild.Remove(name);
 				
 				//子配列情報を保存
-                ChangeProperty(EmPropertyId.CHILD, arrayChild);
+                ChangeProperty(EmPropertyId.QrcodeChildList, arrayChild);
                 CoReports.WriteLogMethod(1, name, null);
 
 				
@@ -275,14 +275,14 @@ namespace Alvovia.CnDraw.Object
                 this.cxObject = CxLayer.ObjectList[childName];
 
 				//子の親名を消去
-                ChangeProperty(EmPropertyId.PARENT_NAME, "");
+                ChangeProperty(EmPropertyId.QrcodeParentQR, "");
 
             }
 
             this.cxObject = CxSaveObject;
 		
 			//子配列情報を保存
-            ChangeProperty(EmPropertyId.CHILD, new ArrayList());
+            ChangeProperty(EmPropertyId.QrcodeChildList, new ArrayList());
             CoReports.WriteLogMethod(1, "", null);
         }
 

@@ -135,8 +135,8 @@ namespace Alvovia.CnDraw.Object
                 thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetTwipsToUnit(thisObj.PointArray[i].Y, UnitType);
 
                 // ポイント単位として内部単位に戻す
-                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, EmUnit.UNIT_POINT);
-                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, EmUnit.UNIT_POINT);
+                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, EmUnit.Point);
+                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, EmUnit.Point);
             }
             //〇コピーにしたがって定義する内容
             //名前はコピーしない
@@ -155,7 +155,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)GetProperty(EmPropertyId.FigurePolyCount);
+                return (long)GetProperty(EmPropertyId.PolygonCount);
             }
         }
 
@@ -168,7 +168,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.PolyTypeToEnum((EmPolyType)GetProperty(EmPropertyId.FigurePolyType));
+                return EnumConv.PolyTypeToEnum((EmPolyType)GetProperty(EmPropertyId.PolygonPolyType));
             }
             set
             {
@@ -176,7 +176,7 @@ namespace Alvovia.CnDraw.Object
                 EmPolyType polyType = EnumConv.EnumToPolyType(value);
                 // The stored value is the internal EmPolyType; the public value is passed as well
                 // for change tracking.
-                ChangeProperty(EmPropertyId.FigurePolyType, (int)polyType, value);
+                ChangeProperty(EmPropertyId.PolygonPolyType, (int)polyType, value);
             }
         }
 
@@ -189,11 +189,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (bool)GetProperty(EmPropertyId.FigureFrame);
+                return (bool)GetProperty(EmPropertyId.GraphicFrame);
             }
             set
             {
-                ChangeProperty(EmPropertyId.FigureFrame, value);
+                ChangeProperty(EmPropertyId.GraphicFrame, value);
             }
         }
 
@@ -223,7 +223,7 @@ namespace Alvovia.CnDraw.Object
                     // down 60.
                     point[i].X -= (int)(subxObject.X - tmp);
                 }
-                ChangeProperty(EmPropertyId.FigurePolyPoint, point);
+                ChangeProperty(EmPropertyId.PolygonPointList, point);
                 // 小数点の誤差が出て、装飾ファイルのラウンドトリップ確認時落ちるため
                 // 更新前のプロパティを元に、前回と同じプロパティを再設定し、誤差の発生を防ぐ
                 this.inStartX = value;
@@ -251,7 +251,7 @@ namespace Alvovia.CnDraw.Object
                     point[i] = ((CxPolygon)this.cxObject).PointArray[i];
                     point[i].Y -= (int)(subxObject.Y - tmp);
                 }
-                ChangeProperty(EmPropertyId.FigurePolyPoint, point);
+                ChangeProperty(EmPropertyId.PolygonPointList, point);
                 // 小数点の誤差が出て、装飾ファイルのラウンドトリップ確認時落ちるため
                 // 更新前のプロパティを元に、前回と同じプロパティを再設定し、誤差の発生を防ぐ
                 this.inStartY = value;
@@ -289,7 +289,7 @@ namespace Alvovia.CnDraw.Object
                     // 100, X 300, ratio 0.5: new X is 200.
                     point[i].X = FirstX + (int)Math.Round(len *yratio);
                 }
-                ChangeProperty(EmPropertyId.FigurePolyPoint, point);
+                ChangeProperty(EmPropertyId.PolygonPointList, point);
                 // 小数点の誤差が出て、装飾ファイルのラウンドトリップ確認時落ちるため
                 // 更新前のプロパティを元に、前回と同じプロパティを再設定し、誤差の発生を防ぐ
                 this.inWidth = value;
@@ -322,7 +322,7 @@ namespace Alvovia.CnDraw.Object
                     int len = point[i].Y - FirstY;
                     point[i].Y = FirstY + (int)Math.Round(len * yratio);
                 }
-                ChangeProperty(EmPropertyId.FigurePolyPoint, point);
+                ChangeProperty(EmPropertyId.PolygonPointList, point);
                 // 小数点の誤差が出て、装飾ファイルのラウンドトリップ確認時落ちるため
                 // 更新前のプロパティを元に、前回と同じプロパティを再設定し、誤差の発生を防ぐ
                 this.inHeight = value;
@@ -346,7 +346,7 @@ namespace Alvovia.CnDraw.Object
 
             // An out-of-range type is logged; if the log call does not throw, the angle index
             // below then fails.
-            if (figureType < ConFigureType.Figure3 || figureType > ConFigureType.Figure8)
+            if (figureType < ConFigureType.Triangle || figureType > ConFigureType.Octagon)
             {
                 CoReports.WriteLogMethod(1, ret, new Alvovia.CnDraw.ExceptionInfo.CnException("Alvovia.CnDraw.Error.InvalIdFigureType"));
             }
@@ -379,8 +379,8 @@ namespace Alvovia.CnDraw.Object
                 // Centre and radius are read in points and rounded before being converted to
                 // twips.
                 Point point = new Point(
-                    (int)CnDraw.unitConvert.GetUnitToTwips((double)Alvovia.CxCommon.Util.UnitConv.dRound(cr), Alvovia.CxCommon.Util.EmUnit.UNIT_POINT, false),
-                    (int)CnDraw.unitConvert.GetUnitToTwips((double)Alvovia.CxCommon.Util.UnitConv.dRound(sr), Alvovia.CxCommon.Util.EmUnit.UNIT_POINT, false));
+                    (int)CnDraw.unitConvert.GetUnitToTwips((double)Alvovia.CxCommon.Util.UnitConv.dRound(cr), Alvovia.CxCommon.Util.EmUnit.Point, false),
+                    (int)CnDraw.unitConvert.GetUnitToTwips((double)Alvovia.CxCommon.Util.UnitConv.dRound(sr), Alvovia.CxCommon.Util.EmUnit.Point, false));
 
                 rebPoly.AddPoint(point);
             }
@@ -439,7 +439,7 @@ namespace Alvovia.CnDraw.Object
             }
             catch
             {
-                objUnit = EmUnit.UNIT_POINT;
+                objUnit = EmUnit.Point;
             }
             
             // The point goes from twips to the object's unit, and that number is then read as

@@ -41,7 +41,7 @@ namespace Alvovia.CnDraw.Object
             get
             {
                 EmBarAdjustType info;
-                info = (EmBarAdjustType)this.GetProperty(EmPropertyId.ADJUST_TYPE);
+                info = (EmBarAdjustType)this.GetProperty(EmPropertyId.BarAdjustType);
                 return EnumConv.BarAdjustToEnum(info);
             }
             set
@@ -52,7 +52,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdAdjustType"));
                 }
-                ChangeProperty(EmPropertyId.ADJUST_TYPE, (int)EnumConv.EnumToBarAdjustType(value), value);
+                ChangeProperty(EmPropertyId.BarAdjustType, (int)EnumConv.EnumToBarAdjustType(value), value);
             }
         }
         //--------------------------------------
@@ -62,7 +62,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)this.GetProperty(EmPropertyId.CELL_WIDTH);
+                return (long)this.GetProperty(EmPropertyId.QrcodeCellWidth);
             }
             set
             {
@@ -70,7 +70,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdCellWidth"));
                 }
-                ChangeProperty(EmPropertyId.CELL_WIDTH, value);
+                ChangeProperty(EmPropertyId.QrcodeCellWidth, value);
             }
         }
         //--------------------------------------
@@ -80,7 +80,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)this.GetProperty(EmPropertyId.CELL_HEIGHT);
+                return (long)this.GetProperty(EmPropertyId.QrcodeCellHeight);
             }
             set
             {
@@ -88,7 +88,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdCellHeight"));
                 }
-                ChangeProperty(EmPropertyId.CELL_HEIGHT, value);
+                ChangeProperty(EmPropertyId.QrcodeCellHeight, value);
             }
         }
         //--------------------------------------
@@ -98,7 +98,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)this.GetProperty(EmPropertyId.CORRECT_WIDTH);
+                return (long)this.GetProperty(EmPropertyId.QrcodeCorrectWidth);
             }
             set
             {
@@ -106,7 +106,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdCorrectWidth"));
                 }
-                ChangeProperty(EmPropertyId.CORRECT_WIDTH, value);
+                ChangeProperty(EmPropertyId.QrcodeCorrectWidth, value);
             }
         }
         //--------------------------------------
@@ -116,7 +116,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)this.GetProperty(EmPropertyId.CORRECT_HEIGHT);
+                return (long)this.GetProperty(EmPropertyId.QrcodeCorrectHeight);
             }
             set
             {
@@ -124,7 +124,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdCorrectHeight"));
                 }
-                ChangeProperty(EmPropertyId.CORRECT_HEIGHT, value);
+                ChangeProperty(EmPropertyId.QrcodeCorrectHeight, value);
             }
         }
         //--------------------------------------
@@ -134,7 +134,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (bool)this.GetProperty(EmPropertyId.DUMMY_CALC_SIZE);
+                return (bool)this.GetProperty(EmPropertyId.QrcodeDummyCalcSize);
             }
         }
         //--------------------------------------
@@ -144,7 +144,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.QREccLevelToEnum((EmEccLevel)this.GetProperty(EmPropertyId.ECC_LEVEL));
+                return EnumConv.QREccLevelToEnum((EmEccLevel)this.GetProperty(EmPropertyId.QrcodeEccLevel));
             }
             set
             {
@@ -152,7 +152,7 @@ namespace Alvovia.CnDraw.Object
                 {
                     CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdEccLevel"));
                 }
-                ChangeProperty(EmPropertyId.ECC_LEVEL, (int)EnumConv.EnumToQREccLevel(value), value);
+                ChangeProperty(EmPropertyId.QrcodeEccLevel, (int)EnumConv.EnumToQREccLevel(value), value);
             }
         }
         //--------------------------------------
@@ -162,7 +162,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (bool)this.GetProperty(EmPropertyId.FIXED_CELL);
+                return (bool)this.GetProperty(EmPropertyId.QrcodeFixedCell);
             }
         }
         //--------------------------------------
@@ -172,7 +172,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.QRModelToEnum((EmQRModel)this.GetProperty(EmPropertyId.MODEL));
+                return EnumConv.QRModelToEnum((EmQRModel)this.GetProperty(EmPropertyId.QrcodeModel));
             }
         }
         //--------------------------------------
@@ -182,7 +182,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return EnumConv.QRMaskToEnum((EmQRMask)this.GetProperty(EmPropertyId.MASK));
+                return EnumConv.QRMaskToEnum((EmQRMask)this.GetProperty(EmPropertyId.QrcodeMask));
             }
         }
         //--------------------------------------
@@ -192,7 +192,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string)this.GetProperty(EmPropertyId.PARENT_NAME);
+                return (string)this.GetProperty(EmPropertyId.QrcodeParentQR);
             }
         }
         //--------------------------------------
@@ -202,7 +202,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (int)this.GetProperty(EmPropertyId.VERSION);
+                return (int)this.GetProperty(EmPropertyId.QrcodeVersion);
             }
         }
         //--------------------------------------
@@ -213,7 +213,7 @@ namespace Alvovia.CnDraw.Object
             get
             {
                 EmDirection info;
-                info = (EmDirection)this.GetProperty(EmPropertyId.DIRECTION);
+                info = (EmDirection)this.GetProperty(EmPropertyId.ObjectDirection);
                 return EnumConv.DirectionToEnum(info);
             }
             set
@@ -224,9 +224,9 @@ namespace Alvovia.CnDraw.Object
                 // direction changes, then X and Y are updated with it.
                 changePoint = cxObject.GetPosAtChangeDirection(EnumConv.EnumToDirection(value), cxObject.Width, cxObject.Height);
 
-                ChangeProperty(EmPropertyId.DIRECTION, (int)EnumConv.EnumToDirection(value), value);
-                ChangeProperty(EmPropertyId.X, (long)changePoint.X);
-                ChangeProperty(EmPropertyId.Y, (long)changePoint.Y);
+                ChangeProperty(EmPropertyId.ObjectDirection, (int)EnumConv.EnumToDirection(value), value);
+                ChangeProperty(EmPropertyId.ObjectStartX, (long)changePoint.X);
+                ChangeProperty(EmPropertyId.ObjectStartY, (long)changePoint.Y);
             }
         }
         //--------------------------------------
@@ -236,11 +236,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (System.Drawing.Color)this.GetProperty(EmPropertyId.FORE_COLOR);
+                return (System.Drawing.Color)this.GetProperty(EmPropertyId.BarBarcodeColor);
             }
             set
             {
-                ChangeProperty(EmPropertyId.FORE_COLOR, value);
+                ChangeProperty(EmPropertyId.BarBarcodeColor, value);
             }
         }
         //--------------------------------------
@@ -252,7 +252,7 @@ namespace Alvovia.CnDraw.Object
             {
                 // The stored data is a string, returned as Shift_JIS bytes. Bytes that do not
                 // round-trip through Shift_JIS come back changed.
-                string data = (string)this.GetProperty(EmPropertyId.DATA);
+                string data = (string)this.GetProperty(EmPropertyId.BarInputData);
                 Encoding enc = Encoding.GetEncoding("Shift_JIS");
                 return enc.GetBytes(data);
             }
@@ -261,13 +261,13 @@ namespace Alvovia.CnDraw.Object
                 if (value != null)
                 {
                     // This throws or logs when the field is the child of a parent whose split
-                    // method is NOT_DIVIDE.
+                    // method is Auto.
                     CheckDataDivide();
 
                     CxQR cxQR = (CxQR)cxObject;
 
                     //繰り返しチェック
-                    cxQR.InputDataType = EmDataType.DATA_BYAR;
+                    cxQR.InputDataType = EmDataType.Text;
                     byte[] oldInputData = cxQR.InputData;
                     int oldInputDataLength = cxQR.InputDataLength;
                     // The new bytes are placed on the object only for the size check. They are
@@ -277,7 +277,7 @@ namespace Alvovia.CnDraw.Object
                     cxQR.InputDataLength = value.Length;
 
                     //分割無し or 親QRの分割方法が[分割無し]以外ならデータサイズチェック
-                    if (cxQR.Divide == false || (cxQR.Divide == true && ((CnParentQR)this).DataDivide != ConQRDataDivide.NOT_DIVIDE))
+                    if (cxQR.Divide == false || (cxQR.Divide == true && ((CnParentQR)this).DataDivide != ConQRDataDivide.Auto))
                     {
                         // Empty data skips the size check and is stored as is.
                         if (cxQR.InputDataLength > 0)
@@ -320,7 +320,7 @@ namespace Alvovia.CnDraw.Object
                 }
 
                 // A null value skips every check and reaches ChangeProperty unchanged.
-                ChangeProperty(EmPropertyId.DATA, value);
+                ChangeProperty(EmPropertyId.BarInputData, value);
             }
         }
         public override Color BackColor
@@ -362,7 +362,7 @@ namespace Alvovia.CnDraw.Object
 
             // The parent is looked up by name in the same layer. The name is expected to exist
             // there.
-            if (((CnParentQR)cnLayer.CnObjects[ParentQR]).DataDivide == ConQRDataDivide.NOT_DIVIDE)
+            if (((CnParentQR)cnLayer.CnObjects[ParentQR]).DataDivide == ConQRDataDivide.Auto)
             {
                 // Frame 2 reports the member that called this check, such as the Data setter,
                 // rather than CheckDataDivide itself.
@@ -388,7 +388,7 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (int)this.GetProperty(EmPropertyId.FIELD_ID);
+                return (int)this.GetProperty(EmPropertyId.ObjectFieldNo);
             }
         }
         #endregion
@@ -404,12 +404,12 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (string)this.GetProperty(EmPropertyId.URL);
+                return (string)this.GetProperty(EmPropertyId.ObjectUrl);
             }
             set
             {
                 CoReports.NullCheck(value);
-                ChangeProperty(EmPropertyId.URL, value);
+                ChangeProperty(EmPropertyId.ObjectUrl, value);
             }
         }
 
@@ -502,7 +502,7 @@ namespace Alvovia.CnDraw.Object
         {
             // Dummy text is encoded with the system default encoding, while the Data getter
             // decodes with Shift_JIS.
-            Data = Encoding.Default.GetBytes((string)GetProperty(EmPropertyId.DUMMY_DATA));
+            Data = Encoding.Default.GetBytes((string)GetProperty(EmPropertyId.BarDummyData));
         }
         //--------------------------------------
         //データ設定
@@ -527,7 +527,7 @@ namespace Alvovia.CnDraw.Object
         public void Clear()
         {
             // The pending DATA change is dropped and the object's input bytes are reset to null.
-            PropertyControl.DeleteChangeIdData(cxObject.ObjectID, EmPropertyId.DATA, UpdateDataList);
+            PropertyControl.DeleteChangeIdData((long)cxObject.ObjectID, EmPropertyId.BarInputData, UpdateDataList);
 
             ((CxBar)(cxObject as CxQR)).InputData = null;
         }
@@ -538,7 +538,7 @@ namespace Alvovia.CnDraw.Object
         //--------------------------------------
         internal string GetURL()
         {
-            return (string)this.GetProperty(EmPropertyId.URL);
+            return (string)this.GetProperty(EmPropertyId.ObjectUrl);
         }
 
         //--------------------------------------
@@ -547,7 +547,7 @@ namespace Alvovia.CnDraw.Object
         internal void SetURL(string url)
         {
             CoReports.NullCheck(url);
-            ChangeProperty(EmPropertyId.URL, url);
+            ChangeProperty(EmPropertyId.ObjectUrl, url);
         }
 
         #endregion

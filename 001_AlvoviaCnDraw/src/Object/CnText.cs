@@ -5,7 +5,6 @@ using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.Util;
-using Alvovia.CxCommon.Base;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.ExceptionInfo;
@@ -223,7 +222,7 @@ namespace Alvovia.CnDraw.Object
 
                 inAlignment = value;
 
-                ChangeProperty(EmPropertyId.FontAlignmentMode, (int)EnumConv.EnumToAlignment(value), value);
+                ChangeProperty(EmPropertyId.TextAlignment, (int)EnumConv.EnumToAlignment(value), value);
             }
             get
             {
@@ -231,7 +230,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode && inAlignment == ConAlignment.Even) return inAlignment;
 
                 return EnumConv.AlignmentToEnum(
-                    (EmAlignment)this.GetProperty(EmPropertyId.FontAlignmentMode));
+                    (EmAlignment)this.GetProperty(EmPropertyId.TextAlignment));
             }
         }
 
@@ -247,7 +246,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode) return inAngle;
 
                 return EnumConv.AngleToEnum(
-                    (EmAngle)this.GetProperty(EmPropertyId.FontAngle));
+                    (EmAngle)this.GetProperty(EmPropertyId.TextAngle));
             }
             set
             {
@@ -258,7 +257,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.FontAngle, (int)EnumConv.EnumToAngle(value), value);        
+                ChangeProperty(EmPropertyId.TextAngle, (int)EnumConv.EnumToAngle(value), value);        
             }
         }
 
@@ -266,11 +265,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {                 
-                return (Boolean)GetProperty(EmPropertyId.FontBold);
+                return (Boolean)GetProperty(EmPropertyId.TextBold);
             }
             set
             {                
-                ChangeProperty(EmPropertyId.FontBold, value);
+                ChangeProperty(EmPropertyId.TextBold, value);
             }
         }
 
@@ -284,7 +283,7 @@ namespace Alvovia.CnDraw.Object
             {
                 if (isLpMode == true)
                 {
-                    ChangeProperty(EmPropertyId.FontPhontHanWidthMode, (int)EnumConv.EnumToCharRatio(value), value);
+                    ChangeProperty(EmPropertyId.TextCharacterRatio, (int)EnumConv.EnumToCharRatio(value), value);
                 }
                 else
                 {
@@ -296,7 +295,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true)
                 {
                     return EnumConv.CharRatioToEnum(
-                       (EmCharacterRatio)this.GetProperty(EmPropertyId.FontPhontHanWidthMode));
+                       (EmCharacterRatio)this.GetProperty(EmPropertyId.TextCharacterRatio));
                 }
                 return inCharacterRatio;
             }
@@ -309,7 +308,7 @@ namespace Alvovia.CnDraw.Object
                 //Lpモード時は推奨値返却
                 if (isLpMode) return inDefaultPitch;
 
-                return (Boolean)GetProperty(EmPropertyId.FontDefaultHanFontPitch);
+                return (Boolean)GetProperty(EmPropertyId.TextDefaultPitch);
             }
             set
             {
@@ -320,7 +319,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.FontDefaultHanFontPitch, value);
+                ChangeProperty(EmPropertyId.TextDefaultPitch, value);
             }
         }
 
@@ -328,13 +327,13 @@ namespace Alvovia.CnDraw.Object
         {
             set
             {
-                ChangeProperty(EmPropertyId.Fonthorizontalline, 
+                ChangeProperty(EmPropertyId.TextDeleteLine, 
                     (int)EnumConv.EnumToDecorateLine(value), value);
             }
             get
             {
                 return EnumConv.DecorateLineToEnum(
-                    (EmDecorateLine)this.GetProperty(EmPropertyId.Fonthorizontalline));
+                    (EmDecorateLine)this.GetProperty(EmPropertyId.TextDeleteLine));
             }
         }
 
@@ -342,11 +341,11 @@ namespace Alvovia.CnDraw.Object
         {
             set
             {
-                ChangeProperty(EmPropertyId.FontHorizontallineColor, value);
+                ChangeProperty(EmPropertyId.TextDeleteLineColor, value);
             }
             get
             {
-                return (Color)this.GetProperty(EmPropertyId.FontHorizontallineColor);
+                return (Color)this.GetProperty(EmPropertyId.TextDeleteLineColor);
             }
         }
 
@@ -367,14 +366,14 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.PhontHanMojisu, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextHanFontPitch, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inHanCharacterPitch;
 
-                return (long)this.GetProperty(EmPropertyId.PhontHanMojisu, 
+                return (long)this.GetProperty(EmPropertyId.TextHanFontPitch, 
                     Unit, EmUnit.Twips);
             }
         }
@@ -393,7 +392,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, false, Unit);
 
-                ChangeProperty(EmPropertyId.PhontHanMoji, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextHanFontVert, value, Unit, EmUnit.Point);
             }
             get
             {
@@ -401,7 +400,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inHanFontHeight;
 
                 return
-                    (long)this.GetProperty(EmPropertyId.PhontHanMoji, Unit, EmUnit.Point);
+                    (long)this.GetProperty(EmPropertyId.TextHanFontVert, Unit, EmUnit.Point);
             }
         }
 
@@ -415,7 +414,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //レイヤ存在
                 if(cnLayer != null){ 
-                    long i = (long)GetProperty(EmPropertyId.PhontHanFont);
+                    long i = (long)GetProperty(EmPropertyId.TextHanFontNo);
                     CxFont f = cnLayer.CnPage.CnForm.FedObject.FontList.GetCxFont(i);
                     return f.Name;
                 }
@@ -423,7 +422,7 @@ namespace Alvovia.CnDraw.Object
                 //フォントリスト作成
                 CreateFontList();
 
-                long no = (long)GetProperty(EmPropertyId.PhontHanFont);
+                long no = (long)GetProperty(EmPropertyId.TextHanFontNo);
                 CxFont font = this.fontList.GetCxFont(no);
                 return font.Name;
             }
@@ -435,13 +434,13 @@ namespace Alvovia.CnDraw.Object
                 if(cnLayer != null){ 
                     // Font numbers come from the form so they match its shared list.
                     long lp = cnLayer.CnPage.CnForm.GetCnFontNo(value);
-                    ChangeProperty(EmPropertyId.PhontHanFont, lp, value);
+                    ChangeProperty(EmPropertyId.TextHanFontNo, lp, value);
                     return;
                 }
 
                 //フォントNoを取得
                 long l = GetCnFontNo(value);
-                ChangeProperty(EmPropertyId.PhontHanFont, l, value);
+                ChangeProperty(EmPropertyId.TextHanFontNo, l, value);
             }
         }
 
@@ -458,7 +457,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, true, Unit);
 
-                ChangeProperty(EmPropertyId.PhontHanHaba, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextHanFontHorz, value, Unit, EmUnit.Point);
             }     
             get
             {
@@ -466,7 +465,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inHanFontWidth;
 
                 return
-                    (long)this.GetProperty(EmPropertyId.PhontHanHaba, Unit, EmUnit.Point);
+                    (long)this.GetProperty(EmPropertyId.TextHanFontHorz, Unit, EmUnit.Point);
             }
         }
 
@@ -484,7 +483,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.PhontZenMojisu, 
+                ChangeProperty(EmPropertyId.TextZenFontPitch, 
                     value, Unit, EmUnit.Twips);
             }
             get
@@ -492,7 +491,7 @@ namespace Alvovia.CnDraw.Object
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inZenCharacterPitch;
 
-                return (long)this.GetProperty(EmPropertyId.PhontZenMojisu, 
+                return (long)this.GetProperty(EmPropertyId.TextZenFontPitch, 
                     Unit, EmUnit.Twips);
             }
         }
@@ -510,14 +509,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, false, Unit);
 
-                ChangeProperty(EmPropertyId.PhontZenMoji, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextZenFontVert, value, Unit, EmUnit.Point);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inZenFontHeight;
 
-                return (long)this.GetProperty(EmPropertyId.PhontZenMoji, 
+                return (long)this.GetProperty(EmPropertyId.TextZenFontVert, 
                     Unit, EmUnit.Point);
             }
         }
@@ -528,14 +527,14 @@ namespace Alvovia.CnDraw.Object
             {
                 //レイヤ存在
                 if(cnLayer != null){ 
-                    long i = (long)GetProperty(EmPropertyId.PhontZenFont);
+                    long i = (long)GetProperty(EmPropertyId.TextZenFontNo);
                     CxFont f = cnLayer.CnPage.CnForm.FedObject.FontList.GetCxFont(i);
                     return f.Name;
                 }
 
                 CreateFontList();
 
-                long no = (long)GetProperty(EmPropertyId.PhontZenFont);
+                long no = (long)GetProperty(EmPropertyId.TextZenFontNo);
                 CxFont font = this.fontList.GetCxFont(no);
                 return font.Name;
             }
@@ -546,12 +545,12 @@ namespace Alvovia.CnDraw.Object
                 //レイヤ存在
                 if(cnLayer != null){ 
                     long lp = cnLayer.CnPage.CnForm.GetCnFontNo(value);
-                    ChangeProperty(EmPropertyId.PhontZenFont, lp, value);
+                    ChangeProperty(EmPropertyId.TextZenFontNo, lp, value);
                     return;
                 }
 
                 long l = GetCnFontNo(value);
-                ChangeProperty(EmPropertyId.PhontZenFont, l, value);
+                ChangeProperty(EmPropertyId.TextZenFontNo, l, value);
             }
         }
 
@@ -568,14 +567,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, true, Unit);
 
-                ChangeProperty(EmPropertyId.PhontZenHaba, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextZenFontHorz, value, Unit, EmUnit.Point);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inZenFontWidth;
 
-                return (long)this.GetProperty(EmPropertyId.PhontZenHaba, 
+                return (long)this.GetProperty(EmPropertyId.TextZenFontHorz, 
                     Unit, EmUnit.Point);
             }
         }
@@ -584,11 +583,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (Boolean)GetProperty(EmPropertyId.FontItalic);
+                return (Boolean)GetProperty(EmPropertyId.TextItalic);
             }
             set
             {                
-                ChangeProperty(EmPropertyId.FontItalic,value);
+                ChangeProperty(EmPropertyId.TextItalic,value);
             }
         }
 
@@ -606,14 +605,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.MojiMarginTop, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetTop, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inMarginTop;
 
-                return (long)GetProperty(EmPropertyId.MojiMarginTop, Unit, EmUnit.Twips);
+                return (long)GetProperty(EmPropertyId.TextOffsetTop, Unit, EmUnit.Twips);
             }
         }
 
@@ -631,14 +630,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.MojiMarginBottom, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetBottom, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inMarginBottom;
 
-                return (long)GetProperty(EmPropertyId.MojiMarginBottom, 
+                return (long)GetProperty(EmPropertyId.TextOffsetBottom, 
                     Unit, EmUnit.Twips);
             }
         }
@@ -657,14 +656,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.MojiMarginLeft, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetLeft, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inMarginLeft;
 
-                return (long)GetProperty(EmPropertyId.MojiMarginLeft,
+                return (long)GetProperty(EmPropertyId.TextOffsetLeft,
                     Unit, EmUnit.Twips);
             }
         }
@@ -683,14 +682,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.MojiMarginRight, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetRight, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inMarginRight;
 
-                return (long)GetProperty(EmPropertyId.MojiMarginRight,
+                return (long)GetProperty(EmPropertyId.TextOffsetRight,
                     Unit, EmUnit.Twips);
             }
         }
@@ -699,11 +698,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (Boolean)GetProperty(EmPropertyId.FontReverse);
+                return (Boolean)GetProperty(EmPropertyId.TextReverse);
             }
             set
             {                
-                ChangeProperty(EmPropertyId.FontReverse,value);
+                ChangeProperty(EmPropertyId.TextReverse,value);
             }
         }
 
@@ -711,11 +710,11 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (Color)GetProperty(EmPropertyId.FontColor);
+                return (Color)GetProperty(EmPropertyId.TextColor);
             }
             set
             {                
-                ChangeProperty(EmPropertyId.FontColor,value);
+                ChangeProperty(EmPropertyId.TextColor,value);
             }
         }
 
@@ -724,12 +723,12 @@ namespace Alvovia.CnDraw.Object
             set
             {
                 ChangeProperty(
-                    EmPropertyId.FontTextEffectsMode, (int)EnumConv.EnumToTextEffects(value));
+                    EmPropertyId.TextEffects, (int)EnumConv.EnumToTextEffects(value));
             }
             get
             {
                 return EnumConv.TextEffectsToEnum(
-                    (EmTextEffects)this.GetProperty(EmPropertyId.FontTextEffectsMode));
+                    (EmTextEffects)this.GetProperty(EmPropertyId.TextEffects));
             }
         }
 
@@ -738,12 +737,12 @@ namespace Alvovia.CnDraw.Object
             set
             {
                 ChangeProperty(
-                    EmPropertyId.Fontunderline, (int)EnumConv.EnumToDecorateLine(value), value);
+                    EmPropertyId.TextUnderLine, (int)EnumConv.EnumToDecorateLine(value), value);
             }
             get
             {
                 return EnumConv.DecorateLineToEnum(
-                    (EmDecorateLine)this.GetProperty(EmPropertyId.Fontunderline));
+                    (EmDecorateLine)this.GetProperty(EmPropertyId.TextUnderLine));
             }
         }
 
@@ -751,11 +750,11 @@ namespace Alvovia.CnDraw.Object
         {
             set
             {
-                ChangeProperty(EmPropertyId.FontUnderlineColor, value);
+                ChangeProperty(EmPropertyId.TextUnderLineColor, value);
             }
             get
             {
-                return (Color)GetProperty(EmPropertyId.FontUnderlineColor);
+                return (Color)GetProperty(EmPropertyId.TextUnderLineColor);
             }
         }
 
@@ -772,7 +771,7 @@ namespace Alvovia.CnDraw.Object
 
                 inVerticalAlignment = value;
 
-                ChangeProperty(EmPropertyId.FontVerticalAlignmentMode,
+                ChangeProperty(EmPropertyId.TextVerticalAlignment,
                      (int)EnumConv.EnumToVerAlign(value), value);
             }
             get
@@ -781,7 +780,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode && inVerticalAlignment == ConVerticalAlignment.Center) return inVerticalAlignment;
 
                 return EnumConv.VerAlignToEnum(
-                    (EmVerAlign)this.GetProperty(EmPropertyId.FontVerticalAlignmentMode));
+                    (EmVerAlign)this.GetProperty(EmPropertyId.TextVerticalAlignment));
             }
         }
 
@@ -799,14 +798,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.Yohaku, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextLinePitch, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inLinePitch;
 
-                return (long)GetProperty(EmPropertyId.Yohaku, Unit, EmUnit.Twips);
+                return (long)GetProperty(EmPropertyId.TextLinePitch, Unit, EmUnit.Twips);
             }
         }
 
@@ -816,7 +815,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode) return inWordwrap;
-                return (Boolean)GetProperty(EmPropertyId.FontYoko);
+                return (Boolean)GetProperty(EmPropertyId.LabelWordwrap);
             }
             set
             {
@@ -827,7 +826,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
                 
-                ChangeProperty(EmPropertyId.FontYoko, value);
+                ChangeProperty(EmPropertyId.LabelWordwrap, value);
             }
         }
 
@@ -838,7 +837,7 @@ namespace Alvovia.CnDraw.Object
                 //Lpモード時は推奨値返却
                 if (isLpMode) return inKinsoku;
 
-                return (Boolean)GetProperty(EmPropertyId.FontKinsokuTsuzuki);
+                return (Boolean)GetProperty(EmPropertyId.LabelKinsoku);
             }
             set
             {
@@ -849,7 +848,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
                 
-                ChangeProperty(EmPropertyId.FontKinsokuTsuzuki, value);
+                ChangeProperty(EmPropertyId.LabelKinsoku, value);
             }
         }
 
@@ -860,7 +859,7 @@ namespace Alvovia.CnDraw.Object
                 //Lpモード時は推奨値返却
                 if (isLpMode) return inAutoLineFeed;
 
-                return (Boolean)GetProperty(EmPropertyId.FontAutoLf);
+                return (Boolean)GetProperty(EmPropertyId.LabelAutoLineFeed);
             }
             set
             {
@@ -871,7 +870,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
                 
-                ChangeProperty(EmPropertyId.FontAutoLf, value);
+                ChangeProperty(EmPropertyId.LabelAutoLineFeed, value);
             }
         }
 
@@ -899,9 +898,9 @@ namespace Alvovia.CnDraw.Object
                 Point p = cxObject.GetPosAtChangeDirection(EnumConv.EnumToDirection(value),
                             cxObject.Width, cxObject.Height);
 
-                ChangeProperty(EmPropertyId.FontDirection ,(int)EnumConv.EnumToDirection(value));
-                ChangeProperty(EmPropertyId.X ,(long)p.X);
-                ChangeProperty(EmPropertyId.Y ,(long)p.Y);
+                ChangeProperty(EmPropertyId.ObjectDirection ,(int)EnumConv.EnumToDirection(value));
+                ChangeProperty(EmPropertyId.ObjectStartX ,(long)p.X);
+                ChangeProperty(EmPropertyId.ObjectStartY ,(long)p.Y);
             }
             get
             {
@@ -911,7 +910,7 @@ namespace Alvovia.CnDraw.Object
                     if (isLpMode) return inDirection;
 
                     return EnumConv.DirectionToEnum(
-                            (EmDirection)this.GetProperty(EmPropertyId.FontDirection));
+                            (EmDirection)this.GetProperty(EmPropertyId.ObjectDirection));
                 }
 
                 return inDirection;
@@ -923,7 +922,7 @@ namespace Alvovia.CnDraw.Object
             get
             {
                 if (isListCell == true) return inFrame;
-                return (Boolean)GetProperty(EmPropertyId.FontHaveframe);
+                return (Boolean)GetProperty(EmPropertyId.GraphicFrame);
             }
             set
             {
@@ -933,7 +932,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.FontHaveframe, value);
+                ChangeProperty(EmPropertyId.GraphicFrame, value);
             }
         }
 
@@ -941,13 +940,13 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (String)GetProperty(EmPropertyId.FontString);
+                return (String)GetProperty(EmPropertyId.TextText);
             }
             set
             {
                 CoReports.NullCheck(value);
 
-                ChangeProperty(EmPropertyId.FontString, value);
+                ChangeProperty(EmPropertyId.TextText, value);
             }
         }
 
@@ -967,7 +966,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inStartX = inStartColumn * gridX;
-                    ChangeProperty(EmPropertyId.StartX, inStartX, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twips);
                 }
                 else
                 {
@@ -996,7 +995,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inStartY = inStartRow * gridY;
-                    ChangeProperty(EmPropertyId.StartY, inStartY, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twips);
                 }
                 else
                 {
@@ -1027,7 +1026,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inWidth = inNumColumns * gridX;
-                    ChangeProperty(EmPropertyId.Width, inWidth, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twips);
 
                 }
                 else
@@ -1056,7 +1055,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inHeight = inNumRows * gridY;
-                    ChangeProperty(EmPropertyId.Height, inHeight, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twips);
                 }
                 else
                 {
@@ -1079,7 +1078,7 @@ namespace Alvovia.CnDraw.Object
             {
                 if (isLpMode == true) return inShrinkToFit;
 
-                return (Boolean)GetProperty(EmPropertyId.FontShrinkToFit);
+                return (Boolean)GetProperty(EmPropertyId.TextShrinkToFit);
             }
             set
             {
@@ -1089,7 +1088,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.FontShrinkToFit, value);
+                ChangeProperty(EmPropertyId.TextShrinkToFit, value);
             }
         }
 
@@ -1112,7 +1111,7 @@ namespace Alvovia.CnDraw.Object
                 else inStartColumn = value;
 
                 
-                ChangeProperty(EmPropertyId.StartX, inStartX, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twips);
             }
             // In grid mode, this returns the stored StartX converted through gridX. Outside grid
             // mode, the getter itself calls EnableLpMode, which changes state before the value is
@@ -1121,7 +1120,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //Lpモード時は長方形返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.StartX,gridX, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectStartX,gridX, Unit, EmUnit.Twips);
 
                 //ロジカルモードに変換
                 EnableLpMode(gridX, gridY);
@@ -1143,13 +1142,13 @@ namespace Alvovia.CnDraw.Object
                 if(!isLpMode) EnableLpMode(gridX, gridY);
                 else inStartRow = value;  
 
-                ChangeProperty(EmPropertyId.StartY, inStartY, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twips);
             }
             get
             {
                 //Lpモード時は長方形返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.StartY, gridY, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectStartY, gridY, Unit, EmUnit.Twips);
 
                 //ロジカルモードに変換
                 EnableLpMode(gridX, gridY);
@@ -1221,7 +1220,7 @@ namespace Alvovia.CnDraw.Object
                     else inNumColumns = value;
 
 
-                    ChangeProperty(EmPropertyId.Width, inWidth, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twips);
                     return;
                 }
 
@@ -1232,7 +1231,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //LpモードならTwips返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.Width, gridX, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectWidth, gridX, Unit, EmUnit.Twips);
 
                 //ロジカルモードに変更
                 EnableLpMode(gridX, gridY);
@@ -1246,7 +1245,7 @@ namespace Alvovia.CnDraw.Object
             get
             {
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.Height, gridY, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectHeight, gridY, Unit, EmUnit.Twips);
 
                 EnableLpMode(gridX, gridY);
                 
@@ -1263,7 +1262,7 @@ namespace Alvovia.CnDraw.Object
                     if (!isLpMode) EnableLpMode(gridX, gridY);
                     else inNumRows = value; 
 
-                    ChangeProperty(EmPropertyId.Height, inHeight, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twips);
                     return; 
                 }
 

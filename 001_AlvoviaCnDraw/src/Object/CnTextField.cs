@@ -146,7 +146,7 @@ namespace Alvovia.CnDraw.Object {
 		/// </summary>
 		public int FieldId {
 			get {
-				return (int)GetProperty(EmPropertyId.FIELDID);
+				return (int)GetProperty(EmPropertyId.ObjectFieldNo);
 			}
 		}
 
@@ -163,11 +163,11 @@ namespace Alvovia.CnDraw.Object {
 		[Obsolete("今後は各フィールドオブジェクトのLoadDataFileメソッドを使用してください。", false)]
 		public string URL {
 			get {
-				return (string)GetProperty(EmPropertyId.URL); 
+				return (string)GetProperty(EmPropertyId.ObjectUrl); 
 			}
 			set {
 				CoReports.NullCheck(value);
-				ChangeProperty(EmPropertyId.URL, value); 
+				ChangeProperty(EmPropertyId.ObjectUrl, value); 
 			}
 		}
 		#endregion
@@ -268,7 +268,7 @@ namespace Alvovia.CnDraw.Object {
 		///					メソッドの実行に失敗しました。
 		/// </exception>
 		public virtual void SetDummyData()	{
-			this.Text =(string)this.GetProperty(EmPropertyId.DUMMYDATA);
+			this.Text =(string)this.GetProperty(EmPropertyId.TextDummyData);
 		}
 		
 		/// <summary>
@@ -304,7 +304,7 @@ namespace Alvovia.CnDraw.Object {
 		public virtual void Clear()	{
 
 			//前回のデータ投入時に登録されたDataListを取り消し
-			PropertyControl.DeleteChangeIdData(this.cxObject.ObjectID,EmPropertyId.DATALIST,this.UpdateDataList);
+			PropertyControl.DeleteChangeIdData((long)this.cxObject.ObjectID,EmPropertyId.TextText,this.UpdateDataList);
 			((Alvovia.CxCommon.Fed.Object.CxText)this.cxObject).Text = System.String.Empty;
 		}
 		#region 内部メソッド
@@ -314,7 +314,7 @@ namespace Alvovia.CnDraw.Object {
 		/// </summary>
 		/// <returns>URLプロパティ</returns>
 		internal string GetURL() {
-			return (string)GetProperty(EmPropertyId.URL);
+			return (string)GetProperty(EmPropertyId.ObjectUrl);
 		}
 
 		/// <summary>
@@ -323,7 +323,7 @@ namespace Alvovia.CnDraw.Object {
 		/// <param name="url">プロパティ情報</param>
 		internal void SetURL(string url) {
 			CoReports.NullCheck(url);
-			ChangeProperty(EmPropertyId.URL, url); 
+			ChangeProperty(EmPropertyId.ObjectUrl, url); 
 		}
 		#endregion
 

@@ -16,7 +16,7 @@ namespace Alvovia.CnDraw.Report
         /// </summary>
         /// <param name="key">読み込みキー</param>
         /// <returns>バリュー</returns>
-        Object Value(object key);
+        object Value(object key);
 
         /// <summary>イベントハンドラの追加を行います</summary>
         /// <param name="handler">イベントハンドラ</param>

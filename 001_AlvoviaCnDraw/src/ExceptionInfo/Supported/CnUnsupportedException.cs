@@ -1,4 +1,3 @@
-using Alvovia.CxCommon.ExceptionInfo;
 
 namespace Alvovia.CnDraw.ExceptionInfo.Supported
 {

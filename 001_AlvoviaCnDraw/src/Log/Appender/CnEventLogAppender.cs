@@ -170,7 +170,7 @@ namespace Alvovia.CnDraw.Log.Appender
         {
             switch (level)
             {
-                case ConLoggingLevel.Information:
+                case ConLoggingLevel.Info:
                     return EventLogEntryType.Information;
                 case ConLoggingLevel.Warning:
                     return EventLogEntryType.Warning;

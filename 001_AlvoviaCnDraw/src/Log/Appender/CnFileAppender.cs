@@ -194,7 +194,7 @@ namespace Alvovia.CnDraw.Log.Appender {
 		/// </summary>
 		/// <param name="sender">呼び出し元オブジェクト</param>
 		/// <param name="e">引数</param>
-		internal override void OnRemoved(Object sender, EventArgs e) {
+		internal override void OnRemoved(object sender, EventArgs e) {
 
 			if(e is CnAppenderEventArgs ){
 				CnAppenderEventArgs appenderEvent = (CnAppenderEventArgs) e;
