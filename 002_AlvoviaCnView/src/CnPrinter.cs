@@ -190,7 +190,7 @@ namespace Alvovia.CnView
 				// The initial value is what gets converted if CxPrinter does not overwrite it
 				// through the ref argument.
 				object o = string.Empty;
-				GetProperty(EmPropertyId.BinName, ref o);
+				GetProperty(EmPropertyId.PrinterBinName, ref o);
 				return Convert.ToString(o); 
 			}
 		}
@@ -203,7 +203,7 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.Collate, ref o);
+				GetProperty(EmPropertyId.PrinterCollate, ref o);
 				return EnumConv.CollateToEnum((EmCollate)o);
 			}
 			set	
@@ -211,7 +211,7 @@ namespace Alvovia.CnView
 				// CxPrinter is updated first and the PrintDocument mirrors it afterwards. The view
 				// re-reads only when this is its current printer, matched by name. view must
 				// already be set by SetMember.
-				ChangeProperty(EmPropertyId.Collate, EnumConv.EnumToCollate(value));
+				ChangeProperty(EmPropertyId.PrinterCollate, EnumConv.EnumToCollate(value));
 				if (this.PrintDoc != null)
 				{
 					EmCollate tv = EnumConv.EnumToCollate(value);
@@ -232,19 +232,19 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.Color, ref o);
+				GetProperty(EmPropertyId.PrinterColorMode, ref o);
 				return EnumConv.ColorModeToEnum((EmColorMode)o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.Color, EnumConv.EnumToColorMode(value));
+				ChangeProperty(EmPropertyId.PrinterColorMode, EnumConv.EnumToColorMode(value));
 				if (this.PrintDoc != null)
 				{
 					// The colour is read back from cxPrinter.ColorMode rather than from value, so
 					// what CxPrinter stored is what is applied, and CheckPrinter may then adjust
 					// it.
 					this.PrintDoc.DefaultPageSettings.Color = cxPrinter.CovPrinter.GetPageSettingsColor(cxPrinter.ColorMode);
-					CheckPrinter(EmPropertyId.Color);
+					CheckPrinter(EmPropertyId.PrinterColorMode);
 					if (this.view.Printer.PrinterName == this.PrinterName)
 					{
 						this.view.SetPrintProp();
@@ -265,16 +265,16 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.DefaultSource, ref o);
+				GetProperty(EmPropertyId.PrinterDefaultSource, ref o);
 				return Convert.ToInt32(o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.DefaultSource, value);
+				ChangeProperty(EmPropertyId.PrinterDefaultSource, value);
 				if (this.PrintDoc != null)
 				{
 					this.PrintDoc.DefaultPageSettings.PaperSource = cxPrinter.CovPrinter.GetPaperSource(value, this.PrintDoc.PrinterSettings);
-					CheckPrinter(EmPropertyId.DefaultSource);
+					CheckPrinter(EmPropertyId.PrinterDefaultSource);
 					// BinName is taken after CheckPrinter so it names the source actually left on
 					// the page settings.
 					cxPrinter.BinName = this.PrintDoc.DefaultPageSettings.PaperSource.SourceName;
@@ -294,16 +294,16 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.Duplex, ref o);
+				GetProperty(EmPropertyId.PrinterDuplex, ref o);
 				return EnumConv.DuplexToEnum((EmDuplex)o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.Duplex, EnumConv.EnumToDuplex(value));
+				ChangeProperty(EmPropertyId.PrinterDuplex, EnumConv.EnumToDuplex(value));
 				if (this.PrintDoc != null)
 				{
 					this.PrintDoc.PrinterSettings.Duplex = cxPrinter.CovPrinter.GetDuplex(cxPrinter.Duplex);
-					CheckPrinter(EmPropertyId.Duplex);
+					CheckPrinter(EmPropertyId.PrinterDuplex);
 					if (this.view.Printer.PrinterName == this.PrinterName)
 					{
 						this.view.SetPrintProp();
@@ -320,12 +320,12 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.Orientation, ref o);
+				GetProperty(EmPropertyId.PrinterOrientation, ref o);
 				return EnumConv.OrientToEnum((EmOrientation)o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.Orientation, EnumConv.EnumToOrientation(value));
+				ChangeProperty(EmPropertyId.PrinterOrientation, EnumConv.EnumToOrientation(value));
 				if (this.PrintDoc != null)
 				{
 					// Orientation skips CheckPrinter, unlike Color, Duplex and DefaultSource.
@@ -351,7 +351,7 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PaperLength, ref o);
+				GetProperty(EmPropertyId.PrinterPaperLength, ref o);
 				// CxPrinter stores lengths in mm10; they are converted to the view's unit here.
 				return view.ConvMm10ToUnit(Convert.ToInt64(o));
 			}
@@ -369,7 +369,7 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PaperWidth, ref o);
+				GetProperty(EmPropertyId.PrinterPaperWidth, ref o);
                 return view.ConvMm10ToUnit(Convert.ToInt64(o));
 			}
 		}
@@ -387,7 +387,7 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PaperName, ref o);
+				GetProperty(EmPropertyId.PrinterPaperName, ref o);
 				return Convert.ToString(o);
 			}
 		}
@@ -404,12 +404,12 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PaperSize, ref o);
+				GetProperty(EmPropertyId.PrinterPaperSize, ref o);
 				return EnumConv.PaperSizeToEnum((EmPaperSize)o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.PaperSize, EnumConv.EnumToPaperSize(value));
+				ChangeProperty(EmPropertyId.PrinterPaperSize, EnumConv.EnumToPaperSize(value));
 				// kind is resolved before the PrintDoc check so the path without a document can
 				// still look up a size.
 				PaperKind kind = cxPrinter.CovPrinter.GetPaperKind(EnumConv.EnumToPaperSize(value));
@@ -426,11 +426,11 @@ namespace Alvovia.CnView
 
 				// Width, length and name are stored from the size actually chosen, which may
 				// differ from the requested one.
-				long paperWidth = cxPrinter.CovPrinter.UnitConvert.GetUnitToUnit(Alvovia.CxCommon.Util.EmUnit.mm10, paperSize.Width, Alvovia.CxCommon.Util.EmUnit.Point, true);
-				long paperLength = cxPrinter.CovPrinter.UnitConvert.GetUnitToUnit(Alvovia.CxCommon.Util.EmUnit.mm10, paperSize.Height, Alvovia.CxCommon.Util.EmUnit.Point, true);
-				this.ChangeProperty(EmPropertyId.PaperWidth, paperWidth);
-				this.ChangeProperty(EmPropertyId.PaperLength, paperLength);
-				this.ChangeProperty(EmPropertyId.PaperName, paperSize.PaperName);
+				long paperWidth = cxPrinter.CovPrinter.UnitConvert.GetUnitToUnit(Alvovia.CxCommon.Util.EmUnit.Mm10, paperSize.Width, Alvovia.CxCommon.Util.EmUnit.Point, true);
+				long paperLength = cxPrinter.CovPrinter.UnitConvert.GetUnitToUnit(Alvovia.CxCommon.Util.EmUnit.Mm10, paperSize.Height, Alvovia.CxCommon.Util.EmUnit.Point, true);
+				this.ChangeProperty(EmPropertyId.PrinterPaperWidth, paperWidth);
+				this.ChangeProperty(EmPropertyId.PrinterPaperLength, paperLength);
+				this.ChangeProperty(EmPropertyId.PrinterPaperName, paperSize.PaperName);
 				if (this.view.Printer.PrinterName == this.PrinterName)
 				{
 					this.view.SetPrintProp();
@@ -451,12 +451,12 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PrintQuality, ref o);
+				GetProperty(EmPropertyId.PrinterPrintQuality, ref o);
 				return Convert.ToInt32(o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.PrintQuality, value);
+				ChangeProperty(EmPropertyId.PrinterPrintQuality, value);
 				if (this.PrintDoc != null)
 				{
                     // The page settings change only when a listed resolution has exactly this X
@@ -490,7 +490,7 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.YResolution, ref o);
+				GetProperty(EmPropertyId.PrinterYResolution, ref o);
 				return System.Convert.ToInt64(o);
 			}
 		}
@@ -507,17 +507,17 @@ namespace Alvovia.CnView
 			get	
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.Copies, ref o);
+				GetProperty(EmPropertyId.PrinterCopies, ref o);
 				return Convert.ToInt32(o);
 			}
 			set	
 			{
-				ChangeProperty(EmPropertyId.Copies, value);
+				ChangeProperty(EmPropertyId.PrinterCopies, value);
 				if (this.PrintDoc != null)
 				{
 					// Here CheckPrinter runs before the assignment. The cast to short truncates
 					// values above 32767.
-					CheckPrinter(EmPropertyId.Copies);
+					CheckPrinter(EmPropertyId.PrinterCopies);
 					this.PrintDoc.PrinterSettings.Copies = (short)value;
 					if (this.view.Printer.PrinterName == this.PrinterName)
 					{
@@ -542,12 +542,12 @@ namespace Alvovia.CnView
 			get
 			{
 				object o = 0;
-				GetProperty(EmPropertyId.PrintScale, ref o);
+				GetProperty(EmPropertyId.PrinterPrintScale, ref o);
 				return Convert.ToInt32(o);
 			}
 			set
 			{
-				ChangeProperty(EmPropertyId.PrintScale, value);
+				ChangeProperty(EmPropertyId.PrinterPrintScale, value);
 				// PrintScale needs no PrintDocument; only the view is told, and only when one is
 				// set.
 				if (this.view != null)
@@ -644,10 +644,10 @@ namespace Alvovia.CnView
 
 				// The requested mm10 size is stored, while the name comes from the size the
 				// printer returned.
-				ChangeProperty(EmPropertyId.PaperWidth, w);
-				ChangeProperty(EmPropertyId.PaperLength, l);
-				ChangeProperty(EmPropertyId.PaperSize, EmPaperSize.UserDefine);
-				ChangeProperty(EmPropertyId.PaperName, size.PaperName);
+				ChangeProperty(EmPropertyId.PrinterPaperWidth, w);
+				ChangeProperty(EmPropertyId.PrinterPaperLength, l);
+				ChangeProperty(EmPropertyId.PrinterPaperSize, EmPaperSize.User);
+				ChangeProperty(EmPropertyId.PrinterPaperName, size.PaperName);
 				// This compares by reference, unlike the name comparison the setters use.
 				if (this.view != null && this.view.Printer == this)
 				{

@@ -161,7 +161,7 @@ namespace Alvovia.CnView
 		public CnView()
 		{
 			InitializeComponent();
-			this.viewCtl = new ViewControl(EmPrintMode.EmbedOnly);
+			this.viewCtl = new ViewControl(EmPrintMode.DocumentDefault);
 			this.panel1.Controls.Add(this.viewCtl);
 			this.viewCtl.Dock = DockStyle.Fill;
 			this.viewCtl.PrintingStatus += new Alvovia.CxCommon.Control.View.ViewControl.PrintingStatusEventHandler(this.ViewControl_PrintingStatus);
@@ -1442,7 +1442,7 @@ namespace Alvovia.CnView
 				// docOpened stays false and the caller gets IdCancel instead of an error.
 				if ( viewCtl.DocumentIO == null ) return ConError.IdCancel;
 				docOpened = true;
-				if ( viewCtl.PageDisplay == EmPageDisplay.Single)
+				if ( viewCtl.PageDisplay == EmPageDisplay.SinglePage)
 				{
 					switch( this.ViewScaleMode )
 					{
@@ -1782,11 +1782,11 @@ namespace Alvovia.CnView
 				EmPrintError retError   = viewCtl.PrintOut(false);
 				switch( retError )
 				{
-					case  EmPrintError.ErrUserCancel:
+					case  EmPrintError.Cancel:
 						return ConError.ErrUserCancel;
-					case  EmPrintError.ErrNoPrintPages:
+					case  EmPrintError.NoPrintPages:
 						return ConError.ErrNoPrintPages;
-					case  EmPrintError.ErrObjectDraw:
+					case  EmPrintError.ObjectDraw:
 						return ConError.ErrObjectDraw;
 				}
 			}
@@ -2029,12 +2029,12 @@ namespace Alvovia.CnView
 					sb.Append(" (");
 					// The paper size is shown in millimetres in Japanese and in inches otherwise,
 					// whatever the control's Unit setting is.
-					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperWidth, EmUnit.U_Mm));
+					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperWidth, EmUnit.Mm));
 					sb.Append("×");
-					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperLength, EmUnit.U_Mm));
+					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperLength, EmUnit.Mm));
 					sb.Append("mm");
 					sb.Append("：");
-					sb.Append((fed.PageList[0].Orientation == EmOrientation.Portrait) ? "縦" : "横");
+					sb.Append((fed.PageList[0].Orientation == EmOrientation.Vertical) ? "縦" : "横");
 					sb.Append(")");
 				}
 				else
@@ -2043,9 +2043,9 @@ namespace Alvovia.CnView
 						+ "/" + viewCtl.DocumentIO.AllPages.ToString();
 					sb.Append(viewCtl.GetPaperName());
 					sb.Append(" (");
-					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperWidth, EmUnit.U_Inch));
+					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperWidth, EmUnit.Inch));
 					sb.Append(" x ");
-					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperLength, EmUnit.U_Inch));
+					sb.Append(this.ConvTwipsToUnit(fed.PageList[0].PaperLength, EmUnit.Inch));
 					sb.Append(" inch");
 					sb.Append(" : ");
 					sb.Append(fed.PageList[0].Orientation.ToString());
@@ -2174,7 +2174,7 @@ namespace Alvovia.CnView
 			// just reached.
 			ViewScaleMode = ViewScaleMode;
 
-			if ( this.viewCtl.PageDisplay != EmPageDisplay.Single) viewCtl.Refresh();
+			if ( this.viewCtl.PageDisplay != EmPageDisplay.SinglePage) viewCtl.Refresh();
 
 			UpdatePageInfo();
 			this.Cursor = Cursors.Default;
@@ -2275,17 +2275,17 @@ namespace Alvovia.CnView
 			if ( sender == this.btScaleWhole )
 			{
 				scale = viewCtl.GetWholeScale();
-				viewCtl.ViewScaleMode = EmScaleMode.Whole;
+				viewCtl.ViewScaleMode = EmScaleMode.FitToWhole;
 			}
 			else if ( sender == this.btScaleHeight )
 			{
 				scale = viewCtl.GetHeightScale();
-				viewCtl.ViewScaleMode = EmScaleMode.Height;
+				viewCtl.ViewScaleMode = EmScaleMode.FitToHeight;
 			}
 			else 
 			{
 				scale = viewCtl.GetWidthScale();
-				viewCtl.ViewScaleMode = EmScaleMode.Width;
+				viewCtl.ViewScaleMode = EmScaleMode.FitToWidth;
 			}
 			statusMessage.Text = "";
 			SetCmbScale(scale.ToString());
@@ -2426,7 +2426,7 @@ namespace Alvovia.CnView
 		{
 			#region Changed
 			this.plMain.Enabled = docOpened;
-			if ( docOpened && this.viewCtl.PageDisplay != EmPageDisplay.Single )
+			if ( docOpened && this.viewCtl.PageDisplay != EmPageDisplay.SinglePage )
 				this.plScale.Enabled = false;
 			else
 				this.plScale.Enabled = docOpened;
@@ -2509,13 +2509,13 @@ namespace Alvovia.CnView
 				int scale = viewCtl.GetScale();
 				switch( viewCtl.ViewScaleMode )
 				{
-					case EmScaleMode.Whole :
+					case EmScaleMode.FitToWhole :
 						scale = viewCtl.GetWholeScale();
 						break;
-					case EmScaleMode.Height :
+					case EmScaleMode.FitToHeight :
 						scale = viewCtl.GetHeightScale();
 						break;
-					case EmScaleMode.Width :
+					case EmScaleMode.FitToWidth :
 						scale = viewCtl.GetWidthScale();
 						break;
 				}
@@ -2599,7 +2599,7 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvTwipsToUnit(long twips)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
 			return unitConv.GetTwipsToUnit(twips, thisUnit, true);
 		}
@@ -2611,7 +2611,7 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvUnitToTwips(long unitValue)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
 			return unitConv.GetUnitToTwips((double)unitValue, thisUnit, true);
 		}
@@ -2623,9 +2623,9 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvMm10ToUnit(long mm10)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
-			return unitConv.GetUnitToUnit(thisUnit, mm10, EmUnit.U_Mm10);
+			return unitConv.GetUnitToUnit(thisUnit, mm10, EmUnit.Mm10);
 		}
 
 		/// <summary>
@@ -2635,9 +2635,9 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvUnitToMm10(long unitValue)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
-			return unitConv.GetUnitToUnit(EmUnit.U_Mm10, unitValue, thisUnit);
+			return unitConv.GetUnitToUnit(EmUnit.Mm10, unitValue, thisUnit);
 		}
 
 		/// <summary>
@@ -2647,9 +2647,9 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvInch100ToUnit(long inch100)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
-			return unitConv.GetUnitToUnit(thisUnit, inch100, EmUnit.U_Inch100);
+			return unitConv.GetUnitToUnit(thisUnit, inch100, EmUnit.Inch100);
 		}
 
 		/// <summary>
@@ -2659,9 +2659,9 @@ namespace Alvovia.CnView
 		/// <returns></returns>
 		internal long ConvUnitToInch100(long unitValue)
 		{
-			EmUnit thisUnit = EmUnit.U_Twips;
+			EmUnit thisUnit = EmUnit.Twips;
 			thisUnit = EnumConv.EnumToUnit(this.unit);
-			return unitConv.GetUnitToUnit(EmUnit.U_Inch100, unitValue, thisUnit);
+			return unitConv.GetUnitToUnit(EmUnit.Inch100, unitValue, thisUnit);
 		}
 
 		private long ConvTwipsToUnit(long twips, EmUnit unit)
@@ -2686,29 +2686,29 @@ namespace Alvovia.CnView
 			if (this.statusMsg == null)
 				this.statusMsg = new Alvovia.CxCommon.Util.StringTable(CnView.STATUS_TABLE_VIEW);
 			if ( sender == btnPrint )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PrintBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.Print.ToString() );
 			else if ( sender == btnPageSetUp )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PageSetupBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PageSetUp.ToString() );
 			else if ( sender == txtPostion )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PageNoBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.Position.ToString() );
 			else if ( sender == btnTop )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.TopBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.FirstPage.ToString() );
 			else if ( sender == btnPrev )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PrevBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.PrevPage.ToString() );
 			else if ( sender == btnNext )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.NextBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.NextPage.ToString() );
 			else if ( sender == btnLast )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.LastBtn.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.LastPage.ToString() );
 			else if ( sender == cmbScale )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.ScaleCmb.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.Scale.ToString() );
 			else if ( sender == btScaleHeight )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.ScaleHeightOpt.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.FitHeight.ToString() );
 			else if ( sender == btScaleWidth )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.ScaleWidthOpt.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.FitWidth.ToString() );
 			else if ( sender == this.btScaleWhole )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.ScaleWholeOpt.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.Whole.ToString() );
 			else if ( sender == this.btnSearch )
-				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.Search.ToString() );
+				statusMessage.Text = this.statusMsg.GetString(CnView.STATUS_MASSAGE_VIEW + Alvovia.CxCommon.Control.View.EmSelectBotton.SearchString.ToString() );
 			#endregion
 		}
 		#endregion
@@ -2735,13 +2735,13 @@ namespace Alvovia.CnView
 			this.btScaleWhole.Checked = false;
 			switch ( viewCtl.ViewScaleMode )
 			{
-				case EmScaleMode.Whole :
+				case EmScaleMode.FitToWhole :
 					this.btScaleWhole.Checked = true;
 					break;
-				case EmScaleMode.Width :
+				case EmScaleMode.FitToWidth :
 					this.btScaleWidth.Checked = true;
 					break;
-				case EmScaleMode.Height :
+				case EmScaleMode.FitToHeight :
 					this.btScaleHeight.Checked = true;
 					break;
 			}
@@ -2799,22 +2799,22 @@ namespace Alvovia.CnView
 		{
 			if (this.viewCtl != null)
 			{
-				// The view switches to redraw mode before rotating, so the fit buttons are all
+				// The view switches to a fixed scale before rotating, so the fit buttons are all
 				// cleared by btnScaleCheck.
-				this.viewCtl.ViewScaleMode = EmScaleMode.ReDraw;
+				this.viewCtl.ViewScaleMode = EmScaleMode.Value;
 				switch (this.viewCtl.Angle)
 				{
-					case EmAngle.None:
-						this.viewCtl.Angle = EmAngle.Clock90;
+					case EmAngle.Angle0:
+						this.viewCtl.Angle = EmAngle.Angle90;
 						break;
-					case EmAngle.Clock90:
-						this.viewCtl.Angle = EmAngle.Clock180;
+					case EmAngle.Angle90:
+						this.viewCtl.Angle = EmAngle.Angle180;
 						break;
-					case EmAngle.Clock180:
-						this.viewCtl.Angle = EmAngle.Clock270;
+					case EmAngle.Angle180:
+						this.viewCtl.Angle = EmAngle.Angle270;
 						break;
-					case EmAngle.Clock270:
-						this.viewCtl.Angle = EmAngle.None;
+					case EmAngle.Angle270:
+						this.viewCtl.Angle = EmAngle.Angle0;
 						break;
 				}
 				btnScaleCheck();
@@ -2833,20 +2833,20 @@ namespace Alvovia.CnView
 		{
 			if (this.viewCtl != null)
 			{
-				this.viewCtl.ViewScaleMode = EmScaleMode.ReDraw;
+				this.viewCtl.ViewScaleMode = EmScaleMode.Value;
 				switch (this.viewCtl.Angle)
 				{
-					case EmAngle.None:
-						this.viewCtl.Angle = EmAngle.Clock270;
+					case EmAngle.Angle0:
+						this.viewCtl.Angle = EmAngle.Angle270;
 						break;
-					case EmAngle.Clock90:
-						this.viewCtl.Angle = EmAngle.None;
+					case EmAngle.Angle90:
+						this.viewCtl.Angle = EmAngle.Angle0;
 						break;
-					case EmAngle.Clock180:
-						this.viewCtl.Angle = EmAngle.Clock90;
+					case EmAngle.Angle180:
+						this.viewCtl.Angle = EmAngle.Angle90;
 						break;
-					case EmAngle.Clock270:
-						this.viewCtl.Angle = EmAngle.Clock180;
+					case EmAngle.Angle270:
+						this.viewCtl.Angle = EmAngle.Angle180;
 						break;
 				}
 				btnScaleCheck();
@@ -2955,7 +2955,7 @@ namespace Alvovia.CnView
 			if ( this.treeView.SelectedNode.ImageIndex == DOCUMENT_IMAGE_PRINT_OK || 
 				this.treeView.SelectedNode.ImageIndex == DOCUMENT_IMAGE_PRINT_NO )
 			{
-				if ( this.viewCtl.PageDisplay == EmPageDisplay.Face )
+				if ( this.viewCtl.PageDisplay == EmPageDisplay.TwoUp )
 				{
 					int oldDispPage = this.viewCtl.ViewIndex;
 					this.viewCtl.SetViewIndex(this.treeView.SelectedNode.Index);
@@ -3129,7 +3129,7 @@ namespace Alvovia.CnView
 					this.PrintMode = EnumConv.PrintModeToEnum(viewCtl.PrintMode);
 
 					SetPrintScale();
-					if ( viewCtl.PageDisplay == EmPageDisplay.Single )
+					if ( viewCtl.PageDisplay == EmPageDisplay.SinglePage )
 						viewCtl.ViewIndex = viewCtl.ViewIndex;
 					SetStatusBar();
 				}

@@ -64,7 +64,7 @@ namespace Alvovia.CnView {
 		/// </summary>
 		internal static ConColorMode ColorModeToEnum(Alvovia.CxCommon.Fed.EmColorMode colorMode) {
 			switch(colorMode) {
-			case Alvovia.CxCommon.Fed.EmColorMode.Monochrome:
+			case Alvovia.CxCommon.Fed.EmColorMode.MonoChrome:
 				return ConColorMode.Monochrome;
 			case Alvovia.CxCommon.Fed.EmColorMode.Color:
 				return ConColorMode.Color;
@@ -77,7 +77,7 @@ namespace Alvovia.CnView {
 		internal static Alvovia.CxCommon.Fed.EmColorMode EnumToColorMode(ConColorMode colorMode) {
 			switch(colorMode) {
 			case ConColorMode.Monochrome:
-				return Alvovia.CxCommon.Fed.EmColorMode.Monochrome;
+				return Alvovia.CxCommon.Fed.EmColorMode.MonoChrome;
 			case ConColorMode.Color:
 				return Alvovia.CxCommon.Fed.EmColorMode.Color;
 			}
