@@ -52,7 +52,6 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 		/// </summary>
 		public bool ShowContextEnable
 		{
-			get { return showContextEnable; }
 			set { showContextEnable = value; }
 		}
 
