@@ -287,5 +287,9 @@ namespace Alvovia.CxCommon.Change
 		/// change.
 		/// </summary>
 		BarDataWithCheckDigits = 251,
+		/// <summary>
+		/// プリンタの能力（PrintDocument を作らずに読むプロパティ）
+		/// </summary>
+		IPropCapabilities = 252,
 	}
 }
