@@ -136,10 +136,11 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 		{
 			foreach (Entry entry in entries)
 			{
+				// Hidden buttons are skipped by the tab order anyway, so only the bar counts here.
 				bool stop = entry.Shown && entry.Panel.Enabled;
 				foreach (System.Windows.Forms.Control c in entry.Panel.Controls)
 				{
-					c.TabStop = stop && c.Visible;
+					c.TabStop = stop;
 				}
 			}
 		}

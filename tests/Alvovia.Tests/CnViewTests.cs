@@ -1,0 +1,93 @@
+using System;
+using System.Drawing;
+using System.IO;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Alvovia.Tests
+{
+    // Inside the namespace, so that these names win over the namespaces Alvovia.CnDraw/CnView.
+    using CnDraw = Alvovia.CnDraw.CnDraw;
+    using CnForm = Alvovia.CnDraw.CnForm;
+    using CnFileOutJob = Alvovia.CnDraw.CnFileOutJob;
+    using CnTextField = Alvovia.CnDraw.Object.CnTextField;
+    using ConFileType = Alvovia.CnDraw.Constants.ConFileType;
+    using CnView = Alvovia.CnView.CnView;
+    using ConError = Alvovia.CnView.ConError;
+    using SearchDialog = Alvovia.CxCommon.Control.SearchDialog;
+
+    public class CnViewTests
+    {
+        /// <summary>The folder the program ships its report forms in (004_BRITETIX/src/data).</summary>
+        private static string FormFolder()
+        {
+            DirectoryInfo dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
+            while (!Directory.Exists(Path.Combine(dir.FullName, "004_BRITETIX")))
+                dir = dir.Parent;
+            return Path.Combine(dir.FullName, "004_BRITETIX", "src", "data");
+        }
+
+        [Fact]
+        public void ViewerPagesAndFindsInADocumentWrittenThroughCnDraw()
+        {
+            // Two sheets of Form1, named Alpha and Beta, go into one binary document, as the
+            // report does before the result screen shows it.
+            string dir = Path.Combine(Path.GetTempPath(), "cnview-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            CnDraw draw = new CnDraw();
+            draw.FormPath = FormFolder();
+            draw.DocumentPath = dir;
+            draw.WorkPath = dir;
+            CnFileOutJob job = new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi");
+            job.Start(draw);
+            CnForm form = CnForm.Open(draw, "Form1.cfx");
+            foreach (string name in new[] { "Alpha", "Beta" })
+            {
+                ((CnTextField)form.CnFields["BAS1-Name"]).Text = name;
+                form.PrintOut();
+            }
+            job.End();
+            form.Close();
+            draw.Dispose();
+
+            using (Form host = new Form())
+            {
+                host.Size = new Size(800, 600);
+                CnView view = new CnView();
+                view.Dock = DockStyle.Fill;
+                host.Controls.Add(view);
+                host.Show();
+                Application.DoEvents();
+
+                Assert.Equal(ConError.NoError, view.OpenDocument(Path.Combine(dir, "CnDoc.rsi")));
+                Assert.Equal(1, view.Page);
+                Assert.Equal(ConError.NoError, view.NextPage());
+                Assert.Equal(2, view.Page);
+
+                // With no word yet, FindNext opens the search dialog: the user types the word and
+                // closes it; the next FindNext then goes to the hit on page 1.
+                Timer user = new Timer();
+                user.Interval = 200;
+                user.Tick += delegate
+                {
+                    foreach (Form f in Application.OpenForms)
+                    {
+                        if (f is SearchDialog)
+                        {
+                            user.Stop();
+                            f.Controls.Find("findString", true)[0].Text = "Alpha";
+                            f.Close();
+                            return;
+                        }
+                    }
+                };
+                user.Start();
+                Assert.Equal(ConError.NoError, view.FindNext());
+                Assert.Equal(ConError.NoError, view.FindNext());
+                Assert.Equal(1, view.Page);
+                view.CloseDocument();
+            }
+            Directory.Delete(dir, true);
+        }
+    }
+}
