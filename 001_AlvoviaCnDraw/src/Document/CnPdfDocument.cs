@@ -489,7 +489,7 @@ namespace Alvovia.CnDraw.Document
             // Only file output needs a destination name; with a stream set, dstPath stays empty.
             if (((CnStreamOutJob)cnJob).Stream == null)
             {
-                long docreate = getFile.CreateDocumentFileName(ref dstPath, documentFileName, documentPath, GetFile.PDF_DOCUMENT_EXT);
+                long docreate = getFile.CreateDocumentFileName(out dstPath, documentFileName, documentPath, GetFile.PDF_DOCUMENT_EXT);
                 // -3 means the directory could not be made or reached, -2 that the file name could
                 // not be made.
                 if (docreate == -3)

@@ -129,7 +129,7 @@ namespace Alvovia.CnDraw.Document
             {
                 // Unlike the PDF document, a -2 result is not checked here; StartJob reports a
                 // creation failure instead.
-                long docreate = getFile.CreateDocumentFileName(ref dstPath, documentFileName, documentPath, GetFile.XML_DOCUMENT_EXT);
+                long docreate = getFile.CreateDocumentFileName(out dstPath, documentFileName, documentPath, GetFile.XML_DOCUMENT_EXT);
                 if (docreate == -3)
                 {
                     CoReports.WriteLogMethod(2, documentPath, new CnException("Alvovia.CnDraw.Error.Directory" /*ディレクトリを作成できません。あるいは、ディレクトリアクセスが出来ません。*/));

@@ -1,0 +1,60 @@
+using System.IO;
+using Alvovia.CxCommon.PdfFile.Lib;
+
+namespace Alvovia.CxCommon.Util.Zlib
+{
+	/// <summary>
+	/// PDF ストリームを zlib (Flate) 形式で圧縮するクラス
+	/// </summary>
+	/// <remarks>
+	/// BeginCompression から EndCompression までに渡されたデータを1つの zlib データに圧縮し、
+	/// Close で PdfWriter に書き込みます。同じインスタンスを次の圧縮区間にも使います。
+	/// </remarks>
+	internal class ZlibCompress : Compress
+	{
+		private PdfControl control;
+		private PdfWriter writer;
+		private MemoryStream buffer;
+		private ZOutputStream zout;
+
+		public ZlibCompress(PdfControl control, PdfWriter writer)
+		{
+			this.control = control;
+			this.writer = writer;
+		}
+
+		/// <summary>
+		/// データを圧縮する
+		/// </summary>
+		public override void Deflate(byte[] data, uint length)
+		{
+			if (zout == null)
+			{
+				buffer = new MemoryStream();
+				zout = new ZOutputStream(buffer, zlibConst.Z_DEFAULT_COMPRESSION);
+			}
+			zout.Write(data, 0, (int)length);
+		}
+
+		/// <summary>
+		/// 圧縮を終了し、圧縮したデータを PdfWriter に書き込む
+		/// </summary>
+		/// <returns>
+		/// PdfWriter のサイズにまだ加えていないバイト数。圧縮データは WriteBinary で書き込み
+		/// (暗号化中は暗号化され)、そのサイズは PdfWriter が数えるので 0 です。
+		/// </returns>
+		public override uint Close()
+		{
+			if (zout == null)
+			{
+				Deflate(new byte[0], 0);
+			}
+			zout.Close();
+			byte[] data = buffer.ToArray();
+			zout = null;
+			buffer = null;
+			writer.WriteBinary(data, data.Length);
+			return 0;
+		}
+	}
+}
