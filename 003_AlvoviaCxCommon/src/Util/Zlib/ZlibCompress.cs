@@ -39,10 +39,7 @@ namespace Alvovia.CxCommon.Util.Zlib
 		/// <summary>
 		/// 圧縮を終了し、圧縮したデータを PdfWriter に書き込む
 		/// </summary>
-		/// <returns>
-		/// PdfWriter のサイズにまだ加えていないバイト数。圧縮データは WriteBinary で書き込み
-		/// (暗号化中は暗号化され)、そのサイズは PdfWriter が数えるので 0 です。
-		/// </returns>
+		/// <returns>書き込んだバイト数 (暗号化中は暗号化後のバイト数)</returns>
 		public override uint Close()
 		{
 			if (zout == null)
@@ -53,8 +50,10 @@ namespace Alvovia.CxCommon.Util.Zlib
 			byte[] data = buffer.ToArray();
 			zout = null;
 			buffer = null;
+			// WriteBinary encrypts the data while a key is set; the size it reports is what went out.
+			uint start = writer.GetSize();
 			writer.WriteBinary(data, data.Length);
-			return 0;
+			return writer.GetSize() - start;
 		}
 	}
 }
