@@ -25,37 +25,17 @@ namespace Alvovia.Tests
         // A form in the XML form format: one page, the layer the program looks up by name, and
         // one text field.
         private const string FORM = @"<?xml version=""1.0"" encoding=""utf-8""?>
-<CoReportsForm>
-  <PrinterHeader></PrinterHeader>
-  <Form Name=""TestForm"" Version=""1"">
-    <Flag>0</Flag>
-    <Information>
-      <PaperSize>9</PaperSize>
-      <Orientation>1</Orientation>
-    </Information>
-    <Fonts>
-      <Font No=""1"" Name=""IPAGothic""></Font>
-    </Fonts>
-    <Pages>
-      <Page No=""1"">
-        <Layers>
-          <Layer Name=""ステップベース"">
-            <Objects>
-              <LabelField>
-                <Name>Field1</Name>
-                <Start X=""1440"" Y=""1440"" />
-                <Size Width=""7200"" Height=""720"" />
-                <FontHankaku /><No>1</No>
-                <FontZenkaku /><No>1</No>
-                <Text>見本</Text>
-              </LabelField>
-            </Objects>
-          </Layer>
-        </Layers>
-      </Page>
-    </Pages>
-  </Form>
-</CoReportsForm>
+<CoRSForm>
+<Form Version=""1, 0, 0, 0"" Name=""TestForm""><Flag>0</Flag></Form>
+<Fonts><Font No=""0"" Name=""IPAGothic""></Font></Fonts>
+<Pages><Page No=""1""><PaperSize>9</PaperSize><Orientation>1</Orientation><Size Width=""11906"" Height=""16838""/>
+<Layers>
+<Layer Name=""ステップベース""><Objects>
+<TextField><Name>Field1</Name><Start X=""680"" Y=""680""/><Size Width=""2580"" Height=""283""/><FontZenkaku/><FontSize Height=""900""/><FontHankaku/><FontSize Height=""900""/><TextData>見本</TextData></TextField>
+</Objects></Layer>
+</Layers>
+</Page></Pages>
+</CoRSForm>
 ";
 
         private readonly string dir;
