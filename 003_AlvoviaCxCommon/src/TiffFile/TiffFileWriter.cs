@@ -513,7 +513,10 @@ namespace Alvovia.CxCommon.TiffFile
                 //汎用タグデータ形式を抽出する
                 Assembly thisExe = System.Reflection.Assembly.GetExecutingAssembly();
                 System.IO.Stream file = thisExe.GetManifestResourceStream("Alvovia.CxCommon.res.Dummy.jpg");
-                Bitmap bitmap = new Bitmap(file);
+                // libgdiplus reads the EXIF items only when the JPEG is loaded from a file path.
+                string dummyFile = Path.GetTempFileName();
+                using (FileStream dummy = File.Create(dummyFile)) { file.CopyTo(dummy); }
+                Bitmap bitmap = new Bitmap(dummyFile);
                 propItems = new PropertyItem[5];
 
                 //PropItemの新規格納用
@@ -570,6 +573,7 @@ namespace Alvovia.CxCommon.TiffFile
 
                 //メモリの解放
                 bitmap.Dispose();
+                File.Delete(dummyFile);
             }
             #endregion
 

@@ -1,10 +1,7 @@
-// SKELETON: bodies to be written (area D)
-using System;
-
 namespace Alvovia.CxCommon.PdfFile.Lib.Ttf
 {
 	/// <summary>
-	///		水平メトリクス
+	///		水平メトリクス (hmtx テーブルの1グリフ分)
 	/// </summary>
 	internal class HorizontalMetrics
 	{
