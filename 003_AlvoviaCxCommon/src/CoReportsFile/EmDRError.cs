@@ -1,4 +1,3 @@
-// SKELETON: bodies to be written (area C)
 using System;
 
 namespace Alvovia.CxCommon.CoReportsFile

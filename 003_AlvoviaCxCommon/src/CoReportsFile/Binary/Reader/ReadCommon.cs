@@ -212,6 +212,64 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 			return true;
 		}
 
+		/// <summary>
+		/// 識別子と長さを持つ区画を読み込む (Writer.WriteCommon.SectionWrite の逆)
+		/// </summary>
+		/// <param name="id">区画の識別子</param>
+		/// <param name="body">区画の中身の読み込み処理</param>
+		/// <returns>識別子と長さが正しく読めた時true</returns>
+		protected bool SectionRead(EmBinaryDocInfoID id, Action<int> body)
+		{
+			if (reader.BaseStream.Length - reader.BaseStream.Position < 8 || NumericReadUint() != (int)id)
+			{
+				return false;
+			}
+			int start = readSize;
+			int size = NumericReadUint();
+			try
+			{
+				body(size);
+			}
+			catch (EndOfStreamException)
+			{
+				return false;
+			}
+			return CheckReadSize(readSize - start, size);
+		}
+
+		/// <summary>
+		/// インデックスのレコード数とデータを読み込む
+		/// </summary>
+		/// <param name="index">インデックス情報</param>
+		protected void IndexDataRead(ref IndexInfo index)
+		{
+			index.recordCount = NumericReadUint();
+			index.dataList = new System.Collections.Generic.List<IndexData>();
+			for (int i = 0; i < index.recordCount; i++)
+			{
+				IndexData data = new IndexData();
+				data.no = NumericReadUint();
+				data.pointer = NumericReadUint();
+				data.size = NumericReadUint();
+				index.dataList.Add(data);
+			}
+		}
+
+		/// <summary>
+		/// バイト列を読み込みます。
+		/// </summary>
+		/// <param name="length">バイト数</param>
+		/// <returns>読み込んだバイト列</returns>
+		protected byte[] BytesRead(int length)
+		{
+			if (length < 0 || length > reader.BaseStream.Length - reader.BaseStream.Position)
+			{
+				throw new EndOfStreamException();
+			}
+			readSize += length;
+			return reader.ReadBytes(length);
+		}
+
 		//	変換用
 		private byte[] bytes8 = new byte[8];
 		private byte[] bytes2 = new byte[2];
