@@ -14,8 +14,8 @@ namespace Alvovia.CxCommon.CoReportsFile
 	{
 		/// <summary>画像の解像度</summary>
 		private const int RESOLUTION = 96;
-		/// <summary>1インチのtwip数</summary>
-		private const int TWIPS_PER_INCH = 1440;
+		/// <summary>1インチの長さ (帳票内部の単位)</summary>
+		private const int TWIPS_PER_INCH = 1440000;
 
 		public Thumbnail()
 		{
