@@ -1,5 +1,6 @@
 using System;
 using System.Collections;
+using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
 using Alvovia.CxCommon.Change;
@@ -16,6 +17,9 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 	{
 		/// <summary>プロパティ番号の変換</summary>
 		private ConvertPropertyId convert = new ConvertPropertyId();
+
+		/// <summary>読み込み中のページのレイヤー (キー：読み込み前のレイヤー番号)</summary>
+		private Dictionary<int, CxLayer> pageLayers = new Dictionary<int, CxLayer>();
 
 		/// <summary>
 		/// コンストラクタ
@@ -120,6 +124,12 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 			{
 				ReadError();
 			}
+			// Layers are looked up by the numbers they had before any change reorders them.
+			pageLayers.Clear();
+			foreach (CxLayer layer in fed.PageList[0].LayerList)
+			{
+				pageLayers[layer.Index] = layer;
+			}
 			try
 			{
 				foreach (IndexData data in index.dataList)
@@ -162,7 +172,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 					count = NumericReadUint();
 					for (int i = 0; i < count; i++)
 					{
-						CxLayer layer = FindLayer(fed, NumericReadUint());
+						CxLayer layer = FindLayer(NumericReadUint());
 						ChangesRead(type, layer, fed, renewal == null ? null : renewal.LayersList);
 					}
 					break;
@@ -183,7 +193,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 					break;
 				case EmBinaryUpdateType.Draw:
 					int layerIndex = NumericReadUint();
-					CxLayer drawLayer = FindLayer(fed, layerIndex);
+					CxLayer drawLayer = FindLayer(layerIndex);
 					if (drawLayer == null)
 					{
 						throw new InvalidDataException();
@@ -319,16 +329,11 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 		/// <summary>
 		/// 1ページ目の指定番号のレイヤーを探します。
 		/// </summary>
-		private CxLayer FindLayer(CxFedObject fed, int index)
+		private CxLayer FindLayer(int index)
 		{
-			foreach (CxLayer layer in fed.PageList[0].LayerList)
-			{
-				if (layer.Index == index)
-				{
-					return layer;
-				}
-			}
-			return null;
+			CxLayer layer;
+			pageLayers.TryGetValue(index, out layer);
+			return layer;
 		}
 
 		/// <summary>
