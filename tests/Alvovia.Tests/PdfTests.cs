@@ -3,6 +3,11 @@ using System.Diagnostics;
 using System.Drawing;
 using System.IO;
 using System.Linq;
+using System.Text;
+using Alvovia.CnDraw;
+using Alvovia.CnDraw.Constants;
+using Alvovia.CnDraw.Document;
+using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.PdfFile;
 using Alvovia.CxCommon.PdfFile.Lib;
@@ -13,8 +18,27 @@ using Xunit;
 
 namespace Alvovia.Tests
 {
+    using CnDraw = Alvovia.CnDraw.CnDraw;
+
     public class PdfTests : IDisposable
     {
+        // A one-page form (lengths in 1/1000 twip): a text field, a line and a box.
+        private const string FORM = @"<?xml version=""1.0"" encoding=""utf-8""?>
+<CoRSForm>
+<Form Version=""1, 0, 0, 0"" Name=""PdfForm""><Flag>0</Flag></Form>
+<Fonts><Font No=""0"" Name=""ＭＳ ゴシック""></Font></Fonts>
+<Pages><Page No=""1""><PaperSize>9</PaperSize><Orientation>1</Orientation><Size Width=""11905512"" Height=""16837795""/>
+<Layers>
+<Layer Name=""帳票""><Objects>
+<TextField><Name>Title</Name><Start X=""1440000"" Y=""1440000""/><Size Width=""7200000"" Height=""576000""/><FontZenkaku/><FontSize Height=""1200""/><FontHankaku/><FontSize Height=""1200""/></TextField>
+<Line><Name>Rule</Name><Start X=""1440000"" Y=""2160000""/><End X=""8640000"" Y=""2160000""/><LineStyle>1</LineStyle><LineWidth>20000</LineWidth></Line>
+<Box><Name>Frame</Name><Start X=""1440000"" Y=""2880000""/><Size Width=""7200000"" Height=""1440000""/><LineStyle>1</LineStyle><LineWidth>20000</LineWidth></Box>
+</Objects></Layer>
+</Layers>
+</Page></Pages>
+</CoRSForm>
+";
+
         private const string IPA_GOTHIC = "/usr/share/fonts/opentype/ipafont-gothic/ipag.ttf";
         private readonly string dir = Path.Combine(Path.GetTempPath(), "pdftest" + Path.GetRandomFileName());
 
@@ -44,6 +68,43 @@ namespace Alvovia.Tests
                 exitCode = process.ExitCode;
                 return output;
             }
+        }
+
+        [Fact]
+        public void FilledFormIsWrittenAsPasswordProtectedPdfWithReadableJapaneseText()
+        {
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM, Encoding.UTF8);
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.FormPath = dir;
+                draw.DocumentPath = dir;
+                draw.WorkPath = dir;
+                CnForm form = CnForm.Open(draw, "Form1.cfx");
+                ((CnTextField)form.CnFields["Title"]).Text = "モーター選定結果";
+
+                CnFileOutJob job = new CnFileOutJob(ConFileType.Pdf, "Report.pdf");
+                CnPdfDocument pdf = (CnPdfDocument)job.Document;
+                pdf.SecurityPassword = "owner";
+                pdf.OpenPassword = "user";
+                draw.StartJob(job);
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+            }
+
+            string file = Directory.GetFiles(dir, "Report*.pdf").Single();
+            int exit;
+            Assert.Contains("Incorrect password", Run("pdfinfo", file, out exit));
+            Assert.NotEqual(0, exit);
+            Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-upw user " + file, out exit));
+            Assert.Contains("モーター選定結果", Run("pdftotext", "-upw user " + file + " -", out exit));
+            // The line and the box are stroked paths in the page's content.
+            string qdf = Path.Combine(dir, "qdf.pdf");
+            Run("qpdf", "--password=user --decrypt --qdf --object-streams=disable " + file + " " + qdf, out exit);
+            Assert.Equal(0, exit);
+            string content = File.ReadAllText(qdf, Encoding.GetEncoding("iso-8859-1"));
+            Assert.Matches(@"\n72 ([\d.]+) m 432 \1 l S", content);
+            Assert.Matches(@"\n72 [\d.]+ 360 72 re\s+S", content);
         }
 
         [Theory]
