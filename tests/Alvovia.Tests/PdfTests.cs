@@ -112,7 +112,7 @@ namespace Alvovia.Tests
         [InlineData((int)EmPdfCrypto.Bit40)]
         [InlineData((int)EmPdfCrypto.Bit128)]
         [InlineData((int)EmPdfCrypto.Aes128bit)]
-        public void PdfLayerWritesJapaneseTextAndShapesAndEncryptsWithTheOpenPassword(int cryptoType)
+        public void EachEncryptionRevisionOpensWithTheUserPasswordOnly(int cryptoType)
         {
             string file = Path.Combine(dir, "layer.pdf");
             var control = new PdfControl();
@@ -156,6 +156,71 @@ namespace Alvovia.Tests
                 Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-upw user " + file, out exit));
                 Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-opw owner " + file, out exit));
             }
+        }
+
+        [Theory]
+        [InlineData((int)EmPdfCrypto.Bit40, "638b4c71ee")]
+        [InlineData((int)EmPdfCrypto.Bit128, "9db0b9595ad98bfd4fd88ab1f0ef9734")]
+        public void SecurityHandlerDerivesTheDocumentKeyOfThePdfSpecification(int type, string key)
+        {
+            // Expected keys from an independent implementation of the standard security handler
+            // (owner "owner", user "user", printing and copying allowed, file ID 00..0f).
+            var control = new PdfControl();
+            control.Open(Path.Combine(dir, "key.pdf"), dir);
+            var info = new CryptoInfo(control);
+            info.SetOwnerPassword("owner");
+            info.SetUserPassword("user");
+            info.SetCryptoType((EmPdfCrypto)type);
+            info.SetAccessAuthority((int)(EmPdfAccess.Printing | EmPdfAccess.TextGraphicsCopy));
+            info.SetDigest(Enumerable.Range(0, 16).Select(i => (byte)i).ToArray());
+            Assert.Equal(key, string.Concat(info.CreateCryptoKey().Select(b => b.ToString("x2"))));
+            control.Abort();
+        }
+
+        [Fact]
+        public void JapaneseCharactersMapToAdobeJapan1Cids()
+        {
+            var horizontal = new UniJIS_UCS2_H();
+            Assert.Equal(3284u, horizontal.GetCID('日'));
+            Assert.Equal(843u, horizontal.GetCID('あ'));
+            Assert.Equal(34u, horizontal.GetCID('A'));
+            Assert.Equal(1u, horizontal.GetCID('\n'));
+            Assert.Equal(0u, horizontal.GetCID(0xe000));      // private use: not in the collection
+            var vertical = new UniJIS_UCS2_V();
+            Assert.Equal(7899u, vertical.GetCID('（'));        // vertical form
+            Assert.Equal(3284u, vertical.GetCID('日'));        // falls back to the horizontal map
+        }
+
+        [Fact]
+        public void VerticalFontSubsetHoldsTheVerticalGlyphsWithTheirMetrics()
+        {
+            var control = new PdfControl();
+            control.Open(Path.Combine(dir, "subset.pdf"), dir);
+            var font = new PdfFont(control, "@IPAGothic", 0, true);
+            int[] glyphs = { 0, 429, 3039 };                   // .notdef, '（', '日' in ipag.ttf
+            string file = Path.Combine(dir, "subset.ttf");
+            File.WriteAllBytes(file, new TTFSubset(font, IPA_GOTHIC, glyphs, true).create(IPA_GOTHIC));
+            control.Abort();
+
+            var original = new TTFReader(IPA_GOTHIC);
+            original.readOffsetTable();
+            int[] vertical = original.GetVerticalSubstitutions(glyphs);
+            Assert.Equal(new[] { 0, 7380, 3039 }, vertical);   // only the bracket has a vertical form
+            var subset = new TTFReader(file);
+            subset.readOffsetTable();
+            for (int i = 0; i < vertical.Length; i++)
+            {
+                Assert.Equal(original.getGlyph(vertical[i]), subset.getGlyph(i));
+                Assert.Equal(original.GetHorizontalMetrics(vertical[i]).advanceWidth, subset.GetHorizontalMetrics(i).advanceWidth);
+            }
+            // head.checkSumAdjustment makes the 32-bit sum of the whole font 0xB1B0AFBA.
+            byte[] bytes = File.ReadAllBytes(file);
+            long sum = 0;
+            for (int i = 0; i < bytes.Length; i += 4)
+            {
+                sum = (sum + ((long)bytes[i] << 24 | (long)bytes[i + 1] << 16 | (long)bytes[i + 2] << 8 | bytes[i + 3])) & 0xffffffffL;
+            }
+            Assert.Equal(0xb1b0afbaL, sum);
         }
     }
 }
