@@ -532,7 +532,8 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		/// </summary>
 		private bool BeginStroke()
 		{
-			if (gd.LineStyle == EmLineStyle.None)
+			// A fully transparent colour paints nothing, as with a GDI+ pen.
+			if (gd.LineStyle == EmLineStyle.None || gd.LineColor.A == 0)
 			{
 				return false;
 			}
@@ -582,6 +583,12 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		private bool BeginFill(long x1, long y1, long x2, long y2)
 		{
 			int pattern = gd.FillPattern;
+			// A fully transparent colour paints nothing, as with a GDI+ brush.
+			Color color = (pattern == PATTERN_BACK) ? gd.BackColor : gd.ForeColor;
+			if (color.A == 0 && pattern < PATTERN_GRADATION)
+			{
+				return false;
+			}
 			if (pattern == PATTERN_SOLID)
 			{
 				Op(ToRgb(gd.ForeColor) + " rg");
