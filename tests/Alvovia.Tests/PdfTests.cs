@@ -49,7 +49,7 @@ namespace Alvovia.Tests
 
         public void Dispose()
         {
-            if (Environment.GetEnvironmentVariable("PDFTEST_KEEP") == null) Directory.Delete(dir, true);
+            Directory.Delete(dir, true);
         }
 
         /// <summary>Runs a poppler/qpdf tool and returns its exit code and output.</summary>
