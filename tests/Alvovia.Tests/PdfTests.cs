@@ -1,0 +1,226 @@
+using System;
+using System.Diagnostics;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Text;
+using Alvovia.CnDraw;
+using Alvovia.CnDraw.Constants;
+using Alvovia.CnDraw.Document;
+using Alvovia.CnDraw.Object;
+using Alvovia.CxCommon.Fed.Object;
+using Alvovia.CxCommon.PdfFile;
+using Alvovia.CxCommon.PdfFile.Lib;
+using Alvovia.CxCommon.PdfFile.Lib.Font;
+using Alvovia.CxCommon.PdfFile.Lib.Ttf;
+using Alvovia.CxCommon.Util;
+using Xunit;
+
+namespace Alvovia.Tests
+{
+    using CnDraw = Alvovia.CnDraw.CnDraw;
+
+    public class PdfTests : IDisposable
+    {
+        // A one-page form (lengths in 1/1000 twip): a text field, a line and a box.
+        private const string FORM = @"<?xml version=""1.0"" encoding=""utf-8""?>
+<CoRSForm>
+<Form Version=""1, 0, 0, 0"" Name=""PdfForm""><Flag>0</Flag></Form>
+<Fonts><Font No=""0"" Name=""ＭＳ ゴシック""></Font></Fonts>
+<Pages><Page No=""1""><PaperSize>9</PaperSize><Orientation>1</Orientation><Size Width=""11905512"" Height=""16837795""/>
+<Layers>
+<Layer Name=""帳票""><Objects>
+<TextField><Name>Title</Name><Start X=""1440000"" Y=""1440000""/><Size Width=""7200000"" Height=""576000""/><FontZenkaku/><FontSize Height=""1200""/><FontHankaku/><FontSize Height=""1200""/></TextField>
+<Line><Name>Rule</Name><Start X=""1440000"" Y=""2160000""/><End X=""8640000"" Y=""2160000""/><LineStyle>1</LineStyle><LineWidth>20000</LineWidth></Line>
+<Box><Name>Frame</Name><Start X=""1440000"" Y=""2880000""/><Size Width=""7200000"" Height=""1440000""/><LineStyle>1</LineStyle><LineWidth>20000</LineWidth></Box>
+</Objects></Layer>
+</Layers>
+</Page></Pages>
+</CoRSForm>
+";
+
+        private const string IPA_GOTHIC = "/usr/share/fonts/opentype/ipafont-gothic/ipag.ttf";
+        private readonly string dir = Path.Combine(Path.GetTempPath(), "pdftest" + Path.GetRandomFileName());
+
+        public PdfTests()
+        {
+            Directory.CreateDirectory(dir);
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(dir, true);
+        }
+
+        /// <summary>Runs a poppler/qpdf tool and returns its exit code and output.</summary>
+        private static string Run(string tool, string arguments, out int exitCode)
+        {
+            var info = new ProcessStartInfo(tool, arguments)
+            {
+                UseShellExecute = false,
+                RedirectStandardOutput = true,
+                RedirectStandardError = true
+            };
+            using (Process process = Process.Start(info))
+            {
+                string output = process.StandardOutput.ReadToEnd() + process.StandardError.ReadToEnd();
+                process.WaitForExit();
+                exitCode = process.ExitCode;
+                return output;
+            }
+        }
+
+        [Fact]
+        public void FilledFormIsWrittenAsPasswordProtectedPdfWithReadableJapaneseText()
+        {
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM, Encoding.UTF8);
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.FormPath = dir;
+                draw.DocumentPath = dir;
+                draw.WorkPath = dir;
+                CnForm form = CnForm.Open(draw, "Form1.cfx");
+                ((CnTextField)form.CnFields["Title"]).Text = "モーター選定結果";
+
+                CnFileOutJob job = new CnFileOutJob(ConFileType.Pdf, "Report.pdf");
+                CnPdfDocument pdf = (CnPdfDocument)job.Document;
+                pdf.SecurityPassword = "owner";
+                pdf.OpenPassword = "user";
+                draw.StartJob(job);
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+            }
+
+            string file = Directory.GetFiles(dir, "Report*.pdf").Single();
+            int exit;
+            Assert.Contains("Incorrect password", Run("pdfinfo", file, out exit));
+            Assert.NotEqual(0, exit);
+            Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-upw user " + file, out exit));
+            Assert.Contains("モーター選定結果", Run("pdftotext", "-upw user " + file + " -", out exit));
+            // The line and the box are stroked paths in the page's content.
+            string qdf = Path.Combine(dir, "qdf.pdf");
+            Run("qpdf", "--password=user --decrypt --qdf --object-streams=disable " + file + " " + qdf, out exit);
+            Assert.Equal(0, exit);
+            string content = File.ReadAllText(qdf, Encoding.GetEncoding("iso-8859-1"));
+            Assert.Matches(@"\n72 ([\d.]+) m 432 \1 l S", content);
+            Assert.Matches(@"\n72 [\d.]+ 360 72 re\s+S", content);
+        }
+
+        [Theory]
+        [InlineData(-1)]
+        [InlineData((int)EmPdfCrypto.Bit40)]
+        [InlineData((int)EmPdfCrypto.Bit128)]
+        [InlineData((int)EmPdfCrypto.Aes128bit)]
+        public void EachEncryptionRevisionOpensWithTheUserPasswordOnly(int cryptoType)
+        {
+            string file = Path.Combine(dir, "layer.pdf");
+            var control = new PdfControl();
+            control.Unit = EmUnit.None;
+            if (cryptoType >= 0)
+            {
+                control.SecurityPassword = "owner";
+                control.OpenPassword = "user";
+                control.CryptoType = cryptoType;
+                control.Crypto = true;
+            }
+            Assert.Equal(EmPdfError.NoError, control.Open(file, dir));
+            if (cryptoType >= 0)
+            {
+                Assert.Equal(EmPdfError.NoError, control.CryptoInit());
+            }
+            CPage page = control.NewPage();
+            page.SetPaperSize(11905512, 16837795);      // A4 in 1/1000 twip
+            PdfStream stream = page.NewStream();
+            stream.BeginDraw(false);
+            stream.SetFont("ＭＳ ゴシック", 0, 1200, true);
+            stream.DrawText(1440000, 1440000, "日本語の帳票ABC");
+            stream.SetLineStyle(EmLineStyle.Solid);
+            stream.SetLineWidth(20000);
+            stream.DrawLine(1440000, 2000000, 8000000, 2000000);
+            stream.SetFillPattern(PdfStream.ConvertFillPattern(EmFillPattern.Cross));
+            stream.DrawBox(1440000, 2400000, 4000000, 1000000);
+            stream.EndDraw();
+            control.OutputPage();
+            control.Close();
+
+            int exit;
+            string password = cryptoType >= 0 ? "-upw user " : "";
+            Assert.Contains("日本語の帳票ABC", Run("pdftotext", password + file + " -", out exit));
+            Assert.Equal(0, exit);
+            Run("qpdf", "--check " + (cryptoType >= 0 ? "--password=user " : "") + file, out exit);
+            Assert.Equal(0, exit);
+            if (cryptoType >= 0)
+            {
+                Assert.Contains("Incorrect password", Run("pdfinfo", file, out exit));
+                Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-upw user " + file, out exit));
+                Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-opw owner " + file, out exit));
+            }
+        }
+
+        [Theory]
+        [InlineData((int)EmPdfCrypto.Bit40, "638b4c71ee")]
+        [InlineData((int)EmPdfCrypto.Bit128, "9db0b9595ad98bfd4fd88ab1f0ef9734")]
+        public void SecurityHandlerDerivesTheDocumentKeyOfThePdfSpecification(int type, string key)
+        {
+            // Expected keys from an independent implementation of the standard security handler
+            // (owner "owner", user "user", printing and copying allowed, file ID 00..0f).
+            var control = new PdfControl();
+            control.Open(Path.Combine(dir, "key.pdf"), dir);
+            var info = new CryptoInfo(control);
+            info.SetOwnerPassword("owner");
+            info.SetUserPassword("user");
+            info.SetCryptoType((EmPdfCrypto)type);
+            info.SetAccessAuthority((int)(EmPdfAccess.Printing | EmPdfAccess.TextGraphicsCopy));
+            info.SetDigest(Enumerable.Range(0, 16).Select(i => (byte)i).ToArray());
+            Assert.Equal(key, string.Concat(info.CreateCryptoKey().Select(b => b.ToString("x2"))));
+            control.Abort();
+        }
+
+        [Fact]
+        public void JapaneseCharactersMapToAdobeJapan1Cids()
+        {
+            var horizontal = new UniJIS_UCS2_H();
+            Assert.Equal(3284u, horizontal.GetCID('日'));
+            Assert.Equal(843u, horizontal.GetCID('あ'));
+            Assert.Equal(34u, horizontal.GetCID('A'));
+            Assert.Equal(1u, horizontal.GetCID('\n'));
+            Assert.Equal(0u, horizontal.GetCID(0xe000));      // private use: not in the collection
+            var vertical = new UniJIS_UCS2_V();
+            Assert.Equal(7899u, vertical.GetCID('（'));        // vertical form
+            Assert.Equal(3284u, vertical.GetCID('日'));        // falls back to the horizontal map
+        }
+
+        [Fact]
+        public void VerticalFontSubsetHoldsTheVerticalGlyphsWithTheirMetrics()
+        {
+            var control = new PdfControl();
+            control.Open(Path.Combine(dir, "subset.pdf"), dir);
+            var font = new PdfFont(control, "@IPAGothic", 0, true);
+            int[] glyphs = { 0, 429, 3039 };                   // .notdef, '（', '日' in ipag.ttf
+            string file = Path.Combine(dir, "subset.ttf");
+            File.WriteAllBytes(file, new TTFSubset(font, IPA_GOTHIC, glyphs, true).create(IPA_GOTHIC));
+            control.Abort();
+
+            var original = new TTFReader(IPA_GOTHIC);
+            original.readOffsetTable();
+            int[] vertical = original.GetVerticalSubstitutions(glyphs);
+            Assert.Equal(new[] { 0, 7380, 3039 }, vertical);   // only the bracket has a vertical form
+            var subset = new TTFReader(file);
+            subset.readOffsetTable();
+            for (int i = 0; i < vertical.Length; i++)
+            {
+                Assert.Equal(original.getGlyph(vertical[i]), subset.getGlyph(i));
+                Assert.Equal(original.GetHorizontalMetrics(vertical[i]).advanceWidth, subset.GetHorizontalMetrics(i).advanceWidth);
+            }
+            // head.checkSumAdjustment makes the 32-bit sum of the whole font 0xB1B0AFBA.
+            byte[] bytes = File.ReadAllBytes(file);
+            long sum = 0;
+            for (int i = 0; i < bytes.Length; i += 4)
+            {
+                sum = (sum + ((long)bytes[i] << 24 | (long)bytes[i + 1] << 16 | (long)bytes[i + 2] << 8 | bytes[i + 3])) & 0xffffffffL;
+            }
+            Assert.Equal(0xb1b0afbaL, sum);
+        }
+    }
+}
