@@ -13,16 +13,6 @@ namespace Alvovia.Tests
     using CnDraw = Alvovia.CnDraw.CnDraw;
     using WordSearch = Alvovia.CxCommon.WordSearch.WordSearch;
 
-    /// <summary>
-    /// Tests that construct CnDraw run apart from the others: Mono's printer settings are not
-    /// safe to load from parallel threads ("No printers are installed" at random).
-    /// </summary>
-    [CollectionDefinition("CnDraw printing", DisableParallelization = true)]
-    public class CnDrawPrintingCollection
-    {
-    }
-
-    [Collection("CnDraw printing")]
     public class WordSearchTests
     {
         private const string FORM = @"<?xml version=""1.0"" encoding=""utf-8""?>
