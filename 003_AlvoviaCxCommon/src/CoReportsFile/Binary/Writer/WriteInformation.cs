@@ -41,7 +41,8 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
 				StringWrite(header.author);
 				StringWrite(header.keywords);
 				StringWrite(header.application);
-				NumericWriteDouble(header.creationTime.ToOADate());
+				// As in XML documents, no creation time given means the time the document was made.
+				NumericWriteDouble(header.creationTime == DateTime.MinValue ? header.createDate : header.creationTime.ToOADate());
 				NumericWriteByte(BoolToByte(header.annotation));
 			});
 		}
