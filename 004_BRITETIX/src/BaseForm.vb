@@ -487,7 +487,7 @@ Partial Public Class BaseForm
             ' Rows with no item number are skipped.
             If Not dtRow("項目番号") Is System.DBNull.Value Then
                 If Not textNum(CInt(dtRow("項目番号"))) Is Nothing Then
-                    textNum(CInt(dtRow("項目番号"))).DefaultValue = CStr(GetDbNull(dtRow("デフォルト値")))
+                    textNum(CInt(dtRow("項目番号"))).DefaultValue = CStr(DataConverter.GetDbNull(dtRow("デフォルト値")))
                 End If
             End If
             dtRow = Nothing

@@ -194,4 +194,52 @@ Module Common2
             Throw ex
         End Try
     End Sub
+    ''' <summary>
+    ''' ワーク慣性モーメント再計算
+    ''' </summary>
+    ''' <param name="abGetDentatu">伝達情報を取得するかどうか</param>
+    ''' <param name="strPgName">表示用プログラム名</param>
+    Sub ReCalcWorkOtherMoment(ByVal abGetDentatu As Boolean, ByVal strPgName As String)
+
+        ' Refers the per-piece work inertia that frmOMS1S13 stored (G_decPieceWorkInertia, 10^-4
+        ' kg·m²) to the motor side again for display. When abGetDentatu is True it is divided by
+        ' the square of the first transmission's reduction ratio, as frmOMS1S13 does; an empty
+        ' or zero ratio gives 0.
+        Dim decRatio As Decimal = 1                             '減速比
+        Dim decInertia As Decimal = 0                           '表示用慣性モーメント
+        Dim alTransMechInfo As ArrayList = Nothing              '伝達機構の情報
+
+        Try
+            '伝達機構の情報を取得
+            If abGetDentatu = True Then
+                alTransMechInfo = CCalcData.GetInstance().TransMechInfo
+                If alTransMechInfo Is Nothing Then
+                    Exit Sub
+                End If
+
+                With CType(alTransMechInfo(0), CDefCom.REC_TRANSMISSION_MECHANISM)
+                    If String.IsNullOrEmpty(.strReducationRatio) OrElse CType(.strReducationRatio, Decimal) = 0 Then
+                        decRatio = 0
+                    Else
+                        decRatio = CType(.strReducationRatio, Decimal)
+                    End If
+                End With
+            End If
+
+            If decRatio <> 0 Then
+                decInertia = New CCalc().CalcRound(CDec(G_decPieceWorkInertia / decRatio ^ 2), 3)
+            End If
+
+            '＞999999999.999の時はエラー
+            If decInertia > 999999999.999 Then
+                Call Library.MsgBox("ERR_R0086", strPgName)
+                decInertia = 0
+            End If
+
+            G_decPieceWorkInertiaDisp = decInertia
+        Catch ex As Exception
+            Call Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod.Name, ex)
+            Throw ex
+        End Try
+    End Sub
 End Module

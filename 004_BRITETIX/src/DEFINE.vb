@@ -72,10 +72,10 @@ Module DEFINE
     ''' These are module-level, so one instance of each is shared by every form for the life of the
     ''' process.
     ''' </summary>
-    Public G_JALNOTIA1S01_Param As G_JALNOTIA1S01_INTERFACE
-    Public G_JALNOTIA1S02_Param As G_JALNOTIA1S02_INTERFACE
-    Public G_JALNOTIA1S06_Param As G_JALNOTIA1S06_INTERFACE
-    Public G_JALNOTIA1S08_Param As G_JALNOTIA1S08_INTERFACE
+    Public G_OMS1S01_Param As G_JALNOTIA1S01_INTERFACE
+    Public G_OMS1S02_Param As G_JALNOTIA1S02_INTERFACE
+    Public G_OMS1S06_Param As G_JALNOTIA1S06_INTERFACE
+    Public G_OMS1S08_Param As G_JALNOTIA1S08_INTERFACE
     '--------------------------------
     'メソッド戻り値
     '-------------------------------

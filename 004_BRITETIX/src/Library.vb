@@ -7,7 +7,6 @@ Imports System.Text
 Imports System.Security.Cryptography
 
 Imports System.Data.OleDb
-Imports BRITETIX.COMMON
 
 Module Library
 	'出力する１行の半角文字数

@@ -1,4 +1,3 @@
-Imports BRITETIX.Common
 Imports Alvovia.CnView
 Imports Alvovia.CnDraw
 Imports Alvovia.CnDraw.Report
@@ -240,7 +239,7 @@ Public Class Report
     Private Function CreateCnJob() As CnJob
         ' _OutJob must be one of the two OutJob values, and the job type follows it.
         If _OutJob = OutJob.CnFileOutJob Then
-            _CnJob = New CnFileOutJob(Alvovia.CnDraw.Constants.ConFileType.Bmp, "CnDoc.rsi")
+            _CnJob = New CnFileOutJob(Alvovia.CnDraw.Constants.ConFileType.Binary, "CnDoc.rsi")
         ElseIf _OutJob = OutJob.CnPrintOutJob Then
             _CnJob = New CnPrintOutJob
             ' Counted once for each print job created here.

@@ -1,5 +1,4 @@
 Imports Alvovia.CnDraw.Object
-Imports Alvovia.CnUtility
 Imports Alvovia.CnView
 
 ''' <summary>

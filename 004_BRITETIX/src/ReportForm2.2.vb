@@ -1,6 +1,4 @@
 Imports System.Reflection
-Imports Alvovia.CnCommon
-Imports Alvovia.CnCtrl.Sub
 Imports Alvovia.CnDraw.Object
 
 Partial Public Class ReportForm2

@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports HOKEN_PARAM = OMCS.Libs.Libs.HokenConfInfo
-Imports ORCA = BRITETIX.CommonConst.MdlCommonConst
-Imports QUESTION = BRITETIX.CommonConst.MdlQuestionConst
 Imports Alvovia.CnView
 
 

@@ -36,82 +36,82 @@ Partial Public Class ReportForm2
                 Select Case CType(al_Lbl(InxLbl), CDefCom.REC_LBL).strNum
 
                     Case "500"
-                        CType(ConvLabelField("Label41"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label41"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "501"
-                        CType(ConvLabelField("Label274"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label274"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "502"
-                        CType(ConvLabelField("Label123"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label123"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "503"
-                        CType(ConvLabelField("Label289"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label289"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "504"
-                        CType(ConvLabelField("Label124"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label124"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "505"
-                        CType(ConvLabelField("Label290"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label290"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     ' A match on this number sets nothing, so its display name never appears on
                     ' this page. The same applies to 515, 519 and 533 below.
                     Case "506"
 
                     Case "507"
-                        CType(ConvLabelField("Label291"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label291"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "508"
-                        CType(ConvLabelField("Label122"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label122"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "509"
-                        CType(ConvLabelField("Label292"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label292"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "510"
-                        CType(ConvLabelField("Label125"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label125"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "511"
-                        CType(ConvLabelField("Label293"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label293"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "512"
-                        CType(ConvLabelField("Label294"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label294"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "513"
-                        CType(ConvLabelField("Label128"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label128"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "514"
-                        CType(ConvLabelField("Label295"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label295"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "515"
 
                     Case "516"
-                        CType(ConvLabelField("Label296"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label296"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "517"
-                        CType(ConvLabelField("Label131"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label131"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "518"
-                        CType(ConvLabelField("Label297"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label297"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "519"
 
                     Case "520"
-                        CType(ConvLabelField("Label275"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label275"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "521"
-                        CType(ConvLabelField("Label286"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label286"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "522"
-                        CType(ConvLabelField("Label276"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label276"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "523"
-                        CType(ConvLabelField("Label287"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label287"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "524"
-                        CType(ConvLabelField("Label277"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label277"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "525"
-                        CType(ConvLabelField("Label283"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label283"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "526"
-                        CType(ConvLabelField("Label278"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label278"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "527"
-                        CType(ConvLabelField("Label284"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label284"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "528"
-                        CType(ConvLabelField("Label279"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label279"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "529"
-                        CType(ConvLabelField("Label285"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label285"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "530"
-                        CType(ConvLabelField("Label280"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label280"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "531"
-                        CType(ConvLabelField("Label281"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label281"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "532"
-                        CType(ConvLabelField("Label282"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label282"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "533"
 
                     Case "534"
-                        CType(ConvLabelField("Label43"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label43"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                 End Select
 
@@ -147,9 +147,9 @@ Partial Public Class ReportForm2
                 Select Case CType(al_Lbl(InxLbl), CDefCom.REC_LBL).strNum
 
                     Case "500"
-                        CType(ConvLabelField("Label81"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label81"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "501"
-                        CType(ConvLabelField("Label84"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label84"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                 End Select
 
@@ -182,63 +182,63 @@ Partial Public Class ReportForm2
                 Select Case CType(al_Lbl(InxLbl), CDefCom.REC_LBL).strNum
 
                     Case "500"
-                        CType(ConvLabelField("Label298"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label298"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "501"
-                        CType(ConvLabelField("Label299"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label299"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "502"
-                        CType(ConvLabelField("Label300"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label300"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "503"
-                        CType(ConvLabelField("Label308"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label308"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "504"
-                        CType(ConvLabelField("Label301"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label301"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "505"
-                        CType(ConvLabelField("Label309"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label309"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "506"
-                        CType(ConvLabelField("Label302"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label302"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "507"
-                        CType(ConvLabelField("Label310"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label310"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "508"
-                        CType(ConvLabelField("Label332"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label332"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "509"
-                        CType(ConvLabelField("Label311"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label311"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "510"
 
                     Case "511"
-                        CType(ConvLabelField("Label312"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label312"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "512"
-                        CType(ConvLabelField("Label333"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label333"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "513"
-                        CType(ConvLabelField("Label317"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label317"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "514"
 
                     Case "515"
-                        CType(ConvLabelField("Label320"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label320"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "516"
-                        CType(ConvLabelField("Label326"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label326"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "517"
-                        CType(ConvLabelField("Label321"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label321"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "518"
-                        CType(ConvLabelField("Label327"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label327"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "519"
-                        CType(ConvLabelField("Label322"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label322"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "520"
-                        CType(ConvLabelField("Label328"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label328"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "521"
-                        CType(ConvLabelField("Label323"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label323"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "522"
-                        CType(ConvLabelField("Label329"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label329"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "523"
-                        CType(ConvLabelField("Label324"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label324"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "524"
-                        CType(ConvLabelField("Label330"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label330"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "525"
-                        CType(ConvLabelField("Label318"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label318"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "526"
-                        CType(ConvLabelField("Label319"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label319"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "527"
-                        CType(ConvLabelField("Label325"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label325"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "528"
 
                 End Select
@@ -273,73 +273,73 @@ Partial Public Class ReportForm2
                 Select Case CType(al_Lbl(InxLbl), CDefCom.REC_LBL).strNum
 
                     Case "500"
-                        CType(ConvLabelField("Label334"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label334"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "501"
-                        CType(ConvLabelField("Label335"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label335"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "502"
-                        CType(ConvLabelField("Label336"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label336"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "503"
-                        CType(ConvLabelField("Label344"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label344"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "504"
-                        CType(ConvLabelField("Label337"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label337"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "505"
-                        CType(ConvLabelField("Label350"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label350"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "506"
-                        CType(ConvLabelField("Label351"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label351"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "507"
-                        CType(ConvLabelField("Label341"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label341"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "508"
-                        CType(ConvLabelField("Label369"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label369"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "509"
-                        CType(ConvLabelField("Label368"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label368"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "510"
-                        CType(ConvLabelField("Label345"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label345"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "511"
-                        CType(ConvLabelField("Label338"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label338"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "512"
-                        CType(ConvLabelField("Label346"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label346"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "513"
 
                     Case "514"
-                        CType(ConvLabelField("Label347"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label347"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "515"
-                        CType(ConvLabelField("Label339"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label339"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "516"
-                        CType(ConvLabelField("Label348"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label348"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "517"
-                        CType(ConvLabelField("Label349"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label349"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "518"
-                        CType(ConvLabelField("Label353"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label353"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "519"
 
                     Case "520"
-                        CType(ConvLabelField("Label356"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label356"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "521"
-                        CType(ConvLabelField("Label362"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label362"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "522"
-                        CType(ConvLabelField("Label357"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label357"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "523"
-                        CType(ConvLabelField("Label363"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label363"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "524"
-                        CType(ConvLabelField("Label358"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label358"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "525"
-                        CType(ConvLabelField("Label364"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label364"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "526"
-                        CType(ConvLabelField("Label359"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label359"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "527"
-                        CType(ConvLabelField("Label365"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label365"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "528"
-                        CType(ConvLabelField("Label360"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label360"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "529"
-                        CType(ConvLabelField("Label366"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label366"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "530"
-                        CType(ConvLabelField("Label354"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label354"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "531"
-                        CType(ConvLabelField("Label355"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label355"), Alvovia.CnDraw.Object.CnText).Text = strConText
                     Case "532"
-                        CType(ConvLabelField("Label361"), Alvovia.CnDraw.Object.CnLabel).Text = strConText
+                        CType(ConvLabelField("Label361"), Alvovia.CnDraw.Object.CnText).Text = strConText
 
                     Case "533"
 

@@ -6,11 +6,6 @@ Imports System.Math
 Imports Alvovia.CnDraw
 Imports Alvovia.CnDraw.Document
 Imports Alvovia.CnDraw.Object
-Imports Alvovia.CnDraw.Primitive
-Imports Alvovia.CnDraw.Layer
-Imports Alvovia.CnDraw.Common
-Imports Alvovia.CnDraw.Threading
-Imports Alvovia.CnDraw.Expression
 
 Partial Public Class ReportForm2
     Inherits ReportFormBase

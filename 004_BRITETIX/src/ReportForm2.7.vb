@@ -3,7 +3,6 @@ Option Explicit On
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Reflection
 
-Imports Alvovia.CnDraw.Env
 Imports Alvovia.CnDraw.Object
 Imports Alvovia.CnView
 

@@ -2,11 +2,7 @@ Option Explicit On
 
 Imports Alvovia.CnView
 Imports Alvovia.CnDraw
-Imports BRITETIX.CommonConst
-Imports ProjDB.Common
-Imports BRITETIX.Win32API
 Imports BRITETIX.Report
-Imports BRITETIX.ConstDirName
 
 Partial Public Class ReportForm2
     Inherits ReportFormBase

@@ -1,10 +1,8 @@
 Imports System.Data.OleDb
-Imports Alvovia.CnDraw.DB
 Imports Alvovia.CnDraw.Object
 Imports Alvovia.CnDraw.Report
 Imports Alvovia.CnDraw.Events
 Imports Alvovia.CnDraw
-Imports Alvovia.CnDraw.Printer
 Imports System.Drawing.Printing
 ''' <summary>
 ''' Base for printable reports: holds the drawing engine and form, and leaves filling in the
@@ -86,7 +84,7 @@ Public Class ReportFormBase
     ''' </summary>
     Public Sub Output(ByVal recordSet As Alvovia.CnDraw.Report.IRecordSet) Implements IReportForm.Output
         ' Size the first job's printer to the form before the data is filled in and printed.
-        _CnDraw.ActiveJobs.Item(0).CnPrinter.SetFormSize(_CnForm)
+        _CnDraw.ActiveJobs(0).CnPrinter.SetFormSize(_CnForm)
         ' The base SetData does nothing, so without an override the form prints unchanged.
         SetData()
         _CnForm.PrintOut()

@@ -476,7 +476,7 @@ Public Class frmJALNOTIA1M02
             G_blnSaveFLG = True
 
             ' 計算結果を表示する画面を開く
-            Dim objForm As New frmJALNOTIA1S01
+            Dim objForm As New frmOMS1S01
             ' In file mode the result screen opens straight from Load, without the user pressing
             ' Next.
             objForm.ShowDialog()
@@ -518,10 +518,10 @@ Public Class frmJALNOTIA1M02
             intR = Array.IndexOf(m_btnCtrl, sender)
             Select Case intR
                 Case 0 '「慣性モーメント計算」ボタン
-                    objForm = New frmJALNOTIA1S10()
+                    objForm = New frmOMS1S10()
                     objForm.ShowDialog()
 
-                    If (DirectCast(objForm, frmJALNOTIA1S10)).Cancel = True Then
+                    If (DirectCast(objForm, frmOMS1S10)).Cancel = True Then
                         Exit Sub
                     End If
 
@@ -547,7 +547,7 @@ Public Class frmJALNOTIA1M02
                         btnCalcTransmission.Focus()
                         Exit Sub
                     End If
-                    objForm = New frmJALNOTIA1S11()
+                    objForm = New frmOMS1S11()
                     objForm.ShowDialog()
 
                     ' 他特性の表示
@@ -674,7 +674,7 @@ Public Class frmJALNOTIA1M02
                     End If
 
                     ' 計算結果を表示する画面を開く
-                    Dim objForm02 As New frmJALNOTIA1S01()
+                    Dim objForm02 As New frmOMS1S01()
                     ' The form is hidden while the result screen is modal and shown again only if
                     ' the application is not exiting.
                     Me.Visible = False

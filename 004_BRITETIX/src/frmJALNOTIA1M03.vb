@@ -503,7 +503,7 @@ Public Class frmJALNOTIA1M03
             ' Marks the data as loaded, so ending from this screen asks for confirmation.
             G_blnSaveFLG = True
             '次画面表示
-            Dim objFrmJALNOTIA1S01 As New frmJALNOTIA1S01
+            Dim objFrmJALNOTIA1S01 As New frmOMS1S01
             ' In CSV mode the next screen opens from Load, before this form is first shown. This
             ' screen's Next checks are not run.
             objFrmJALNOTIA1S01.ShowDialog() '直接呼び出し
@@ -566,10 +566,10 @@ Public Class frmJALNOTIA1M03
             Select Case intIndex
                 Case 0
                     '減速機サブ
-                    objFrmChild = New frmJALNOTIA1S10
+                    objFrmChild = New frmOMS1S10
                     objFrmChild.ShowDialog()
-                    ' When frmJALNOTIA1S10 reports Cancel, nothing on this screen is recalculated.
-                    If CType(objFrmChild, frmJALNOTIA1S10).Cancel = True Then Exit Sub
+                    ' When frmOMS1S10 reports Cancel, nothing on this screen is recalculated.
+                    If CType(objFrmChild, frmOMS1S10).Cancel = True Then Exit Sub
 
                     '減速比/慣性モーメント表示
                     DispInertiaReduction()
@@ -595,7 +595,7 @@ Public Class frmJALNOTIA1M03
                             Exit Sub
                         End If
                     End If
-                    objFrmChild = New frmJALNOTIA1S11
+                    objFrmChild = New frmOMS1S11
                     objFrmChild.ShowDialog()
                     'その他の慣性モーメント表示
                     DispOtherInertia()
@@ -729,7 +729,7 @@ Public Class frmJALNOTIA1M03
                         Next
 
                         '次画面表示
-                        Dim objFrmJALNOTIA1S01 As New frmJALNOTIA1S01
+                        Dim objFrmJALNOTIA1S01 As New frmOMS1S01
                         ' This form is hidden while the next screen is open modally. It is shown
                         ' again afterwards unless the menu or the application end was chosen
                         ' there.

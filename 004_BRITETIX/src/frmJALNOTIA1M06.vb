@@ -543,7 +543,7 @@ Public Class frmJALNOTIA1M06
             ' step. If that step returns to the menu, this screen closes too.
             DEFINE.G_blnSaveFLG = True
 
-            Dim frmJALNOTIA1S01 As New frmJALNOTIA1S01()
+            Dim frmJALNOTIA1S01 As New frmOMS1S01()
             frmJALNOTIA1S01.ShowDialog()
             frmJALNOTIA1S01.Dispose()
 
@@ -586,11 +586,11 @@ Public Class frmJALNOTIA1M06
             ' case a button runs.
             Select Case Array.IndexOf(m_btnCtrl, sender)
                 Case (0)
-                    frm = New frmJALNOTIA1S10()
+                    frm = New frmOMS1S10()
                     frm.ShowDialog()
 
                     ' A cancelled dialog leaves the ratio and all dependent figures untouched.
-                    If CType(frm, frmJALNOTIA1S10).Cancel Then
+                    If CType(frm, frmOMS1S10).Cancel Then
                         Exit Sub
                     End If
 
@@ -622,7 +622,7 @@ Public Class frmJALNOTIA1M06
                         btnCalcTransmission.Focus()
                         Exit Sub
                     End If
-                    frm = New frmJALNOTIA1S13()
+                    frm = New frmOMS1S13()
                     frm.ShowDialog()
 
                     DispWorkInertia()
@@ -632,7 +632,7 @@ Public Class frmJALNOTIA1M06
                         btnCalcTransmission.Focus()
                         Exit Sub
                     End If
-                    frm = New frmJALNOTIA1S12()
+                    frm = New frmOMS1S12()
                     frm.ShowDialog()
 
                     DispLoadTorque()
@@ -642,7 +642,7 @@ Public Class frmJALNOTIA1M06
                         btnCalcTransmission.Focus()
                         Exit Sub
                     End If
-                    frm = New frmJALNOTIA1S11()
+                    frm = New frmOMS1S11()
                     frm.ShowDialog()
 
                     DispOtherInertia()
@@ -771,7 +771,7 @@ Public Class frmJALNOTIA1M06
 
                     ' The screen is hidden while the next step runs modally. BackMenu closes it,
                     ' ApplicationExiting leaves it hidden, and otherwise it is shown again.
-                    Dim frmJALNOTIA1S01 As New frmJALNOTIA1S01()
+                    Dim frmJALNOTIA1S01 As New frmOMS1S01()
                     Me.Visible = False
                     frmJALNOTIA1S01.ShowDialog()
                     frmJALNOTIA1S01.Dispose()

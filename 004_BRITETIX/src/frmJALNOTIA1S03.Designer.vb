@@ -1,4 +1,4 @@
-Partial Class frmJALNOTIA1S03
+Partial Class frmOMS1S03
     Inherits BaseForm
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
@@ -6,7 +6,7 @@ Partial Class frmJALNOTIA1S03
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmJALNOTIA1S03))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOMS1S03))
         Me.radXY01 = New ctlRadioButton()
         Me.radXY00 = New ctlRadioButton()
         Me.grpRpm = New System.Windows.Forms.GroupBox()

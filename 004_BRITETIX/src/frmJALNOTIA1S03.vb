@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Partial Public Class frmJALNOTIA1S03
+Partial Public Class frmOMS1S03
 	Inherits BaseForm
 	'********************************************************************************
 	'	機能　: 慣性モーメントの計算を行う
@@ -11,8 +11,6 @@ Partial Public Class frmJALNOTIA1S03
 	'Unload清理：
 	'  ・局部変量：無し
 	'  ・module 変量：m_btnCtrl ( m_bCancel / m_bMessage) 
-	Private m_btnCtrl() As System.Windows.Forms.Button
-	Private m_bCancel As Boolean '取消FLG
 	''' <summary>
 	''' True when a button has already handled closing, so FormClosing skips its confirmation
 	''' prompt.
@@ -25,15 +23,6 @@ Partial Public Class frmJALNOTIA1S03
 	''' </summary>
 	Private m_intTabKbn As Integer 'タブNO
 
-	Friend WithEvents TextD2 As ctlNumberBox
-	Friend WithEvents TextC As ctlNumberBox
-	Friend WithEvents TextB As ctlNumberBox
-	Friend WithEvents btnOK As System.Windows.Forms.Button
-	Friend WithEvents btnCalc As System.Windows.Forms.Button
-	Friend WithEvents TextKosuu1 As ctlNumberBox
-	Friend WithEvents TextKosuu0 As ctlNumberBox
-	Friend WithEvents TextKosuu2 As ctlNumberBox
-	Friend WithEvents TextKosuu3 As ctlNumberBox
 
 	Private Function GetInertiaValue() As Boolean
 		'機能：入力値より慣性モーメントを計算

@@ -1,60 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-Partial Public Class frmJALNOTIA1S14
+Partial Public Class frmOMS1S14
     Inherits BaseForm
-
-    Private m_btnCtrl() As Button                                   '画面上のボタン配列
-    Private m_iTabKbn As Integer                                    '選択されたタブの種類
-
-    Friend WithEvents radXY01 As BRITETIX.ctlRadioButton
-    Friend WithEvents radXY00 As BRITETIX.ctlRadioButton
-    Friend WithEvents btnBack As System.Windows.Forms.Button
-    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
-    Friend WithEvents radHensin01 As BRITETIX.ctlRadioButton
-    Friend WithEvents radHensin00 As BRITETIX.ctlRadioButton
-    Friend WithEvents radMode00 As BRITETIX.ctlRadioButton
-    Friend WithEvents radMode01 As BRITETIX.ctlRadioButton
-    Friend WithEvents TextM0 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextP0 As BRITETIX.ctlNumberBox
-    Friend WithEvents cboMaterial0 As BRITETIX.ctlComboBox
-    Friend WithEvents TextL0 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextD10 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextH0 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextH1 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextM1 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextP1 As BRITETIX.ctlNumberBox
-    Friend WithEvents cboMaterial1 As BRITETIX.ctlComboBox
-    Friend WithEvents TextL1 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextD2 As BRITETIX.ctlNumberBox
-    Friend WithEvents radMode10 As BRITETIX.ctlRadioButton
-    Friend WithEvents radMode11 As BRITETIX.ctlRadioButton
-    Friend WithEvents radHensin11 As BRITETIX.ctlRadioButton
-    Friend WithEvents radHensin10 As BRITETIX.ctlRadioButton
-    Friend WithEvents radXY11 As BRITETIX.ctlRadioButton
-    Friend WithEvents radXY10 As BRITETIX.ctlRadioButton
-    Friend WithEvents TextD11 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextA0 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextH2 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextM2 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextP2 As BRITETIX.ctlNumberBox
-    Friend WithEvents cboMaterial2 As BRITETIX.ctlComboBox
-    Friend WithEvents TextC As BRITETIX.ctlNumberBox
-    Friend WithEvents TextB As BRITETIX.ctlNumberBox
-    Friend WithEvents radMode20 As BRITETIX.ctlRadioButton
-    Friend WithEvents radMode21 As BRITETIX.ctlRadioButton
-    Friend WithEvents radHensin21 As BRITETIX.ctlRadioButton
-    Friend WithEvents radHensin20 As BRITETIX.ctlRadioButton
-    Friend WithEvents radXY21 As BRITETIX.ctlRadioButton
-    Friend WithEvents radXY20 As BRITETIX.ctlRadioButton
-    Friend WithEvents TextA1 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextM3 As BRITETIX.ctlNumberBox
-    Friend WithEvents lblInertia0 As System.Windows.Forms.Label
-    Friend WithEvents btnCalc As System.Windows.Forms.Button
-    Friend WithEvents TextKosuu0 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextKosuu1 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextKosuu2 As BRITETIX.ctlNumberBox
-    Friend WithEvents TextKosuu3 As BRITETIX.ctlNumberBox
 
     ''' <summary>
     ''' フォームロード

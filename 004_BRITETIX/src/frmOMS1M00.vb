@@ -128,13 +128,13 @@ Public Class frmOMS1M00
         Dim rptAll As Report
         Dim rsWk As DataRow
         Dim dtWork As DataTable
-        Dim cAppSrt As Configuration.AppSettingsReader
+        Dim cAppSrt As System.Configuration.AppSettingsReader
         Dim strArgments() As String
         Dim msg As String = String.Empty
         Dim strWork As String
         Dim strPath As String
 
-        cAppSrt = New Configuration.AppSettingsReader()
+        cAppSrt = New System.Configuration.AppSettingsReader()
         strArgments = Nothing
 
         Dim strLang As String
@@ -454,7 +454,7 @@ Public Class frmOMS1M00
 
             ' Builds "<exe path>" "%1". The quotes keep paths with spaces as single arguments, and
             ' the shell replaces %1 with the opened file's path.
-            strCmd = System.Chr(34) & Application.ExecutablePath & System.Chr(34) & " " & System.Chr(34) & "%1" & System.Chr(34)
+            strCmd = Chr(34) & Application.ExecutablePath & Chr(34) & " " & Chr(34) & "%1" & Chr(34)
 
             ctlRegObj.SetValue(String.Empty, strCmd)
             ctlRegObj.Close()

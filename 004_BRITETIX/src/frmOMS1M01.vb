@@ -329,10 +329,10 @@ Public Class frmOMS1M01
                 Select Case G_Structure
                     Case 0
                         objSelectedButton = btnOMS1M02
-                        objFrm = New frmOMS1M02
+                        objFrm = New frmJALNOTIA1M02
                     Case 1
                         objSelectedButton = btnOMS1M03
-                        objFrm = New frmOMS1M03
+                        objFrm = New frmJALNOTIA1M03
                     Case 2
                         objSelectedButton = btnOMS1M04
                         objFrm = New frmOMS1M04
@@ -341,7 +341,7 @@ Public Class frmOMS1M01
                         objFrm = New frmOMS1M05
                     Case 4
                         objSelectedButton = btnOMS1M06
-                        objFrm = New frmOMS1M06
+                        objFrm = New frmJALNOTIA1M06
                     Case 5
                         objSelectedButton = btnOMS1S14
                         objFrm = New frmOMS1S14
@@ -557,7 +557,7 @@ Public Class frmOMS1M01
 
                 Case sender Is btnOMS1M02
                     'フォームインスタンス作成
-                    frmBRITETIX = New frmOMS1M02
+                    frmBRITETIX = New frmJALNOTIA1M02
                     Me.Visible = False
                     G_Structure = 0
                     frmBRITETIX.ShowDialog(Me)
@@ -565,7 +565,7 @@ Public Class frmOMS1M01
 
                 Case sender Is btnOMS1M03
                     'フォームインスタンス作成
-                    frmBRITETIX = New frmOMS1M03
+                    frmBRITETIX = New frmJALNOTIA1M03
                     Me.Visible = False
                     G_Structure = 1
                     frmBRITETIX.ShowDialog(Me)
@@ -589,7 +589,7 @@ Public Class frmOMS1M01
 
                 Case sender Is btnOMS1M06
                     'フォームインスタンス作成
-                    frmBRITETIX = New frmOMS1M06
+                    frmBRITETIX = New frmJALNOTIA1M06
                     Me.Visible = False
                     G_Structure = 4
                     frmBRITETIX.ShowDialog(Me)
@@ -916,14 +916,14 @@ Public Class frmOMS1M01
                         ' stays visible.
                         If G_Structure = 0 Then
                             'フォームインスタンス作成
-                            Dim frmBRITETIX As frmOMS1M02 = New frmOMS1M02
+                            Dim frmBRITETIX As frmJALNOTIA1M02 = New frmJALNOTIA1M02
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
                         ElseIf G_Structure = 1 Then
                             'フォームインスタンス作成
-                            Dim frmBRITETIX As frmOMS1M03 = New frmOMS1M03
+                            Dim frmBRITETIX As frmJALNOTIA1M03 = New frmJALNOTIA1M03
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
@@ -944,7 +944,7 @@ Public Class frmOMS1M01
 
                         ElseIf G_Structure = 4 Then
                             'フォームインスタンス作成
-                            Dim frmBRITETIX As frmOMS1M06 = New frmOMS1M06
+                            Dim frmBRITETIX As frmJALNOTIA1M06 = New frmJALNOTIA1M06
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()

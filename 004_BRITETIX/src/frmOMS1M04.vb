@@ -3,7 +3,6 @@ Option Explicit On
 Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.ApplicationServices
 
-Imports Alvovia.CnCom
 
 ''' <summary>
 ''' This screen keeps its inputs in DEFINE.G_Num, and the load and inertia formulas read them by
@@ -71,14 +70,14 @@ Public Class frmOMS1M04
 
         Catch ex As Exception
             ' DBクローズ
-            Call ClsLibrary.Library.CloseDBConnection()
+            Call Library.CloseDBConnection()
             ' Any failure while building the form closes the DB connection, reports and logs the
             ' error, then ends the whole process with End. The form is never shown half-built.
             MessageBox.Show(ex.Message, "OMS", _
                                      MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             ' エラーログ出力
-            Call ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Call Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
 
             ' アプリケーション終了
             End
@@ -528,7 +527,7 @@ Public Class frmOMS1M04
                     ' dialog can open.
                     If radDentatsu1.Checked = True Then
                         If ChkTransmissionCalc() = False Then
-                            Call ClsLibrary.Library.MsgBox("ERR_R0083", ProgramNm)
+                            Call Library.MsgBox("ERR_R0083", ProgramNm)
                             btnCalcTransmission.Focus()
                             Exit Sub
                         End If
@@ -556,7 +555,7 @@ Public Class frmOMS1M04
                         clsCalcData = CCalcData.GetInstance
                         aryTransInfo = clsCalcData.TransMechInfo()
                         If aryTransInfo Is Nothing Then
-                            Call ClsLibrary.Library.MsgBox("ERR_R0083", ProgramNm)
+                            Call Library.MsgBox("ERR_R0083", ProgramNm)
                             btnCalcTransmission.Focus()
                             Exit Sub
                         End If
@@ -568,7 +567,7 @@ Public Class frmOMS1M04
                     ' checks run. A zero pinion diameter fails here and skips both calculations.
                     blnResult = GetUnitValue(DEFINE.G_Unit)
                     If blnResult = False Then
-                        Call ClsLibrary.Library.MsgBox("ERR3043", ProgramNm)
+                        Call Library.MsgBox("ERR3043", ProgramNm)
                     End If
 
                     '荷重値を計算する
@@ -579,7 +578,7 @@ Public Class frmOMS1M04
                         blnResult = GetLoadValue(DEFINE.G_LoadValue, DEFINE.G_sngKaju, True)
                         If blnResult = False Then
                             lblLoad.Text = String.Empty
-                            Call ClsLibrary.Library.MsgBox("ERR_R0086", ProgramNm)
+                            Call Library.MsgBox("ERR_R0086", ProgramNm)
                             ErrLoadColor()
 
                             Exit Sub
@@ -592,7 +591,7 @@ Public Class frmOMS1M04
                         blnResult = GetInertiaValue(DEFINE.G_InertiaValue, True)
                         If blnResult = False Then
                             lblInertia.Text = String.Empty
-                            Call ClsLibrary.Library.MsgBox("ERR_R0086", ProgramNm)
+                            Call Library.MsgBox("ERR_R0086", ProgramNm)
                             ErrInertiaColor()
 
                             Exit Sub
@@ -606,17 +605,17 @@ Public Class frmOMS1M04
                         ' dgRes keeps its default when no prompt is shown, so only an explicit No
                         ' to one of these prompts rejects the input.
                         If DEFINE.G_LoadValue = 0 And DEFINE.G_InertiaValue <> 0 Then
-                            dgRes = ClsLibrary.Library.MsgBox("ERR2005", ProgramNm)
+                            dgRes = Library.MsgBox("ERR2005", ProgramNm)
                         End If
 
                         'イナーシャだけ「0」の場合、メッセージ出す
                         If DEFINE.G_LoadValue <> 0 And DEFINE.G_InertiaValue = 0 Then
-                            dgRes = ClsLibrary.Library.MsgBox("ERR2006", ProgramNm)
+                            dgRes = Library.MsgBox("ERR2006", ProgramNm)
                         End If
 
                         '荷重もイナーシャも同じ「0」の場合、メッセージ出す
                         If DEFINE.G_LoadValue = 0 And DEFINE.G_InertiaValue = 0 Then
-                            dgRes = ClsLibrary.Library.MsgBox("ERR2007", ProgramNm)
+                            dgRes = Library.MsgBox("ERR2007", ProgramNm)
                         End If
 
                         'メッセージで「いいえ」を選ばれた場合、該当項目をエラーにする
@@ -709,7 +708,7 @@ Public Class frmOMS1M04
                     '変更になったもの、もし有れば
                     If DEFINE.G_blnSaveFLG Then
                         ' When there are unsaved changes, answering No keeps the screen open.
-                        If ClsLibrary.Library.MsgBox("ERR2003", ProgramNm) = Windows.Forms.DialogResult.No Then
+                        If Library.MsgBox("ERR2003", ProgramNm) = Windows.Forms.DialogResult.No Then
                             Exit Sub
                         End If
                     End If
@@ -720,7 +719,7 @@ Public Class frmOMS1M04
             ' Errors from any button are reported and logged, and the form stays open.
             MessageBox.Show(ex.Message, "OMS", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
         Finally
         End Try
     End Sub
@@ -754,7 +753,7 @@ Public Class frmOMS1M04
             ' The totals are refreshed because both depend on the reduction ratio.
             DispBeltTokusei()
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
 
@@ -792,7 +791,7 @@ Public Class frmOMS1M04
 
             DispBeltTokusei()
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
 
@@ -894,7 +893,7 @@ Public Class frmOMS1M04
             MessageBox.Show(ex.Message, "OMS",
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' エラーログ出力
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
         Finally
 
         End Try
@@ -1058,7 +1057,7 @@ Public Class frmOMS1M04
             Return rtn
 
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
 
@@ -1087,7 +1086,7 @@ Public Class frmOMS1M04
                 End If
             Next
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
 
@@ -1412,7 +1411,7 @@ Public Class frmOMS1M04
             If TextNum09.BackColor <> CST_COLOR_ERROR Then TextNum09.BackColor = CST_COLOR_NORMAL
             If TextNum10.BackColor <> CST_COLOR_ERROR Then TextNum10.BackColor = CST_COLOR_NORMAL
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
         End Try
@@ -1434,7 +1433,7 @@ Public Class frmOMS1M04
             If TextNum120.BackColor <> CST_COLOR_UNENABLE AndAlso TextNum120.BackColor <> CST_COLOR_ERROR Then TextNum120.BackColor = CST_COLOR_NORMAL
             If TextNum121.BackColor <> CST_COLOR_UNENABLE AndAlso TextNum121.BackColor <> CST_COLOR_ERROR Then TextNum121.BackColor = CST_COLOR_NORMAL
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
         End Try
@@ -1457,7 +1456,7 @@ Public Class frmOMS1M04
             TextNum10.BackColor = CST_COLOR_ERRORFOCUS
 
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
         End Try
@@ -1479,7 +1478,7 @@ Public Class frmOMS1M04
             If TextNum120.BackColor <> CST_COLOR_UNENABLE Then TextNum120.BackColor = CST_COLOR_ERRORFOCUS
             If TextNum121.BackColor <> CST_COLOR_UNENABLE Then TextNum121.BackColor = CST_COLOR_ERRORFOCUS
         Catch ex As Exception
-            ClsLibrary.Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
+            Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
             Throw ex
         Finally
         End Try

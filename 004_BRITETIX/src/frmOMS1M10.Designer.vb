@@ -24,16 +24,16 @@ Partial Class frmOMS1M10
         Me.lblCalcComment = New System.Windows.Forms.Label
         Me.btnCalcTransmission = New System.Windows.Forms.Button
         Me.grpDentatsu = New System.Windows.Forms.GroupBox
-        Me.radDentatsu1 = New Userdef.ctlRadioButton
-        Me.radDentatsu0 = New Userdef.ctlRadioButton
-        Me.TextNum04 = New Userdef.ctlNumberBox
+        Me.radDentatsu1 = New BRITETIX.ctlRadioButton
+        Me.radDentatsu0 = New BRITETIX.ctlRadioButton
+        Me.TextNum04 = New BRITETIX.ctlNumberBox
         Me.lblName04 = New System.Windows.Forms.Label
         Me.lblTani05 = New System.Windows.Forms.Label
         Me.btnInertia = New System.Windows.Forms.Button
         Me.lblName05 = New System.Windows.Forms.Label
-        Me.TextNum05 = New Userdef.ctlNumberBox
+        Me.TextNum05 = New BRITETIX.ctlNumberBox
         Me.lblName14 = New System.Windows.Forms.Label
-        Me.cboMaterial = New Userdef.ctlComboBox
+        Me.cboMaterial = New BRITETIX.ctlComboBox
         Me.btnNext = New System.Windows.Forms.Button
         Me.btnBack = New System.Windows.Forms.Button
         Me.PictureBox1 = New System.Windows.Forms.PictureBox
@@ -45,34 +45,34 @@ Partial Class frmOMS1M10
         Me.GroupBox3 = New System.Windows.Forms.GroupBox
         Me.lblLoadMessage = New System.Windows.Forms.Label
         Me.lblInertiaTani = New System.Windows.Forms.Label
-        Me.lblInertia = New Userdef.ctlLabelText
+        Me.lblInertia = New BRITETIX.ctlLabelText
         Me.lblInertiaName = New System.Windows.Forms.Label
         Me.lblLoadTani = New System.Windows.Forms.Label
-        Me.lblLoad = New Userdef.ctlLabelText
+        Me.lblLoad = New BRITETIX.ctlLabelText
         Me.lblLoadName = New System.Windows.Forms.Label
-        Me.lblReducation = New Userdef.ctlLabelText
+        Me.lblReducation = New BRITETIX.ctlLabelText
         Me.lblReducationName = New System.Windows.Forms.Label
-        Me.lblOtherInertia = New Userdef.ctlLabelText
+        Me.lblOtherInertia = New BRITETIX.ctlLabelText
         Me.lblTani01 = New System.Windows.Forms.Label
         Me.GroupBox4 = New System.Windows.Forms.GroupBox
-        Me.rdoCalc0 = New Userdef.ctlRadioButton
-        Me.rdoCalc1 = New Userdef.ctlRadioButton
+        Me.rdoCalc0 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc1 = New BRITETIX.ctlRadioButton
         Me.lblTani17 = New System.Windows.Forms.Label
-        Me.TextNum17 = New Userdef.ctlNumberBox
+        Me.TextNum17 = New BRITETIX.ctlNumberBox
         Me.lblName17 = New System.Windows.Forms.Label
         Me.lblTani18 = New System.Windows.Forms.Label
-        Me.TextNum18 = New Userdef.ctlNumberBox
+        Me.TextNum18 = New BRITETIX.ctlNumberBox
         Me.lblName18 = New System.Windows.Forms.Label
-        Me.TextNum19 = New Userdef.ctlNumberBox
+        Me.TextNum19 = New BRITETIX.ctlNumberBox
         Me.lblName19 = New System.Windows.Forms.Label
         Me.lblName20 = New System.Windows.Forms.Label
-        Me.TextNum20 = New Userdef.ctlNumberBox
+        Me.TextNum20 = New BRITETIX.ctlNumberBox
         Me.lblTani20 = New System.Windows.Forms.Label
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.PictureBox3 = New System.Windows.Forms.PictureBox
         Me.PictureBox2 = New System.Windows.Forms.PictureBox
-        Me.rdoRotation1 = New Userdef.ctlRadioButton
-        Me.rdoRotation0 = New Userdef.ctlRadioButton
+        Me.rdoRotation1 = New BRITETIX.ctlRadioButton
+        Me.rdoRotation0 = New BRITETIX.ctlRadioButton
         Me.lblTani19 = New System.Windows.Forms.Label
         Me.GroupBox1.SuspendLayout()
         Me.grpDentatsu.SuspendLayout()
@@ -788,16 +788,16 @@ Partial Class frmOMS1M10
     End Sub
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents grpDentatsu As System.Windows.Forms.GroupBox
-    Friend WithEvents radDentatsu1 As Userdef.ctlRadioButton
-    Friend WithEvents radDentatsu0 As Userdef.ctlRadioButton
-    Friend WithEvents TextNum04 As Userdef.ctlNumberBox
+    Friend WithEvents radDentatsu1 As BRITETIX.ctlRadioButton
+    Friend WithEvents radDentatsu0 As BRITETIX.ctlRadioButton
+    Friend WithEvents TextNum04 As BRITETIX.ctlNumberBox
     Friend WithEvents lblName04 As System.Windows.Forms.Label
     Friend WithEvents lblTani05 As System.Windows.Forms.Label
     Friend WithEvents btnInertia As System.Windows.Forms.Button
     Friend WithEvents lblName05 As System.Windows.Forms.Label
-    Friend WithEvents TextNum05 As Userdef.ctlNumberBox
+    Friend WithEvents TextNum05 As BRITETIX.ctlNumberBox
     Friend WithEvents lblName14 As System.Windows.Forms.Label
-    Friend WithEvents cboMaterial As Userdef.ctlComboBox
+    Friend WithEvents cboMaterial As BRITETIX.ctlComboBox
     Friend WithEvents btnNext As System.Windows.Forms.Button
     Friend WithEvents btnBack As System.Windows.Forms.Button
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
@@ -807,29 +807,29 @@ Partial Class frmOMS1M10
     Friend WithEvents lblCalcComment As System.Windows.Forms.Label
     Friend WithEvents btnCalcTransmission As System.Windows.Forms.Button
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
-    Friend WithEvents lblReducation As Userdef.ctlLabelText
+    Friend WithEvents lblReducation As BRITETIX.ctlLabelText
     Friend WithEvents lblReducationName As System.Windows.Forms.Label
     Friend WithEvents lblInertiaTani As System.Windows.Forms.Label
-    Friend WithEvents lblInertia As Userdef.ctlLabelText
+    Friend WithEvents lblInertia As BRITETIX.ctlLabelText
     Friend WithEvents lblInertiaName As System.Windows.Forms.Label
     Friend WithEvents lblLoadTani As System.Windows.Forms.Label
-    Friend WithEvents lblLoad As Userdef.ctlLabelText
+    Friend WithEvents lblLoad As BRITETIX.ctlLabelText
     Friend WithEvents lblLoadName As System.Windows.Forms.Label
-    Friend WithEvents lblOtherInertia As Userdef.ctlLabelText
+    Friend WithEvents lblOtherInertia As BRITETIX.ctlLabelText
     Friend WithEvents lblTani01 As System.Windows.Forms.Label
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
-    Friend WithEvents rdoCalc0 As Userdef.ctlRadioButton
-    Friend WithEvents rdoCalc1 As Userdef.ctlRadioButton
+    Friend WithEvents rdoCalc0 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc1 As BRITETIX.ctlRadioButton
     Friend WithEvents lblTani17 As System.Windows.Forms.Label
-    Friend WithEvents TextNum17 As Userdef.ctlNumberBox
+    Friend WithEvents TextNum17 As BRITETIX.ctlNumberBox
     Friend WithEvents lblName17 As System.Windows.Forms.Label
     Friend WithEvents lblTani18 As System.Windows.Forms.Label
-    Friend WithEvents TextNum18 As Userdef.ctlNumberBox
+    Friend WithEvents TextNum18 As BRITETIX.ctlNumberBox
     Friend WithEvents lblName18 As System.Windows.Forms.Label
-    Friend WithEvents TextNum19 As Userdef.ctlNumberBox
+    Friend WithEvents TextNum19 As BRITETIX.ctlNumberBox
     Friend WithEvents lblName19 As System.Windows.Forms.Label
     Friend WithEvents lblName20 As System.Windows.Forms.Label
-    Friend WithEvents TextNum20 As Userdef.ctlNumberBox
+    Friend WithEvents TextNum20 As BRITETIX.ctlNumberBox
     Friend WithEvents lblTani20 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label8 As System.Windows.Forms.Label
@@ -837,7 +837,7 @@ Partial Class frmOMS1M10
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents rdoRotation1 As Userdef.ctlRadioButton
-    Friend WithEvents rdoRotation0 As Userdef.ctlRadioButton
+    Friend WithEvents rdoRotation1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoRotation0 As BRITETIX.ctlRadioButton
     Friend WithEvents lblTani19 As System.Windows.Forms.Label
 End Class

@@ -1,4 +1,3 @@
-Imports CND.BaseCommonDlg.CDefDB
 Public Class frmOMS1M10
 
     ''' <summary>

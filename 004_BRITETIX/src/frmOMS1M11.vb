@@ -182,7 +182,7 @@ Public Class frmOMS1M11
                 m_btnCtrl(intLoop) = CType(arrBtn(intLoop), System.Windows.Forms.Button)
             Next
             ' ボタンのタブインデックスでソートしたコントロールを取得
-            objCompare = New CTabindexCompare(CTabindexCompare.obj.btn)
+            objCompare = New CTabindexCompare(0)
             ' Buttons are sorted by TabIndex so that the nth button record from GetBtn gives its
             ' caption to the nth button. Changing a button's TabIndex changes which caption it
             ' gets.

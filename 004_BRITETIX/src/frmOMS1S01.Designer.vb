@@ -22,41 +22,41 @@ Partial Class frmOMS1S01
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOMS1S01))
         Me.lblTitle07 = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
-        Me.textNum03 = New Alvovia.CnView.ctlNumberBox()
-        Me.radBrand2 = New Alvovia.CnView.ctlRadioButton()
+        Me.textNum03 = New BRITETIX.ctlNumberBox()
+        Me.radBrand2 = New BRITETIX.ctlRadioButton()
         Me.lblTitle06 = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
-        Me.radBrand1 = New Alvovia.CnView.ctlRadioButton()
-        Me.textNum02 = New Alvovia.CnView.ctlNumberBox()
+        Me.radBrand1 = New BRITETIX.ctlRadioButton()
+        Me.textNum02 = New BRITETIX.ctlNumberBox()
         Me.lblTitle05 = New System.Windows.Forms.Label()
-        Me.textNum00 = New Alvovia.CnView.ctlNumberBox()
+        Me.textNum00 = New BRITETIX.ctlNumberBox()
         Me.lbUnit = New System.Windows.Forms.Label()
-        Me.radRpm1 = New Alvovia.CnView.ctlRadioButton()
+        Me.radRpm1 = New BRITETIX.ctlRadioButton()
         Me.lblTitle03 = New System.Windows.Forms.Label()
-        Me.radRpm0 = New Alvovia.CnView.ctlRadioButton()
+        Me.radRpm0 = New BRITETIX.ctlRadioButton()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.radBrand0 = New Alvovia.CnView.ctlRadioButton()
+        Me.radBrand0 = New BRITETIX.ctlRadioButton()
         Me.grpRpm = New System.Windows.Forms.GroupBox()
         Me.grpBrand = New System.Windows.Forms.GroupBox()
         Me.Label31 = New System.Windows.Forms.Label()
-        Me.lbInertia = New Alvovia.CnView.ctlLabelText()
+        Me.lbInertia = New BRITETIX.ctlLabelText()
         Me.lblTitle01 = New System.Windows.Forms.Label()
         Me.Label30 = New System.Windows.Forms.Label()
-        Me.lbLoad = New Alvovia.CnView.ctlLabelText()
+        Me.lbLoad = New BRITETIX.ctlLabelText()
         Me.Label26 = New System.Windows.Forms.Label()
-        Me.textNum04 = New Alvovia.CnView.ctlNumberBox()
+        Me.textNum04 = New BRITETIX.ctlNumberBox()
         Me.lblTitle02 = New System.Windows.Forms.Label()
-        Me.textNum01 = New Alvovia.CnView.ctlNumberBox()
+        Me.textNum01 = New BRITETIX.ctlNumberBox()
         Me.lblTitle04 = New System.Windows.Forms.Label()
         Me.lblTitle00 = New System.Windows.Forms.Label()
         Me.btnNext = New System.Windows.Forms.Button()
         Me.btnBack = New System.Windows.Forms.Button()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Label3 = New System.Windows.Forms.Label()
-        Me.lblRPM = New Alvovia.CnView.ctlLabelText()
+        Me.lblRPM = New BRITETIX.ctlLabelText()
         Me.grpWorkPattern = New System.Windows.Forms.GroupBox()
-        Me.rdoWorkPattern1 = New Alvovia.CnView.ctlRadioButton()
-        Me.rdoWorkPattern0 = New Alvovia.CnView.ctlRadioButton()
+        Me.rdoWorkPattern1 = New BRITETIX.ctlRadioButton()
+        Me.rdoWorkPattern0 = New BRITETIX.ctlRadioButton()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.grpRpm.SuspendLayout()
         Me.grpBrand.SuspendLayout()
@@ -596,41 +596,41 @@ Partial Class frmOMS1S01
     End Sub
     Friend WithEvents lblTitle07 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents textNum03 As Alvovia.CnView.ctlNumberBox
-    Friend WithEvents radBrand2 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents textNum03 As BRITETIX.ctlNumberBox
+    Friend WithEvents radBrand2 As BRITETIX.ctlRadioButton
     Friend WithEvents lblTitle06 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents radBrand1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents textNum02 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents radBrand1 As BRITETIX.ctlRadioButton
+    Friend WithEvents textNum02 As BRITETIX.ctlNumberBox
     Friend WithEvents lblTitle05 As System.Windows.Forms.Label
-    Friend WithEvents textNum00 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents textNum00 As BRITETIX.ctlNumberBox
     Friend WithEvents lbUnit As System.Windows.Forms.Label
-    Friend WithEvents radRpm1 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radRpm1 As BRITETIX.ctlRadioButton
     Friend WithEvents lblTitle03 As System.Windows.Forms.Label
-    Friend WithEvents radRpm0 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radRpm0 As BRITETIX.ctlRadioButton
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents radBrand0 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radBrand0 As BRITETIX.ctlRadioButton
     Friend WithEvents grpRpm As System.Windows.Forms.GroupBox
     Friend WithEvents grpBrand As System.Windows.Forms.GroupBox
     Friend WithEvents Label31 As System.Windows.Forms.Label
-    Friend WithEvents lbInertia As Alvovia.CnView.ctlLabelText
+    Friend WithEvents lbInertia As BRITETIX.ctlLabelText
     Friend WithEvents lblTitle01 As System.Windows.Forms.Label
     Friend WithEvents Label30 As System.Windows.Forms.Label
-    Friend WithEvents lbLoad As Alvovia.CnView.ctlLabelText
+    Friend WithEvents lbLoad As BRITETIX.ctlLabelText
     Friend WithEvents Label26 As System.Windows.Forms.Label
-    Friend WithEvents textNum04 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents textNum04 As BRITETIX.ctlNumberBox
     Friend WithEvents lblTitle02 As System.Windows.Forms.Label
-    Friend WithEvents textNum01 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents textNum01 As BRITETIX.ctlNumberBox
     Friend WithEvents lblTitle04 As System.Windows.Forms.Label
     Friend WithEvents lblTitle00 As System.Windows.Forms.Label
     Friend WithEvents btnNext As System.Windows.Forms.Button
     Friend WithEvents btnBack As System.Windows.Forms.Button
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents lblRPM As Alvovia.CnView.ctlLabelText
+    Friend WithEvents lblRPM As BRITETIX.ctlLabelText
     Friend WithEvents grpWorkPattern As System.Windows.Forms.GroupBox
-    Friend WithEvents rdoWorkPattern1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoWorkPattern0 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents rdoWorkPattern1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoWorkPattern0 As BRITETIX.ctlRadioButton
     Friend WithEvents Label2 As System.Windows.Forms.Label
 
 End Class

@@ -871,7 +871,7 @@ Public Class frmOMS1S01
     ''' <summary>
     ''' Maps indexes 0 to 4 onto the five number boxes. Any other index gives Nothing.
     ''' </summary>
-    Protected Overrides Function textNum(ByVal index As Integer) As Alvovia.CnView.ctlNumberBox
+    Protected Overrides Function textNum(ByVal index As Integer) As BRITETIX.ctlNumberBox
         Select Case index
             Case 0
                 Return textNum00
@@ -890,7 +890,7 @@ Public Class frmOMS1S01
 #End Region
 
 #Region " OptionButtonインデックス"
-    Protected Function opBrand(ByVal index As Integer) As Alvovia.CnView.ctlRadioButton
+    Protected Function opBrand(ByVal index As Integer) As BRITETIX.ctlRadioButton
         Select Case index
             Case 0
                 Return radBrand0
@@ -903,7 +903,7 @@ Public Class frmOMS1S01
         End Select
     End Function
 
-    Protected Function opRpm(ByVal index As Integer) As Alvovia.CnView.ctlRadioButton
+    Protected Function opRpm(ByVal index As Integer) As BRITETIX.ctlRadioButton
         Select Case index
             Case 0
                 Return radRpm0

@@ -102,7 +102,7 @@ Public Class frmOMS1S02
             Next
 
             'ボタンコントロール配列をタブインデックス順にソート
-            alcSort = New CTabindexCompare(CTabindexCompare.ENUM_PARAM.TabIndex)
+            alcSort = New CTabindexCompare(0)
             ' Buttons are sorted by TabIndex (btnSelect 7, btnNext 90, btnBack 91, btnMenu 92).
             ' btnClick and btnEnter switch on the position in this array: 0 search, 1 next, 2
             ' back, 3 menu. Changing a TabIndex renumbers those cases.
@@ -140,7 +140,7 @@ Public Class frmOMS1S02
         Dim alcBtn As ArrayList
         Dim intIdx As Integer
         Dim strDispName As String = String.Empty
-        Dim recTexts As CDefCom.REC_TEXT
+        Dim recTexts As CDefCom.REC_LBL
 
         alcBtn = Nothing
 
@@ -190,7 +190,7 @@ Public Class frmOMS1S02
         Dim alcLbl As ArrayList
         Dim intIdx As Integer
         Dim strDispName As String = String.Empty
-        Dim recTexts As CDefCom.REC_TEXT
+        Dim recTexts As CDefCom.REC_LBL
 
         alcLbl = Nothing
 

@@ -11,7 +11,6 @@ Partial Public Class frmOMS1S03
 #Region "定数"
     Private m_strFldFil As String = String.Empty
     Private m_bCancel As Boolean = False
-    Private m_bMessage As Boolean = False
     Private m_bInit As Boolean = True
 #End Region
 

@@ -365,6 +365,91 @@ Partial Public Class frmOMS1S03
 
     End Sub
     ''' <summary>
+    ''' 慣性モーメント情報の設定
+    ''' </summary>
+    ''' <remarks>
+    ''' The reverse of DispInertiaInfo: the accepted inputs and result go to slot m_intBtnKbn of
+    ''' the shape list in CCalcData, where frmOMS1S11.SetInertiaData reads the result. The first
+    ''' Add after an Init loads all INERTIA_NUM + 1 slots; later ones replace only this slot.
+    ''' </remarks>
+    Private Sub SetInertiaInfo()
+        Dim clsCalcData As CCalcData = CCalcData.GetInstance
+        Dim intIdx As Integer = m_intBtnKbn - 1
+
+        Try
+            Select Case m_intTabKbn
+                Case 1
+                    Dim recCylinder(INERTIA_NUM) As CDefCom.REC_CYLINDER
+                    recCylinder(intIdx) = New CDefCom.REC_CYLINDER(True)
+                    With recCylinder(intIdx)
+                        .intAxis = If(radXY00.Checked, 1, 2)
+                        .intMethod = If(radMode01.Checked, 1, 2)
+                        .intEccentricity = If(radHensin00.Checked, 1, 2)
+                        .strD = TextD10.Text
+                        .strL = TextL0.Text
+                        .intMaterial = cboMaterial0.SelectedIndex
+                        .strDensity = TextP0.Text
+                        .strMass = TextM0.Text
+                        .strEccentricity = TextH0.Text
+                        .strNum = TextKosuu0.Text
+                        .strInertia = lblInertia0.Text
+                    End With
+                    clsCalcData.AddCylinderInfo(intIdx, recCylinder)
+                Case 2
+                    Dim recHollow(INERTIA_NUM) As CDefCom.REC_HOLLOW_CYLINDER
+                    recHollow(intIdx) = New CDefCom.REC_HOLLOW_CYLINDER(True)
+                    With recHollow(intIdx)
+                        .intAxis = If(radXY10.Checked, 1, 2)
+                        .intMethod = If(radMode11.Checked, 1, 2)
+                        .intEccentricity = If(radHensin10.Checked, 1, 2)
+                        .strD1 = TextD11.Text
+                        .strD2 = TextD2.Text
+                        .strL = TextL1.Text
+                        .intMaterial = cboMaterial1.SelectedIndex
+                        .strDensity = TextP1.Text
+                        .strMass = TextM1.Text
+                        .strEccentricity = TextH1.Text
+                        .strNum = TextKosuu1.Text
+                        .strInertia = lblInertia0.Text
+                    End With
+                    clsCalcData.AddHollowCylinderInfo(intIdx, recHollow)
+                Case 3
+                    Dim recRectangl(INERTIA_NUM) As CDefCom.REC_RECTANGL
+                    recRectangl(intIdx) = New CDefCom.REC_RECTANGL(True)
+                    With recRectangl(intIdx)
+                        .intAxis = If(radXY20.Checked, 1, 2)
+                        .intMethod = If(radMode21.Checked, 1, 2)
+                        .intEccentricity = If(radHensin20.Checked, 1, 2)
+                        .strA = TextA0.Text
+                        .strB = TextB.Text
+                        .strC = TextC.Text
+                        .intMaterial = cboMaterial2.SelectedIndex
+                        .strDensity = TextP2.Text
+                        .strMass = TextM2.Text
+                        .strEccentricity = TextH2.Text
+                        .strNum = TextKosuu2.Text
+                        .strInertia = lblInertia0.Text
+                    End With
+                    clsCalcData.AddRectanglInfo(intIdx, recRectangl)
+                Case 4
+                    Dim recLinear(INERTIA_NUM) As CDefCom.REC_LINEAR
+                    recLinear(intIdx) = New CDefCom.REC_LINEAR(True)
+                    With recLinear(intIdx)
+                        .strUnitMove = TextA1.Text
+                        .strMass = TextM3.Text
+                        .strNum = TextKosuu3.Text
+                        .strInertia = lblInertia0.Text
+                    End With
+                    clsCalcData.AddLinearInfo(intIdx, recLinear)
+            End Select
+
+        Catch ex As Exception
+            Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
+            Throw ex
+        End Try
+
+    End Sub
+    ''' <summary>
     ''' 初期表示
     ''' </summary>
     ''' <remarks></remarks>

@@ -44,13 +44,13 @@ Partial Public Class frmOMS1S03
     ''' This is the same type as ctlNumberBox above, reached through the Imports, so spelling out
     ''' the full name changes nothing.
     ''' </summary>
-    Friend WithEvents TextKosuu1 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents TextKosuu1 As BRITETIX.ctlNumberBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents TextKosuu0 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents TextKosuu0 As BRITETIX.ctlNumberBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents TextKosuu2 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents TextKosuu2 As BRITETIX.ctlNumberBox
     Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents TextKosuu3 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents TextKosuu3 As BRITETIX.ctlNumberBox
     Friend WithEvents Label10 As System.Windows.Forms.Label
 
     'ボタン用変数
@@ -63,7 +63,6 @@ Partial Public Class frmOMS1S03
 
     '変更しない値
 
-    Private m_intTabKbn As Integer 'Tab区分
     Private m_intBtnKbn As Integer 'ボタン区分
 
     ''' <summary>

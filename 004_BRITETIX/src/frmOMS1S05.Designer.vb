@@ -112,7 +112,7 @@ Partial Class frmOMS1S05
     Me.cnView1.Cursor = System.Windows.Forms.Cursors.Default
     Me.cnView1.DocumentFileName = ""
     Me.cnView1.DocumentPath = ""
-    Me.cnView1.DrawLevel = Alvovia.CnView.ConDrawLevel.cnViewDrawNormal
+    Me.cnView1.DrawLevel = Alvovia.CnView.ConDrawLevel.Level2
     Me.cnView1.Flags = CType(0, Alvovia.CnView.ConFlags)
     Me.cnView1.FormFrameColor = System.Drawing.Color.Red
     Me.cnView1.HardwareOffsetColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(200, Byte), Integer))
@@ -123,7 +123,7 @@ Partial Class frmOMS1S05
     Me.cnView1.Password = ""
     Me.cnView1.PasswordCrypto = False
     Me.cnView1.PreviewAtDesignLayer = False
-    Me.cnView1.PrintMode = Alvovia.CnView.ConPrintMode.cnViewPrintNormal
+    Me.cnView1.PrintMode = Alvovia.CnView.ConPrintMode.DocumentDefault
     Me.cnView1.ShowFormFrame = False
     Me.cnView1.ShowHardwareOffset = False
     Me.cnView1.ShowPageTree = False
@@ -132,9 +132,9 @@ Partial Class frmOMS1S05
     Me.cnView1.Size = New System.Drawing.Size(952, 588)
     Me.cnView1.TabIndex = 0
     Me.cnView1.TabStop = False
-    Me.cnView1.Unit = Alvovia.CnView.ConUnit.cnViewUnitScreen
+    Me.cnView1.Unit = Alvovia.CnView.ConUnit.Mm100
     Me.cnView1.ViewScale = 100
-    Me.cnView1.ViewScaleMode = Alvovia.CnView.ConScaleMode.cnViewScaleToHeight
+    Me.cnView1.ViewScaleMode = Alvovia.CnView.ConScaleMode.FitToHeight
     Me.cnView1.WorkPath = ""
     '
     'cnView2
@@ -144,7 +144,7 @@ Partial Class frmOMS1S05
     Me.cnView2.Cursor = System.Windows.Forms.Cursors.Default
     Me.cnView2.DocumentFileName = ""
     Me.cnView2.DocumentPath = ""
-    Me.cnView2.DrawLevel = Alvovia.CnView.ConDrawLevel.cnViewDrawNormal
+    Me.cnView2.DrawLevel = Alvovia.CnView.ConDrawLevel.Level2
     Me.cnView2.Flags = CType(0, Alvovia.CnView.ConFlags)
     Me.cnView2.FormFrameColor = System.Drawing.Color.Red
     Me.cnView2.HardwareOffsetColor = System.Drawing.Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(200, Byte), Integer))
@@ -155,7 +155,7 @@ Partial Class frmOMS1S05
     Me.cnView2.Password = ""
     Me.cnView2.PasswordCrypto = False
     Me.cnView2.PreviewAtDesignLayer = False
-    Me.cnView2.PrintMode = Alvovia.CnView.ConPrintMode.cnViewPrintNormal
+    Me.cnView2.PrintMode = Alvovia.CnView.ConPrintMode.DocumentDefault
     Me.cnView2.ShowFormFrame = False
     Me.cnView2.ShowHardwareOffset = False
     Me.cnView2.ShowPageTree = False
@@ -164,9 +164,9 @@ Partial Class frmOMS1S05
     Me.cnView2.Size = New System.Drawing.Size(952, 588)
     Me.cnView2.TabIndex = 1
     Me.cnView2.TabStop = False
-    Me.cnView2.Unit = Alvovia.CnView.ConUnit.cnViewUnitScreen
+    Me.cnView2.Unit = Alvovia.CnView.ConUnit.Mm100
     Me.cnView2.ViewScale = 100
-    Me.cnView2.ViewScaleMode = Alvovia.CnView.ConScaleMode.cnViewScaleToHeight
+    Me.cnView2.ViewScaleMode = Alvovia.CnView.ConScaleMode.FitToHeight
     Me.cnView2.Visible = False
     Me.cnView2.WorkPath = ""
     '

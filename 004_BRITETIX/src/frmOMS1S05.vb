@@ -1,7 +1,6 @@
 Imports System.IO
 Imports Alvovia.CnView
 Imports System.Text
-Imports JBCalc.CALCULATION
 Imports System.Reflection
 
 

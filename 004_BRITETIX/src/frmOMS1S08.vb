@@ -117,7 +117,7 @@ Public Class frmOMS1S08
 
             ' btnClick finds the pressed button by its position in this sorted array, so the sort
             ' must put the OK button at index 0 and Cancel at 1.
-            ctlVID = New CTabindexCompare(KeyID.VID)
+            ctlVID = New CTabindexCompare(0)
             Array.Sort(m_btnCtrl, ctlVID)
 
             For i = 0 To m_btnCtrl.Length - 1

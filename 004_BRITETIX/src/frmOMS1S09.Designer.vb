@@ -22,12 +22,12 @@ Partial Class frmOMS1S09
         Me.btnBack = New System.Windows.Forms.Button()
         Me.btnPrint = New System.Windows.Forms.Button()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.radForm1 = New EFCore.ctlRadioButton()
-        Me.radForm3 = New EFCore.ctlRadioButton()
-        Me.radForm2 = New EFCore.ctlRadioButton()
-        Me.radPrintAll = New EFCore.ctlRadioButton()
+        Me.radForm1 = New BRITETIX.ctlRadioButton()
+        Me.radForm3 = New BRITETIX.ctlRadioButton()
+        Me.radForm2 = New BRITETIX.ctlRadioButton()
+        Me.radPrintAll = New BRITETIX.ctlRadioButton()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
-        Me.txtPrtCnt = New EFCore.ctlNumericUpDown()
+        Me.txtPrtCnt = New BRITETIX.ctlNumericUpDown()
         Me.GroupBox2.SuspendLayout()
         Me.GroupBox1.SuspendLayout()
         CType(Me.txtPrtCnt, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -166,10 +166,10 @@ Partial Class frmOMS1S09
     Friend WithEvents btnBack As System.Windows.Forms.Button
     Friend WithEvents btnPrint As System.Windows.Forms.Button
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents radForm3 As EFCore.ctlRadioButton
-    Friend WithEvents radForm2 As EFCore.ctlRadioButton
-    Friend WithEvents radPrintAll As EFCore.ctlRadioButton
+    Friend WithEvents radForm3 As BRITETIX.ctlRadioButton
+    Friend WithEvents radForm2 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrintAll As BRITETIX.ctlRadioButton
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
-    Friend WithEvents txtPrtCnt As EFCore.ctlNumericUpDown
-    Friend WithEvents radForm1 As EFCore.ctlRadioButton
+    Friend WithEvents txtPrtCnt As BRITETIX.ctlNumericUpDown
+    Friend WithEvents radForm1 As BRITETIX.ctlRadioButton
 End Class

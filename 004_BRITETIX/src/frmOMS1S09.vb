@@ -1,6 +1,4 @@
 Imports System.ComponentModel
-Imports OMCS.Report
-Imports OMCS.Library.MessageManager
 ''' <summary>
 ''' 画面			:印刷
 ''' 処理概要		:各種資料を印刷する。

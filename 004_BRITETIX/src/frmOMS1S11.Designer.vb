@@ -23,65 +23,65 @@ Partial Class frmOMS1S11
         Me.lblTani10 = New System.Windows.Forms.Label
         Me.grp1 = New System.Windows.Forms.GroupBox
         Me.grpDen1 = New System.Windows.Forms.GroupBox
-        Me.radSecond1 = New Alvovia.CnView.ctlRadioButton
-        Me.radPrimary1 = New Alvovia.CnView.ctlRadioButton
+        Me.radSecond1 = New BRITETIX.ctlRadioButton
+        Me.radPrimary1 = New BRITETIX.ctlRadioButton
         Me.lblTani01 = New System.Windows.Forms.Label
-        Me.txtNum01 = New Alvovia.CnView.ctlNumberBox
+        Me.txtNum01 = New BRITETIX.ctlNumberBox
         Me.btnCalc1 = New System.Windows.Forms.Button
-        Me.rdoCalc1Method5 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc1Method3 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc1Method4 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc1Method2 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc1Method1 = New Alvovia.CnView.ctlRadioButton
+        Me.rdoCalc1Method5 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc1Method3 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc1Method4 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc1Method2 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc1Method1 = New BRITETIX.ctlRadioButton
         Me.btnCalc = New System.Windows.Forms.Button
         Me.grp2 = New System.Windows.Forms.GroupBox
         Me.grpDen2 = New System.Windows.Forms.GroupBox
-        Me.radSecond2 = New Alvovia.CnView.ctlRadioButton
-        Me.radPrimary2 = New Alvovia.CnView.ctlRadioButton
+        Me.radSecond2 = New BRITETIX.ctlRadioButton
+        Me.radPrimary2 = New BRITETIX.ctlRadioButton
         Me.lblTani02 = New System.Windows.Forms.Label
-        Me.txtNum02 = New Alvovia.CnView.ctlNumberBox
+        Me.txtNum02 = New BRITETIX.ctlNumberBox
         Me.btnCalc2 = New System.Windows.Forms.Button
-        Me.rdoCalc2Method5 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc2Method3 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc2Method4 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc2Method2 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc2Method1 = New Alvovia.CnView.ctlRadioButton
+        Me.rdoCalc2Method5 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc2Method3 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc2Method4 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc2Method2 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc2Method1 = New BRITETIX.ctlRadioButton
         Me.grp3 = New System.Windows.Forms.GroupBox
         Me.grpDen3 = New System.Windows.Forms.GroupBox
-        Me.radSecond3 = New Alvovia.CnView.ctlRadioButton
-        Me.radPrimary3 = New Alvovia.CnView.ctlRadioButton
+        Me.radSecond3 = New BRITETIX.ctlRadioButton
+        Me.radPrimary3 = New BRITETIX.ctlRadioButton
         Me.lblTani03 = New System.Windows.Forms.Label
-        Me.txtNum03 = New Alvovia.CnView.ctlNumberBox
+        Me.txtNum03 = New BRITETIX.ctlNumberBox
         Me.btnCalc3 = New System.Windows.Forms.Button
-        Me.rdoCalc3Method5 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc3Method3 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc3Method4 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc3Method2 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc3Method1 = New Alvovia.CnView.ctlRadioButton
+        Me.rdoCalc3Method5 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc3Method3 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc3Method4 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc3Method2 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc3Method1 = New BRITETIX.ctlRadioButton
         Me.grp4 = New System.Windows.Forms.GroupBox
         Me.grpDen4 = New System.Windows.Forms.GroupBox
-        Me.radSecond4 = New Alvovia.CnView.ctlRadioButton
-        Me.radPrimary4 = New Alvovia.CnView.ctlRadioButton
+        Me.radSecond4 = New BRITETIX.ctlRadioButton
+        Me.radPrimary4 = New BRITETIX.ctlRadioButton
         Me.lblTani04 = New System.Windows.Forms.Label
-        Me.txtNum04 = New Alvovia.CnView.ctlNumberBox
+        Me.txtNum04 = New BRITETIX.ctlNumberBox
         Me.btnCalc4 = New System.Windows.Forms.Button
-        Me.rdoCalc4Method5 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc4Method3 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc4Method4 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc4Method2 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc4Method1 = New Alvovia.CnView.ctlRadioButton
+        Me.rdoCalc4Method5 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc4Method3 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc4Method4 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc4Method2 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc4Method1 = New BRITETIX.ctlRadioButton
         Me.grp5 = New System.Windows.Forms.GroupBox
         Me.grpDen5 = New System.Windows.Forms.GroupBox
-        Me.radSecond5 = New Alvovia.CnView.ctlRadioButton
-        Me.radPrimary5 = New Alvovia.CnView.ctlRadioButton
+        Me.radSecond5 = New BRITETIX.ctlRadioButton
+        Me.radPrimary5 = New BRITETIX.ctlRadioButton
         Me.lblTani05 = New System.Windows.Forms.Label
-        Me.txtNum05 = New Alvovia.CnView.ctlNumberBox
+        Me.txtNum05 = New BRITETIX.ctlNumberBox
         Me.btnCalc5 = New System.Windows.Forms.Button
-        Me.rdoCalc5Method5 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc5Method3 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc5Method4 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc5Method2 = New Alvovia.CnView.ctlRadioButton
-        Me.rdoCalc5Method1 = New Alvovia.CnView.ctlRadioButton
+        Me.rdoCalc5Method5 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc5Method3 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc5Method4 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc5Method2 = New BRITETIX.ctlRadioButton
+        Me.rdoCalc5Method1 = New BRITETIX.ctlRadioButton
         Me.lblTani06 = New System.Windows.Forms.Label
         Me.lblNum01 = New System.Windows.Forms.Label
         Me.lblMessage = New System.Windows.Forms.Label
@@ -1035,65 +1035,65 @@ Partial Class frmOMS1S11
     Friend WithEvents grp1 As System.Windows.Forms.GroupBox
     Friend WithEvents btnCalc As System.Windows.Forms.Button
     Friend WithEvents lblTani01 As System.Windows.Forms.Label
-    Friend WithEvents txtNum01 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents txtNum01 As BRITETIX.ctlNumberBox
     Friend WithEvents btnCalc1 As System.Windows.Forms.Button
     Friend WithEvents grp2 As System.Windows.Forms.GroupBox
     Friend WithEvents lblTani02 As System.Windows.Forms.Label
-    Friend WithEvents txtNum02 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents txtNum02 As BRITETIX.ctlNumberBox
     Friend WithEvents btnCalc2 As System.Windows.Forms.Button
     Friend WithEvents grp3 As System.Windows.Forms.GroupBox
     Friend WithEvents lblTani03 As System.Windows.Forms.Label
-    Friend WithEvents txtNum03 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents txtNum03 As BRITETIX.ctlNumberBox
     Friend WithEvents btnCalc3 As System.Windows.Forms.Button
     Friend WithEvents grp4 As System.Windows.Forms.GroupBox
     Friend WithEvents lblTani04 As System.Windows.Forms.Label
-    Friend WithEvents txtNum04 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents txtNum04 As BRITETIX.ctlNumberBox
     Friend WithEvents btnCalc4 As System.Windows.Forms.Button
     Friend WithEvents grp5 As System.Windows.Forms.GroupBox
     Friend WithEvents lblTani05 As System.Windows.Forms.Label
-    Friend WithEvents txtNum05 As Alvovia.CnView.ctlNumberBox
+    Friend WithEvents txtNum05 As BRITETIX.ctlNumberBox
     Friend WithEvents btnCalc5 As System.Windows.Forms.Button
     Friend WithEvents lblTani06 As System.Windows.Forms.Label
     Friend WithEvents lblNum01 As System.Windows.Forms.Label
-    Friend WithEvents rdoCalc1Method2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc1Method1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc1Method5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc1Method3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc1Method4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc2Method5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc2Method3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc2Method4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc2Method2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc2Method1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc3Method5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc3Method3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc3Method4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc3Method2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc3Method1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc4Method5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc4Method3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc4Method4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc4Method2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc4Method1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc5Method5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc5Method3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc5Method4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc5Method2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents rdoCalc5Method1 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents rdoCalc1Method2 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc1Method1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc1Method5 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc1Method3 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc1Method4 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc2Method5 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc2Method3 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc2Method4 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc2Method2 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc2Method1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc3Method5 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc3Method3 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc3Method4 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc3Method2 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc3Method1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc4Method5 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc4Method3 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc4Method4 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc4Method2 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc4Method1 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc5Method5 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc5Method3 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc5Method4 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc5Method2 As BRITETIX.ctlRadioButton
+    Friend WithEvents rdoCalc5Method1 As BRITETIX.ctlRadioButton
     Friend WithEvents grpDen1 As System.Windows.Forms.GroupBox
-    Friend WithEvents radSecond1 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents radPrimary1 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radSecond1 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrimary1 As BRITETIX.ctlRadioButton
     Friend WithEvents grpDen2 As System.Windows.Forms.GroupBox
-    Friend WithEvents radSecond2 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents radPrimary2 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radSecond2 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrimary2 As BRITETIX.ctlRadioButton
     Friend WithEvents grpDen3 As System.Windows.Forms.GroupBox
-    Friend WithEvents radSecond3 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents radPrimary3 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radSecond3 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrimary3 As BRITETIX.ctlRadioButton
     Friend WithEvents grpDen4 As System.Windows.Forms.GroupBox
-    Friend WithEvents radSecond4 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents radPrimary4 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radSecond4 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrimary4 As BRITETIX.ctlRadioButton
     Friend WithEvents grpDen5 As System.Windows.Forms.GroupBox
-    Friend WithEvents radSecond5 As Alvovia.CnView.ctlRadioButton
-    Friend WithEvents radPrimary5 As Alvovia.CnView.ctlRadioButton
+    Friend WithEvents radSecond5 As BRITETIX.ctlRadioButton
+    Friend WithEvents radPrimary5 As BRITETIX.ctlRadioButton
     Friend WithEvents lblMessage As System.Windows.Forms.Label
 End Class

@@ -1188,9 +1188,9 @@ Public Class frmOMS1S11
         Dim recOtherInertia As REC_OTHER_INERTIA = Nothing
 
         Try
-            ' The record is sized from C_MAXCNT_SAVE_INERTIA, and slots 0 to 4 are written below,
-            ' so that constant must be at least 5.
-            recOtherInertia = New REC_OTHER_INERTIA(C_MAXCNT_SAVE_INERTIA - 1)
+            ' The record is sized from OTHER_INERTIA_NUM (upper bound 4), and slots 0 to 4 are
+            ' written below.
+            recOtherInertia = New REC_OTHER_INERTIA(OTHER_INERTIA_NUM)
 
             'その他の慣性モーメント設定
             If radPrimary1.Checked = True Then

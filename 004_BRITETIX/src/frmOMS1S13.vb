@@ -1637,6 +1637,99 @@ NOT_CALC:
     End Function
 
     ''' <summary>
+    ''' イナーシャ情報の設定処理
+    ''' </summary>
+    ''' <remarks>
+    ''' The reverse of DispInertiaInfo: the inputs of all four tabs go to the work lists of
+    ''' CCalcData, the calculated tab to WorkInertiaTab, and the per-piece inertia (10^-4 kg·m²,
+    ''' before and after the reduction ratio) and the work mass to the DEFINE work values that
+    ''' frmJALNOTIA1M06 shows and Common2.ReCalcWorkOtherMoment refers again.
+    ''' </remarks>
+    Private Sub SetInertiaInfo()
+        Dim clsLib As CCalcData = Nothing
+        Dim recCylinder(0) As CDefCom.REC_CYLINDER
+        Dim recHollow(0) As CDefCom.REC_HOLLOW_CYLINDER
+        Dim recRectangl(0) As CDefCom.REC_RECTANGL
+        Dim recDirect(0) As CDefCom.REC_DIRECT_INPUT
+
+        Try
+            clsLib = CCalcData.GetInstance()
+
+            recCylinder(0) = New CDefCom.REC_CYLINDER(True)
+            With recCylinder(0)
+                .intAxis = If(radXY00.Checked, 1, 2)
+                .intMethod = If(radMode01.Checked, 1, 2)
+                .strD = Me.TextD10.Text
+                .strL = Me.TextL0.Text
+                .intMaterial = Me.cboMaterial0.SelectedIndex
+                .strDensity = Me.TextP0.Text
+                .strMass = Me.TextM0.Text
+                If m_iTabKbn = 0 Then .strInertia = Me.lblInertia0.Text
+            End With
+
+            recHollow(0) = New CDefCom.REC_HOLLOW_CYLINDER(True)
+            With recHollow(0)
+                .intAxis = If(radXY10.Checked, 1, 2)
+                .intMethod = If(radMode11.Checked, 1, 2)
+                .strD1 = Me.TextD11.Text
+                .strD2 = Me.TextD2.Text
+                .strL = Me.TextL1.Text
+                .intMaterial = Me.cboMaterial1.SelectedIndex
+                .strDensity = Me.TextP1.Text
+                .strMass = Me.TextM1.Text
+                If m_iTabKbn = 1 Then .strInertia = Me.lblInertia0.Text
+            End With
+
+            recRectangl(0) = New CDefCom.REC_RECTANGL(True)
+            With recRectangl(0)
+                .intAxis = If(radXY20.Checked, 1, 2)
+                .intMethod = If(radMode21.Checked, 1, 2)
+                .strA = Me.TextA0.Text
+                .strB = Me.TextB.Text
+                .strC = Me.TextC.Text
+                .intMaterial = Me.cboMaterial2.SelectedIndex
+                .strDensity = Me.TextP2.Text
+                .strMass = Me.TextM2.Text
+                If m_iTabKbn = 2 Then .strInertia = Me.lblInertia0.Text
+            End With
+
+            recDirect(0) = New CDefCom.REC_DIRECT_INPUT(True)
+            With recDirect(0)
+                .strInpInertia = Me.txtWorkInertia.Text
+                .strMass = Me.TextM3.Text
+                If m_iTabKbn = 3 Then .strInertia = Me.lblInertia0.Text
+            End With
+
+            ' Each list is cleared first, so that the Add loads the one-entry array whole.
+            clsLib.WorkInitCylinderInfo()
+            clsLib.WorkAddCylinderInfo(0, recCylinder)
+            clsLib.WorkInitHollowCylinderInfo()
+            clsLib.WorkAddHollowCylinderInfo(0, recHollow)
+            clsLib.WorkInitRectanglInfo()
+            clsLib.WorkAddRectanglInfo(0, recRectangl)
+            clsLib.WorkInitDirectInputInfo()
+            clsLib.WorkAddDirectInputInfo(0, recDirect)
+            clsLib.WorkInertiaTab = m_iTabKbn
+
+            ' GetInertiaValue left the tab's inertia in G_Num(7), in kg·m² on tabs 0 to 2 and in
+            ' 10^-4 kg·m² on the direct-input tab, and the mass in G_decWorkMass on tabs 0 to 2.
+            If m_iTabKbn = 3 Then
+                DEFINE.G_decPieceWorkInertia = CDec(DEFINE.G_Num(7))
+                DEFINE.G_decWorkMass = CDec(Val(Me.TextM3.Text))
+            Else
+                DEFINE.G_decPieceWorkInertia = CDec(DEFINE.G_Num(7)) * 10000
+            End If
+            DEFINE.G_decPieceWorkInertiaDisp = m_decInertia
+            DEFINE.G_decWorkMassDisp = CDec(Val(Me.TextM(m_iTabKbn).Text))
+
+        Catch ex As Exception
+            Call Library.OutErrorLog(System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
+            Throw ex
+        End Try
+
+    End Sub
+
+    ''' <summary>
     ''' Resets only the boxes that feed the formula for the current axis and mode. A density box is
     ''' included only when it is enabled and writable, because a density taken from the material
     ''' list cannot be wrong.

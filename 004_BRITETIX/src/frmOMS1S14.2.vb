@@ -1,10 +1,9 @@
 Imports Alvovia.CnView
-Imports BRITETIX.Common
 Imports VB = Microsoft.VisualBasic
 
 
 Partial Public Class frmOMS1S14
-    Inherits Common.BaseForm
+    Inherits BaseForm
 
     '------------------------------------------------------------------------------------------------
     '初期色設定

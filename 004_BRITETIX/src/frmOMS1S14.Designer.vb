@@ -1,12 +1,10 @@
 Option Strict Off
 Option Explicit On
 
-Imports OMS
-Imports OMS.libOMS
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmOMS1S14
-    Inherits OMS.BaseForm
+    Inherits BaseForm
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -20,8 +18,8 @@ Partial Public Class frmOMS1S14
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents radXY01 As OMS.ctlRadioButton
-    Friend WithEvents radXY00 As OMS.ctlRadioButton
+    Friend WithEvents radXY01 As BRITETIX.ctlRadioButton
+    Friend WithEvents radXY00 As BRITETIX.ctlRadioButton
     Friend WithEvents grpRpm As System.Windows.Forms.GroupBox
     Friend WithEvents grpBrand As System.Windows.Forms.GroupBox
     Friend WithEvents lblTitle02 As System.Windows.Forms.Label

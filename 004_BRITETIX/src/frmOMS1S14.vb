@@ -1,6 +1,5 @@
 Option Strict On
 
-Imports BRITETIX.COM.CS_ClearForm.Form1
 
 Partial Public Class frmOMS1S14
     Inherits BRITETIX.BaseForm
@@ -12,7 +11,7 @@ Partial Public Class frmOMS1S14
 
     Public Sub New()
 
-        Dim clsCom As COM.CS_COMLIB.CComLib = Nothing
+        Dim clsCom As CComLib = Nothing
 
         Try
             ' この呼び出しは、Windows フォーム デザイナで必要です。
@@ -20,8 +19,8 @@ Partial Public Class frmOMS1S14
 
             ' Only the two Chinese modes change the font. Windows XP gets SimHei and every other
             ' OS gets SimSun-ExtB.
-            If SharedValues.Language_Mode = COM.SharedValues.LANGUAGE.Chinese_Hantai OrElse SharedValues.Language_Mode = COM.SharedValues.LANGUAGE.Chinese_Kantai Then
-                clsCom = New COM.CS_COMLIB.CComLib()
+            If SharedValues.Language_Mode = SharedValues.LANGUAGE.Chinese_Hantai OrElse SharedValues.Language_Mode = SharedValues.LANGUAGE.Chinese_Kantai Then
+                clsCom = New CComLib()
                 'フォント設定を行う
                 If SharedValues.OSVersion = SharedValues.OS.WindowsXP Then
                     clsCom.SetFontName(Me, "SimHei")
@@ -64,7 +63,7 @@ Partial Public Class frmOMS1S14
 
     'フォームの初期化
     Private Sub InitInstance()
-        Dim clsCom As COM.CS_COMLIB.CComLib = Nothing
+        Dim clsCom As CComLib = Nothing
         Dim al As ArrayList = Nothing
         Dim i As Int32
         Try
@@ -79,7 +78,7 @@ Partial Public Class frmOMS1S14
             SetBtnCtrl()                                                    'ボタン初期化
             SetLabel()                                                      'ラベル設定
 
-            clsCom = New COM.CS_COMLIB.CComLib()
+            clsCom = New CComLib()
             al = clsCom.GetAllCtrl(Me)
 
             'テキストボックスのイベントを設定する
@@ -108,14 +107,14 @@ Partial Public Class frmOMS1S14
     ''' <remarks></remarks>
     Private Sub SetBtnCtrl()
         Dim alControls As ArrayList = Nothing
-        Dim clsCom As COM.CS_COMLIB.CComLib = Nothing
+        Dim clsCom As CComLib = Nothing
         Dim iCtrlIdx As Int32
         Dim clsIcompare As IComparer = Nothing
 
         Try
-            clsCom = New COM.CS_COMLIB.CComLib()
+            clsCom = New CComLib()
             'ボタンコントロールを取得
-            alControls = clsCom.GetCtrl(Me, COM.CS_COMLIB.CComLib.ENUM_CTRL_TYPE.CTRL_BTN)
+            alControls = clsCom.GetCtrl(Me, CComLib.ENUM_CTRL_TYPE.CTRL_BTN)
             ' With no buttons the upper bound is -1, which gives an empty array and no handlers.
             ReDim m_btnCtrl(alControls.Count - 1)
             For iCtrlIdx = 0 To m_btnCtrl.Length - 1
@@ -126,7 +125,7 @@ Partial Public Class frmOMS1S14
             ' The sort fixes the order that SetBtnImage relies on. Position i in m_btnCtrl is
             ' paired with the i-th record returned by GetBtn, so changing the comparer or the
             ' buttons' order changes which caption lands on which button.
-            clsIcompare = New CTabindexCompare()
+            clsIcompare = New CTabindexCompare(0)
             'タブインデックスでソートする
             Array.Sort(m_btnCtrl, clsIcompare)
 
