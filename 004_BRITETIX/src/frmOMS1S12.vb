@@ -469,7 +469,7 @@ Public Class frmOMS1S12
                 .strMass = TextNum00.Text
                 .strTurningRadius = TextNum01.Text
                 .strCoefficientOfFriction = TextNum02.Text
-                .strDispLoadTorque = TextNum03.Text
+                .strDispLoadTorque = New CCalc().CalcRound(m_decLoadTorque, 3).ToString("########0.000")
                 .strLoadTorque = m_decLoadTorque.ToString
             End With
 

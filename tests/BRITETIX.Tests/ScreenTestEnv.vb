@@ -1,0 +1,55 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' The program keeps its state in shared fields (G_*, CCalcData, SharedValues), so its tests run
+' one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the screen tests need of the program's start: the shipped database on the shared
+''' connection with the message and system caches, as frmOMS1M00 sets them up; private members
+''' called as the program's own buttons call them; and the message boxes a call shows, read and
+''' closed so that no dialog stays open.
+''' </summary>
+Friend Module ScreenTestEnv
+
+    Friend Sub Connect()
+        If SharedValues.Connection IsNot Nothing AndAlso SharedValues.Connection.State = ConnectionState.Open Then Exit Sub
+        SharedValues.DataFilePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data") & Path.DirectorySeparatorChar
+        SharedValues.ImageFilePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "image") & Path.DirectorySeparatorChar
+        SharedValues.MDBFileName = "BRITETIX.db"
+        SharedValues.MDBPassword = "britetix"
+        ConnectDataBase()
+        GetM_MESSAGE_Cash()
+        GetM_SYSTEM_Cash()
+        G_G = 9.8!
+        G_PI = CSng(Math.PI)
+    End Sub
+
+    Friend Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
+    End Function
+
+    ''' <summary>Runs the action and returns the texts of the message boxes it showed.</summary>
+    Friend Function ShownMessages(ByVal action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Using t As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                       ' Mono's MessageBox form keeps its text in this field.
+                                       Dim fi = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                       If fi IsNot Nothing Then
+                                           texts.Add(CStr(fi.GetValue(f)))
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            action()
+        End Using
+        Return texts
+    End Function
+
+End Module
