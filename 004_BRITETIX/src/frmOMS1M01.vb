@@ -1042,6 +1042,340 @@ Public Class frmOMS1M01
         End Try
     End Function
 
+    '************************************************************
+    ' 機能：ファイルデータ読込
+    ' 引数：asReadData  CsvDataGetで取得した374項目
+    ' 戻値：True:正常 False:異常
+    ' 機能説明：frmOMS1S05.DataWriteが書いた各項目を、書き出した元へ戻す
+    ' 備考：項目の位置はCDefCom.FILE_DATAの順。空欄で書かれた計算情報は未設定（Nothing）に戻す
+    Private Function DataRead(ByVal asReadData() As String) As Boolean
+        Dim i As Integer
+        Dim intIdx As Integer
+        Dim blnSet As Boolean
+        Dim objCalcData As CCalcData = Nothing
+        Dim recTrans As REC_TRANSMISSION_MECHANISM
+        Dim recOt As REC_OTHER_INERTIA
+        Dim recCy(INERTIA_NUM) As REC_CYLINDER
+        Dim recHC(INERTIA_NUM) As REC_HOLLOW_CYLINDER
+        Dim recRe(INERTIA_NUM) As REC_RECTANGL
+        Dim recLi(INERTIA_NUM) As REC_LINEAR
+        Dim recWC(0) As REC_CYLINDER
+        Dim recWHC(0) As REC_HOLLOW_CYLINDER
+        Dim recWRe(0) As REC_RECTANGL
+        Dim recWDi(0) As REC_DIRECT_INPUT
+        Dim recLt As REC_LOADTORQUE
+
+        Try
+            DataRead = False
+
+            G_CustomerName = asReadData(FILE_DATA.CUSTOMERNAME)
+            G_Note = asReadData(FILE_DATA.BIKO)
+            G_Structure = CInt(asReadData(FILE_DATA.KIKO))
+            For i = 0 To 8
+                G_Option(i) = CInt(asReadData(FILE_DATA.DENTATU + i))
+            Next i
+            G_Option_MotorRack = CInt(asReadData(FILE_DATA.FIX_OPTION))
+
+            For i = 0 To 20
+                G_Num(i) = CDbl(asReadData(FILE_DATA.G_NUM0 + i))
+            Next i
+            For i = 0 To 8
+                G_OMS1S01_Param.dblNum(i) = CDbl(asReadData(FILE_DATA.OMS1S01_DBLNUM0 + i))
+            Next i
+
+            objCalcData = CCalcData.GetInstance()
+
+            '伝動機構情報
+            objCalcData.InitTransMechInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S10_MEHOD1)) = False Then
+                With recTrans
+                    .intMethod1 = CInt(asReadData(FILE_DATA.OMS1S10_MEHOD1))
+                    .intMethod2 = CInt(asReadData(FILE_DATA.OMS1S10_MEHOD2))
+                    .strPulleyDiameter1 = asReadData(FILE_DATA.OMS1S10_DIAMETER_1)
+                    .strPulleyDiameter2 = asReadData(FILE_DATA.OMS1S10_DIAMETER_2)
+                    .strPulleyThickness1 = asReadData(FILE_DATA.OMS1S10_THICK_1)
+                    .strPulleyThickness2 = asReadData(FILE_DATA.OMS1S10_THICK_2)
+                    .intMaterialDensityIdx1 = CInt(asReadData(FILE_DATA.OMS1S10_DENSITY_1))
+                    .strMaterialDensity1 = asReadData(FILE_DATA.OMS1S10_DENSITY_IDX_1)
+                    .intMaterialDensityIdx2 = CInt(asReadData(FILE_DATA.OMS1S10_DENSITY_2))
+                    .strMaterialDensity2 = asReadData(FILE_DATA.OMS1S10_DENSITY_IDX_2)
+                    .strPulleyMass1 = asReadData(FILE_DATA.OMS1S10_MASS_1)
+                    .strPulleyMass2 = asReadData(FILE_DATA.OMS1S10_MASS_2)
+                    .strBeltMass = asReadData(FILE_DATA.OMS1S10_BELT_MASS)
+                    .strEfficiency = asReadData(FILE_DATA.OMS1S10_EFFICIENCY)
+                    .strTeethNum1 = asReadData(FILE_DATA.OMS1S10_TEETH_NUM_1)
+                    .strTeethNum2 = asReadData(FILE_DATA.OMS1S10_TEETH_NUM_2)
+                    .strInertia = asReadData(FILE_DATA.OMS1S10_LOAD_MOMENT)
+                    .strReducationRatio = asReadData(FILE_DATA.OMS1S10_REDUCTION)
+                End With
+                objCalcData.AddTransMechInfo(recTrans)
+            End If
+
+            'その他慣性項目（5件 × 3項目 + 合計）
+            objCalcData.InitOtherInertiaInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S11_DENTUATU_1)) = False Then
+                recOt = New REC_OTHER_INERTIA(OTHER_INERTIA_NUM)
+                For i = 0 To OTHER_INERTIA_NUM
+                    intIdx = FILE_DATA.OMS1S11_DENTUATU_1 + i * 3
+                    recOt.recOtherInertia(i).intDentatuKbn = CInt(asReadData(intIdx))
+                    recOt.recOtherInertia(i).intInertiaType = CInt(asReadData(intIdx + 1))
+                    recOt.recOtherInertia(i).strInertiaRslt = asReadData(intIdx + 2)
+                Next i
+                recOt.strInertiaTotalRslt = asReadData(FILE_DATA.OMS1S11_CALC_RSLT)
+                objCalcData.AddOtherInertiaInfo(recOt)
+            End If
+
+            ' The shape lists below hold five entries; an entry written as blanks stays unset, and a
+            ' list with no set entry stays Nothing.
+            '円柱情報（11項目）
+            objCalcData.InitCylinderInfo()
+            blnSet = False
+            For i = 0 To INERTIA_NUM
+                intIdx = FILE_DATA.OMS1S03_CYL_ROTATION_1 + i * 11
+                If IsEmpty(asReadData(intIdx)) = False Then
+                    recCy(i) = ReadCylinder(asReadData, intIdx, True)
+                    blnSet = True
+                End If
+            Next i
+            If blnSet Then objCalcData.AddCylinderInfo(0, recCy)
+
+            '中空円柱情報（12項目）
+            objCalcData.InitHollowCylinderInfo()
+            blnSet = False
+            For i = 0 To INERTIA_NUM
+                intIdx = FILE_DATA.OMS1S03_HOL_ROTATION_1 + i * 12
+                If IsEmpty(asReadData(intIdx)) = False Then
+                    recHC(i) = ReadHollowCylinder(asReadData, intIdx, True)
+                    blnSet = True
+                End If
+            Next i
+            If blnSet Then objCalcData.AddHollowCylinderInfo(0, recHC)
+
+            '角柱情報（12項目）
+            objCalcData.InitRectanglInfo()
+            blnSet = False
+            For i = 0 To INERTIA_NUM
+                intIdx = FILE_DATA.OMS1S03_REC_ROTATION_1 + i * 12
+                If IsEmpty(asReadData(intIdx)) = False Then
+                    recRe(i) = ReadRectangl(asReadData, intIdx, True)
+                    blnSet = True
+                End If
+            Next i
+            If blnSet Then objCalcData.AddRectanglInfo(0, recRe)
+
+            '直動情報（4項目）
+            objCalcData.InitLinearInfo()
+            blnSet = False
+            For i = 0 To INERTIA_NUM
+                intIdx = FILE_DATA.OMS1S03_LIN_TANI_IDOU_1 + i * 4
+                If IsEmpty(asReadData(intIdx)) = False Then
+                    recLi(i) = New REC_LINEAR(True)
+                    With recLi(i)
+                        .strUnitMove = asReadData(intIdx)
+                        .strMass = asReadData(intIdx + 1)
+                        .strNum = asReadData(intIdx + 2)
+                        .strInertia = asReadData(intIdx + 3)
+                    End With
+                    blnSet = True
+                End If
+            Next i
+            If blnSet Then objCalcData.AddLinearInfo(0, recLi)
+
+            'ワーク情報（frmOMS1S13）
+            objCalcData.WorkInertiaTab = CInt(asReadData(FILE_DATA.OMS1S13_LAST_TAB))
+
+            objCalcData.WorkInitCylinderInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S13_CYL_ROTATION)) = False Then
+                recWC(0) = ReadCylinder(asReadData, FILE_DATA.OMS1S13_CYL_ROTATION, False)
+                objCalcData.WorkAddCylinderInfo(0, recWC)
+            End If
+
+            objCalcData.WorkInitHollowCylinderInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S13_HOL_ROTATION)) = False Then
+                recWHC(0) = ReadHollowCylinder(asReadData, FILE_DATA.OMS1S13_HOL_ROTATION, False)
+                objCalcData.WorkAddHollowCylinderInfo(0, recWHC)
+            End If
+
+            objCalcData.WorkInitRectanglInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S13_REC_ROTATION)) = False Then
+                recWRe(0) = ReadRectangl(asReadData, FILE_DATA.OMS1S13_REC_ROTATION, False)
+                objCalcData.WorkAddRectanglInfo(0, recWRe)
+            End If
+
+            objCalcData.WorkInitDirectInputInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S13_DIR_MOMENT_INPUT)) = False Then
+                recWDi(0) = New REC_DIRECT_INPUT(True)
+                With recWDi(0)
+                    .strInpInertia = asReadData(FILE_DATA.OMS1S13_DIR_MOMENT_INPUT)
+                    .strMass = asReadData(FILE_DATA.OMS1S13_DIR_SITURYO)
+                    .strInertia = asReadData(FILE_DATA.OMS1S13_DIR_MOMENT_RSLT)
+                End With
+                objCalcData.WorkAddDirectInputInfo(0, recWDi)
+            End If
+
+            '負荷トルク情報（frmOMS1S12）
+            objCalcData.InitLoadTorqueInfo()
+            If IsEmpty(asReadData(FILE_DATA.OMS1S12_METHOD)) = False Then
+                With recLt
+                    .intCalcMethod = CInt(asReadData(FILE_DATA.OMS1S12_METHOD))
+                    .strMass = asReadData(FILE_DATA.OMS1S12_SITURYO)
+                    .strTurningRadius = asReadData(FILE_DATA.OMS1S12_HANKEI)
+                    .strCoefficientOfFriction = asReadData(FILE_DATA.OMS1S12_MASATU)
+                    .strDispLoadTorque = asReadData(FILE_DATA.OMS1S12_DISP_TORK)
+                    .strLoadTorque = asReadData(FILE_DATA.OMS1S12_CALC_SITURYO)
+                End With
+                objCalcData.AddLoadTorqueInfo(recLt)
+            End If
+
+            '選定結果（frmOMS1S02）
+            With G_OMS1S02_Param
+                .strMotorName = asReadData(FILE_DATA.OMS1S02_MOTORNAME)
+                .strOrgName = asReadData(FILE_DATA.OMS1S02_ORGNAME)
+                .strSelRstl = asReadData(FILE_DATA.OMS1S02_RSLT)
+                .strSeriseName = asReadData(FILE_DATA.OMS1S02_SERISE_NAME)
+                .strVoltName = asReadData(FILE_DATA.OMS1S02_VOLT_NAME)
+                .strDrvTypeName = asReadData(FILE_DATA.OMS1S02_DRVTYPE_NAME)
+                .strGiyaName = asReadData(FILE_DATA.OMS1S02_GIYA_NAME)
+                .strElectBrakeName = asReadData(FILE_DATA.OMS1S02_EB_NAME)
+                .decLoadSafety = CDec(asReadData(FILE_DATA.OMS1S02_LOAD_SAFETY))
+                .decSafety = CDec(asReadData(FILE_DATA.OMS1S02_SAFETY))
+                .decMaxSafety = CDec(asReadData(FILE_DATA.OMS1S02_MAX_SAFETY))
+                .decEffectSafety = CDec(asReadData(FILE_DATA.OMS1S02_EFFECT_SAFETY))
+                .decAllowMoment = CDec(asReadData(FILE_DATA.OMS1S02_ALLOW_MOMENT))
+                .decRotorInertia = CDec(asReadData(FILE_DATA.OMS1S02_ROTOR_INERTIA))
+                .decAccelRate = CDec(asReadData(FILE_DATA.OMS1S02_ACCEL_RATE))
+                .strMountAngle = asReadData(FILE_DATA.OMS1S02_MOUNT_ANGLE)
+                .decMaxSpeed = CDec(asReadData(FILE_DATA.OMS1S02_MAX_SPEED))
+                .intCable = CInt(asReadData(FILE_DATA.OMS1S02_CABLE_UMU))
+                .decCableLen = CDec(asReadData(FILE_DATA.OMS1S02_CABLE_LEN))
+                ' Flags were written as "1" or "0".
+                .blnStSafety = asReadData(FILE_DATA.OMS1S02_ST_SAFETY_RSLT).Equals("1")
+                .blnStInertia = asReadData(FILE_DATA.OMS1S02_ST_INERTIA_RSLT).Equals("1")
+                .blnStAcceleration = asReadData(FILE_DATA.OMS1S02_ST_ACCELERATION_RSLT).Equals("1")
+                .blnSvInertia = asReadData(FILE_DATA.OMS1S02_SV_INERTIA_RSLT).Equals("1")
+                .blnSvLoadSafety = asReadData(FILE_DATA.OMS1S02_SV_LOADSAFETY_RSLT).Equals("1")
+                .blnSvEffectLoadSafety = asReadData(FILE_DATA.OMS1S02_SV_EFFECTLOADSAFETY_RSLT).Equals("1")
+                .blnSvMaxLoadSafety = asReadData(FILE_DATA.OMS1S02_SV_MAXLOAD_SAFETY).Equals("1")
+                .blnMaxSpeed = asReadData(FILE_DATA.OMS1S02_MAX_SPEED_FLG).Equals("1")
+                For i = 0 To 5
+                    .intCombo(i) = asReadData(FILE_DATA.OMS1S02_CMBO_1 + i)
+                Next i
+                .strSafe = asReadData(FILE_DATA.OMS1S02_INP_SAFE)
+            End With
+
+            '計算結果
+            G_dblKaju = CDbl(asReadData(FILE_DATA.CALC_KAJU))
+            G_sngKaju = CDec(asReadData(FILE_DATA.DISP_KAJU))
+            G_dblLoadValue = CDbl(asReadData(FILE_DATA.CALC_LOAD_VAL))
+            G_LoadValue = CDec(asReadData(FILE_DATA.DISP_LOAD_VAL))
+            G_dblInertiaValue = CDbl(asReadData(FILE_DATA.CALC__INERTIA_VAL))
+            G_InertiaValue = CDec(asReadData(FILE_DATA.DISP_INERTIA_VAL))
+            G_dblUnit = CDbl(asReadData(FILE_DATA.CALC_UNIT))
+            G_Unit = CSng(asReadData(FILE_DATA.DISP_UNIT))
+            G_dblRpm = CDbl(asReadData(FILE_DATA.CALC_RPM))
+            G_Rpm = CSng(asReadData(FILE_DATA.DISP_RPM))
+            G_decAccelTorque = CDec(asReadData(FILE_DATA.DECACCEL_TORQUE))
+            G_decSyoyouTorque = CDec(asReadData(FILE_DATA.DECSYOYOU_TORQUE))
+            G_decRotor = CDec(asReadData(FILE_DATA.DECROTOR))
+            G_AccelRate = CDec(asReadData(FILE_DATA.ACCEL_RATE))
+            G_KikouInertia = CDec(asReadData(FILE_DATA.KIKOU_INERTIA))
+            G_PulsNum = CDec(asReadData(FILE_DATA.PULS_NUM))
+            G_PulsVelocity = CDec(asReadData(FILE_DATA.PULS_VELOCITY))
+            G_MaxTeikakuTorque = CDec(asReadData(FILE_DATA.MAX_TEIKAKU_TORQUE))
+            G_MaxSyunjiTorque = CDec(asReadData(FILE_DATA.MAX_SYUNJI_TORQUE))
+            G_AmtMov = CDec(asReadData(FILE_DATA.AMTMOV))
+            G_decPieceWorkInertia = CDec(asReadData(FILE_DATA.CALC_WORK_INERTIA))
+            G_decPieceWorkInertiaDisp = CDec(asReadData(FILE_DATA.DISP_WORK_INERTIA))
+            G_decWorkMass = CDec(asReadData(FILE_DATA.CALC_WORK_MASS))
+            G_decWorkMassDisp = CDec(asReadData(FILE_DATA.DISP_WORK_MASS))
+            G_WorkInertia = CDec(asReadData(FILE_DATA.TABLE_WORK_INERTIA))
+            G_WorkInertia_Print = CDec(asReadData(FILE_DATA.TABLE_WORK_INERTIA_PRINT))
+
+            DataRead = True
+
+        Catch ex As Exception
+            ' A field that does not convert makes the file unreadable as a whole.
+            Library.MsgBox("ERR3080", ProgramNm) ' データの読込に失敗しました。
+            Call Library.OutErrorLog(System.Reflection.MethodInfo.GetCurrentMethod.Name, ex)
+            DataRead = False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 円柱の項目読込：軸、計算方法、偏心有無、直径、長さ、材質、密度、質量、[偏心量]、本数、慣性モーメント
+    ''' </summary>
+    ''' <param name="blnHensin">偏心量を含むか（frmOMS1S13のワークは含まない）</param>
+    Private Function ReadCylinder(ByVal asReadData() As String, ByVal intIdx As Integer, ByVal blnHensin As Boolean) As REC_CYLINDER
+        Dim rec As New REC_CYLINDER(True)
+        With rec
+            .intAxis = CInt(asReadData(intIdx))
+            .intMethod = CInt(asReadData(intIdx + 1))
+            .intEccentricity = CInt(asReadData(intIdx + 2))
+            .strD = asReadData(intIdx + 3)
+            .strL = asReadData(intIdx + 4)
+            .intMaterial = CInt(asReadData(intIdx + 5))
+            .strDensity = asReadData(intIdx + 6)
+            .strMass = asReadData(intIdx + 7)
+            If blnHensin Then
+                .strEccentricity = asReadData(intIdx + 8)
+                intIdx += 1
+            End If
+            .strNum = asReadData(intIdx + 8)
+            .strInertia = asReadData(intIdx + 9)
+        End With
+        Return rec
+    End Function
+
+    ''' <summary>
+    ''' 中空円柱の項目読込：軸、計算方法、偏心有無、内径、外径、長さ、材質、密度、質量、[偏心量]、本数、慣性モーメント
+    ''' </summary>
+    Private Function ReadHollowCylinder(ByVal asReadData() As String, ByVal intIdx As Integer, ByVal blnHensin As Boolean) As REC_HOLLOW_CYLINDER
+        Dim rec As New REC_HOLLOW_CYLINDER(True)
+        With rec
+            .intAxis = CInt(asReadData(intIdx))
+            .intMethod = CInt(asReadData(intIdx + 1))
+            .intEccentricity = CInt(asReadData(intIdx + 2))
+            .strD1 = asReadData(intIdx + 3)
+            .strD2 = asReadData(intIdx + 4)
+            .strL = asReadData(intIdx + 5)
+            .intMaterial = CInt(asReadData(intIdx + 6))
+            .strDensity = asReadData(intIdx + 7)
+            .strMass = asReadData(intIdx + 8)
+            If blnHensin Then
+                .strEccentricity = asReadData(intIdx + 9)
+                intIdx += 1
+            End If
+            .strNum = asReadData(intIdx + 9)
+            .strInertia = asReadData(intIdx + 10)
+        End With
+        Return rec
+    End Function
+
+    ''' <summary>
+    ''' 角柱の項目読込：軸、計算方法、偏心有無、A、B、C、材質、密度、質量、[偏心量]、本数、慣性モーメント
+    ''' </summary>
+    Private Function ReadRectangl(ByVal asReadData() As String, ByVal intIdx As Integer, ByVal blnHensin As Boolean) As REC_RECTANGL
+        Dim rec As New REC_RECTANGL(True)
+        With rec
+            .intAxis = CInt(asReadData(intIdx))
+            .intMethod = CInt(asReadData(intIdx + 1))
+            .intEccentricity = CInt(asReadData(intIdx + 2))
+            .strA = asReadData(intIdx + 3)
+            .strB = asReadData(intIdx + 4)
+            .strC = asReadData(intIdx + 5)
+            .intMaterial = CInt(asReadData(intIdx + 6))
+            .strDensity = asReadData(intIdx + 7)
+            .strMass = asReadData(intIdx + 8)
+            If blnHensin Then
+                .strEccentricity = asReadData(intIdx + 9)
+                intIdx += 1
+            End If
+            .strNum = asReadData(intIdx + 9)
+            .strInertia = asReadData(intIdx + 10)
+        End With
+        Return rec
+    End Function
+
     Private Function IsEmpty(ByVal value As Object) As Boolean
         If String.IsNullOrEmpty(value.ToString().Trim()) Then
             Return True

@@ -614,8 +614,8 @@ Public Class frmOMS1S05
                         .Append(String.Empty).Append(",")
                     Next
                 Else
-                    For i = 0 To alRe.Count - 1
-                        If CType(alRe(i), CDefCom.REC_RECTANGL).blnSet = False Then
+                    For i = 0 To alLi.Count - 1
+                        If CType(alLi(i), CDefCom.REC_LINEAR).blnSet = False Then
                             .Append(String.Empty).Append(",")
                             .Append(String.Empty).Append(",")
                             .Append(String.Empty).Append(",")
