@@ -289,15 +289,16 @@ Public Class frmOMS1M01
         G_Structure = 99
     End Sub
 
-    Private Sub frmOMS1M01_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub frmOMS1M01_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
 
         Dim objFrm As System.Windows.Forms.Form = Nothing
         Dim objSelectedButton As Button = Nothing
 
         Try
 
-            ' Activated fires again each time a child dialog closes and the menu regains focus.
-            ' The flag limits the start-up file handling to the first activation.
+            ' Activated fires again each time a child dialog closes and the menu regains focus, and
+            ' without a window manager (Mono under Xvfb) it never fires, so Shown starts it too.
+            ' The flag limits the start-up file handling to the first of these.
             If m_blnActivate = True Then Exit Sub
 
             m_blnActivate = True

@@ -256,10 +256,11 @@ Public Class frmOMS1S05
 
         SharedValues.ShowOnReadCSV = False
     End Sub
-    Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, Me.Shown
         ' This flag is set in Me_Load only when ShowOnReadCSV was True. Activated fires on every
-        ' activation, so the flag is cleared after the first one and the document is opened only
-        ' once. Loading here lets the form appear before the report is read.
+        ' activation (and not at all without a window manager, hence Shown), so the flag is cleared
+        ' after the first one and the document is opened only once. Loading here lets the form
+        ' appear before the report is read.
         If _InitializeOnActivated = True Then
             Cursor = Cursors.WaitCursor
             Application.DoEvents()

@@ -632,7 +632,7 @@ Partial Class frmOMS1S10
         Me.lblInertiaTtl.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.lblInertiaTtl.Location = New System.Drawing.Point(8, 22)
         Me.lblInertiaTtl.Name = "lblInertiaTtl"
-        Me.lblInertiaTtl.Size = New System.Drawing.Size(170, 23)
+        Me.lblInertiaTtl.Size = New System.Drawing.Size(210, 23)
         Me.lblInertiaTtl.TabIndex = 240
         Me.lblInertiaTtl.Text = "Moment of inertia (x10^-4kg・m^2)"
         Me.lblInertiaTtl.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -641,9 +641,9 @@ Partial Class frmOMS1S10
         '
         Me.lblInertia.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblInertia.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblInertia.Location = New System.Drawing.Point(180, 22)
+        Me.lblInertia.Location = New System.Drawing.Point(220, 22)
         Me.lblInertia.Name = "lblInertia"
-        Me.lblInertia.Size = New System.Drawing.Size(150, 23)
+        Me.lblInertia.Size = New System.Drawing.Size(116, 23)
         Me.lblInertia.TabIndex = 241
         Me.lblInertia.Text = ""
         Me.lblInertia.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -662,9 +662,9 @@ Partial Class frmOMS1S10
         '
         Me.lblReducation.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.lblReducation.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.lblReducation.Location = New System.Drawing.Point(180, 22)
+        Me.lblReducation.Location = New System.Drawing.Point(220, 22)
         Me.lblReducation.Name = "lblReducation"
-        Me.lblReducation.Size = New System.Drawing.Size(150, 23)
+        Me.lblReducation.Size = New System.Drawing.Size(116, 23)
         Me.lblReducation.TabIndex = 243
         Me.lblReducation.Text = ""
         Me.lblReducation.TextAlign = System.Drawing.ContentAlignment.MiddleRight
