@@ -443,7 +443,7 @@ Public Class Report
         strSQL = "SELECT Ｔ_モーター.*,M_シリーズ.アルファフラグ FROM Ｔ_モーター "
         ' Because of the INNER JOIN, a motor whose series has no M_シリーズ row returns no rows.
         strSQL += "INNER JOIN M_シリーズ ON Ｔ_モーター.シリーズ = M_シリーズ.シリーズ "
-        strSQL += "WHERE T_モーター.品番 = ?;"
+        strSQL += "WHERE Ｔ_モーター.品番 = ?;"
 
         'データアダプターに接続情報とSQL文をセット
         Adp1.SelectCommand = New System.Data.OleDb.OleDbCommand

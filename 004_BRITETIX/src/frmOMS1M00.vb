@@ -152,12 +152,12 @@ Public Class frmOMS1M00
             CDefCom.p_strKickFile = strArgments(1)
         End If
 
-        ApplicationPath = Application.StartupPath & "\"
+        ApplicationPath = Application.StartupPath & IO.Path.DirectorySeparatorChar
         ' A data folder next to the executable is used directly. Otherwise data and image are
         ' looked for in the parent folder, e.g. startup C:\App\bin gives C:\App\data\.
         If IO.Directory.Exists(ApplicationPath & "data") Then
-            DataFilePath = System.Windows.Forms.Application.StartupPath & "\data\"
-            ImageFilePath = System.Windows.Forms.Application.StartupPath & "\image\"
+            DataFilePath = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "data") & IO.Path.DirectorySeparatorChar
+            ImageFilePath = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "image") & IO.Path.DirectorySeparatorChar
             '開発環境下でのdataディレクトリ判定
         ElseIf (Application.StartupPath.LastIndexOf("\") <> -1) Then
             '開発環境以外(product)
