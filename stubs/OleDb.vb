@@ -17,7 +17,6 @@ Namespace Global.System.Data.OleDb
     ''' データベース接続（SQLite ファイルへの接続を持つ）
     ''' </summary>
     Public Class OleDbConnection
-        Implements IDisposable
 
         Private _sqlite As SqliteConnection
 
@@ -57,10 +56,6 @@ Namespace Global.System.Data.OleDb
                 _sqlite.Dispose()
                 _sqlite = Nothing
             End If
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
         End Sub
     End Class
 
@@ -107,7 +102,6 @@ Namespace Global.System.Data.OleDb
     ''' パラメーター
     ''' </summary>
     Public Class OleDbParameter
-        Public Property ParameterName As String
         Public Property Value As Object
     End Class
 
@@ -119,7 +113,7 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>値を持つパラメーターを末尾に加える（名前は位置の結び付けに使わない）</summary>
         Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As OleDbParameter
-            Dim p As New OleDbParameter With {.ParameterName = parameterName, .Value = value}
+            Dim p As New OleDbParameter With {.Value = value}
             Items.Add(p)
             Return p
         End Function

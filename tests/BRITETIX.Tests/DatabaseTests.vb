@@ -41,7 +41,9 @@ Public Class DatabaseTests
             .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
         Using p As Process = Process.Start(psi)
             Dim output = p.StandardOutput.ReadToEndAsync()
-            If Not p.WaitForExit(60000) Then p.Kill()
+            Dim finished = p.WaitForExit(60000)
+            If Not finished Then p.Kill()
+            Assert.True(finished, "the start-up stopped at a message box (see Error.log)")
             Assert.Equal({"終了しますか？", "モーター選定 － メインメニュー",
                           "BL=ブラシレスモーター,ST=ステッピングモーター,SV=サーボモーター",
                           "BRITETIX モーター選定|全て|11|3.141593"},

@@ -67,7 +67,7 @@ INSERT INTO M_項目初期値 VALUES (2,2,'40'),(2,3,'0.3'),(2,4,'20'),(2,5,'7.8
 -- 3 roll feed: roll dia, mass, width, efficiency, density, load mass, tension, tilt, friction, pressure, quantity
 INSERT INTO M_項目初期値 VALUES (3,2,'50'),(3,3,'1'),(3,4,'100'),(3,5,'0.9'),(3,6,'7.85'),(3,7,'2'),(3,8,'10'),(3,9,'0'),(3,10,'0.05'),(3,12,'20'),(3,13,'2');
 -- 4 index table: table dia, thickness, mass, density, work quantity, work distance
-INSERT INTO M_項目初期値 VALUES (4,2,'300'),(4,3,'10'),(4,4,'5'),(4,5,'2.7'),(4,8,'4'),(4,9,'100');
+INSERT INTO M_項目初期値 VALUES (4,2,'200'),(4,3,'10'),(4,4,'0.85'),(4,5,'2.7'),(4,8,'4'),(4,9,'100');
 -- 6: reduction ratio used by the shape inertia screen when there is no transmission
 INSERT INTO M_項目初期値 VALUES (6,1,'1');
 -- 7 arm: mass, density, A, B, C, e [mm]
