@@ -237,7 +237,14 @@ namespace Alvovia.CxCommon.Control.View
 				if (value != null)
 				{
 					printDocument = value;
-					printerGraphics = printDocument.PrinterSettings.CreateMeasurementGraphics();
+					try
+					{
+						printerGraphics = printDocument.PrinterSettings.CreateMeasurementGraphics();
+					}
+					catch (NotImplementedException)
+					{
+						// Mono has no printer measurement graphics: the page is drawn without head offset, as with no gdi32.
+					}
 				}
 			}
 			get
