@@ -1,0 +1,49 @@
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Constructs every screen the program opens, after opening the settings, database and caches
+''' the way frmOMS1M00 does at start (the test host is not the program's folder, so the data and
+''' image folders are the test's own). A constructor that fails shows a message box and ends the
+''' process, so the screens are built on a thread of their own and a hang fails the test.
+''' </summary>
+Public Class ScreenTests
+
+    <Fact>
+    Public Sub EveryScreenConstructs()
+        Dim settings As New System.Configuration.AppSettingsReader()
+        SharedValues.DataFilePath = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data") & IO.Path.DirectorySeparatorChar
+        SharedValues.ImageFilePath = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "image") & IO.Path.DirectorySeparatorChar
+        SharedValues.MDBFileName = CStr(settings.GetValue("DB_NAME", GetType(String)))
+        SharedValues.MDBPassword = Library.DecryptString(CStr(settings.GetValue("DB_PASS", GetType(String))))
+        Library.ConnectDataBase()
+        Library.GetM_MESSAGE_Cash()
+        Library.GetM_SYSTEM_Cash()
+
+        Dim screens As Func(Of Form)() = {
+            Function() New frmOMS1M01(),
+            Function() New frmJALNOTIA1M02(), Function() New frmJALNOTIA1M03(), Function() New frmOMS1M04(),
+            Function() New frmOMS1M05(), Function() New frmJALNOTIA1M06(), Function() New frmOMS1M07(),
+            Function() New frmOMS1M10(), Function() New frmOMS1M11(), Function() New frmOMS1S01(),
+            Function() New frmOMS1S02(), Function() New frmOMS1S03(), Function() New frmOMS1S04(),
+            Function() New frmOMS1S05(), Function() New frmOMS1S08(), Function() New frmOMS1S09(),
+            Function() New frmOMS1S10(), Function() New frmOMS1S11(), Function() New frmOMS1S12(),
+            Function() New frmOMS1S13(), Function() New frmOMS1S14()}
+        Dim built As New List(Of String)
+        Dim worker As New Thread(
+            Sub()
+                For Each make In screens
+                    Using screen = make()
+                        built.Add(screen.Name)
+                    End Using
+                Next
+            End Sub)
+        worker.SetApartmentState(ApartmentState.STA)
+        worker.IsBackground = True
+        worker.Start()
+        Assert.True(worker.Join(120000), "hung after: " & String.Join(", ", built))
+        Assert.Equal(screens.Length, built.Count)
+    End Sub
+
+End Class
