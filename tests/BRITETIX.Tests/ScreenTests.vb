@@ -3,23 +3,15 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Constructs every screen the program opens, after opening the settings, database and caches
-''' the way frmOMS1M00 does at start (the test host is not the program's folder, so the data and
-''' image folders are the test's own). A constructor that fails shows a message box and ends the
-''' process, so the screens are built on a thread of their own and a hang fails the test.
+''' Constructs every screen the program opens, on the database and caches the start opens. A
+''' constructor that fails shows a message box and ends the process, so the screens are built on a
+''' thread of their own and a hang fails the test.
 ''' </summary>
 Public Class ScreenTests
 
     <Fact>
     Public Sub EveryScreenConstructs()
-        Dim settings As New System.Configuration.AppSettingsReader()
-        SharedValues.DataFilePath = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data") & IO.Path.DirectorySeparatorChar
-        SharedValues.ImageFilePath = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "image") & IO.Path.DirectorySeparatorChar
-        SharedValues.MDBFileName = CStr(settings.GetValue("DB_NAME", GetType(String)))
-        SharedValues.MDBPassword = Library.DecryptString(CStr(settings.GetValue("DB_PASS", GetType(String))))
-        Library.ConnectDataBase()
-        Library.GetM_MESSAGE_Cash()
-        Library.GetM_SYSTEM_Cash()
+        ScreenTestEnv.Connect()
 
         Dim screens As Func(Of Form)() = {
             Function() New frmOMS1M01(),
