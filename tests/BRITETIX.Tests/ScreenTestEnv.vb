@@ -52,4 +52,18 @@ Friend Module ScreenTestEnv
         Return texts
     End Function
 
+    ''' <summary>Shows the screen, lets the test fill it in, then presses Calculation and OK.</summary>
+    Friend Sub Confirm(ByVal frm As BaseForm, ByVal fill As Action, ByVal btnCalc As Button, ByVal btnOK As Button)
+        Dim shown = ShownMessages(Sub()
+                                      frm.Show()
+                                      Application.DoEvents()
+                                      fill()
+                                      btnCalc.PerformClick()
+                                      btnOK.PerformClick()
+                                      Application.DoEvents()
+                                  End Sub)
+        Assert.Empty(shown)
+        Assert.False(frm.Visible)
+    End Sub
+
 End Module

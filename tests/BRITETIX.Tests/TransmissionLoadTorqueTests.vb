@@ -32,20 +32,6 @@ Public Class TransmissionLoadTorqueTests
         Return m06
     End Function
 
-    ''' <summary>Shows the screen, lets the test fill it in, then presses Calculation and OK.</summary>
-    Private Shared Sub Confirm(ByVal frm As BaseForm, ByVal fill As Action, ByVal btnCalc As Button, ByVal btnOK As Button)
-        Dim shown = ShownMessages(Sub()
-                                      frm.Show()
-                                      Application.DoEvents()
-                                      fill()
-                                      btnCalc.PerformClick()
-                                      btnOK.PerformClick()
-                                      Application.DoEvents()
-                                  End Sub)
-        Assert.Empty(shown)
-        Assert.False(frm.Visible)
-    End Sub
-
     <Fact>
     Public Sub TransmissionRatioEfficiencyAndInertiaReachTheIndexTable()
         ' Mass mode, ratio from diameters: i = 100 / 50 = 2; J = (m1 D1²/8 + m2 D2²/8/i² + mb D1²/4)

@@ -1,0 +1,73 @@
+Imports Xunit
+
+''' <summary>
+''' The shape-inertia screens handing their result back as the program takes it: frmOMS1S03 into
+''' slot BtnKbn of the other-inertia list that frmOMS1S11 reads, and frmOMS1S13 into the work
+''' inertia that the index table shows, referred again through a transmission. Values by hand.
+''' </summary>
+Public Class InertiaTests
+
+    Public Sub New()
+        Connect()
+        Dim ccd = CCalcData.GetInstance()
+        ccd.InitTransMechInfo()
+        ccd.InitCylinderInfo()
+        ccd.WorkInertiaTab = -1
+        Array.Clear(G_Num, 0, G_Num.Length)
+        Array.Clear(G_Option, 0, G_Option.Length)
+        CDefCom.p_bDentatsu = False
+    End Sub
+
+    <Fact>
+    Public Sub ShapeInertiaReachesOtherInertiaSlot()
+        ' Cylinder about its axis, mass typed: 2 × 6 kg × 0.1² m / 8 × 10^4 = 150.
+        Dim s03 As New frmOMS1S03 With {.TabKbn = 1, .BtnKbn = 2}
+        Confirm(s03, Sub()
+                         s03.radMode00.Checked = True
+                         s03.TextD10.Text = "100"
+                         s03.TextM0.Text = "6"
+                         s03.TextKosuu0.Text = "2"
+                     End Sub, s03.btnCalc, s03.btnOK)
+        Assert.False(s03.Cancel)
+        Dim rec = CType(CCalcData.GetInstance().CylinderInfo(1), CDefCom.REC_CYLINDER)
+        Assert.True(rec.blnSet)
+        Assert.Equal({"100", "6", "2", "150.000"}, {rec.strD, rec.strMass, rec.strNum, rec.strInertia})
+
+        Dim s11 As New frmOMS1S11()
+        CallPrivate(s11, "SetInertiaData", 2, 1)
+        Assert.Equal("150", s11.txtNum02.Text)
+        s11.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub WorkInertiaReachesIndexTableThroughTransmission()
+        ' Work cylinder about its axis, mass typed: 6 kg × 0.1² m / 8 = 0.0075 kg·m² = 75 × 10^-4.
+        Dim s13 As New frmOMS1S13()
+        Confirm(s13, Sub()
+                         s13.radMode00.Checked = True
+                         s13.TextD10.Text = "100"
+                         s13.TextM0.Text = "6"
+                     End Sub, s13.btnCalc, s13.btnOK)
+        s13.Dispose()
+        Dim ccd = CCalcData.GetInstance()
+        Assert.Equal(0, ccd.WorkInertiaTab)
+        Assert.Equal("75.000", CType(ccd.WorkCylinderInfo(0), CDefCom.REC_CYLINDER).strInertia)
+        Assert.Equal(75D, G_decPieceWorkInertia)
+        Assert.Equal(6D, G_decWorkMassDisp)
+
+        ' With a transmission of ratio 2 the index table shows 75 / 2² = 18.75 per piece.
+        Dim trans As New CDefCom.REC_TRANSMISSION_MECHANISM With {.strReducationRatio = "2"}
+        ccd.AddTransMechInfo(trans)
+        Common2.ReCalcWorkOtherMoment(True, "")
+        Dim m06 As frmJALNOTIA1M06 = Nothing
+        Assert.Empty(ShownMessages(Sub()
+                                       m06 = New frmJALNOTIA1M06()
+                                       m06.radDentatsu1.Checked = True
+                                       CallPrivate(m06, "DispWorkInertia")
+                                   End Sub))
+        Assert.Equal("18.750", m06.lblNum07.Text)
+        Assert.Equal("6.00", m06.lblNum06.Text)
+        m06.Dispose()
+    End Sub
+
+End Class
