@@ -781,13 +781,13 @@ Public Class ReportForm1
         Try
             ' Precondition: G_SaveFileName must not be Nothing, because Trim is called on it. A
             ' blank or empty name fills all four header fields with p_strReportNoEntry. Otherwise
-            ' only the part after the last backslash is printed. For example, "C:\data\a.oms" has
+            ' only the part after the last \ or / is printed. For example, "C:\data\a.oms" has
             ' its last "\" at index 7, so Substring(8, 13 - 7 - 1) gives "a.oms". A name with no
-            ' backslash gives LastIndexOf = -1, so Substring(0, length) keeps the whole name.
+            ' separator gives LastIndexOfAny = -1, so Substring(0, length) keeps the whole name.
             If Not String.IsNullOrEmpty(G_SaveFileName.Trim) Then
                 'データ保存のファイル名
-                ConvTextField("BAS1-File").Text = G_SaveFileName.Trim().Substring(G_SaveFileName.Trim().LastIndexOf("\") + 1, _
-                                                                                              G_SaveFileName.Trim().Length - G_SaveFileName.Trim().LastIndexOf("\") - 1)
+                ConvTextField("BAS1-File").Text = G_SaveFileName.Trim().Substring(G_SaveFileName.Trim().LastIndexOfAny("\/".ToCharArray()) + 1, _
+                                                                                              G_SaveFileName.Trim().Length - G_SaveFileName.Trim().LastIndexOfAny("\/".ToCharArray()) - 1)
 
                 'データ保存の日付
                 If System.IO.File.Exists(G_SaveFileName.Trim) Then

@@ -365,12 +365,12 @@ Partial Public Class ReportForm2
             ' G_SaveFileName must not be Nothing here, because Trim runs before the emptiness
             ' test. A name made only of blanks counts as empty and takes the no-entry branch.
             If String.IsNullOrEmpty(DEFINE.G_SaveFileName.Trim) = False Then
-                ' This keeps only the text after the last backslash. For "C:\a\b.dat" it gives
-                ' "b.dat". With no backslash, LastIndexOf returns -1, so the start is 0 and the
-                ' whole trimmed name is kept. A name ending in a backslash gives an empty file
+                ' This keeps only the text after the last \ or /. For "C:\a\b.dat" it gives
+                ' "b.dat". With no separator, LastIndexOfAny returns -1, so the start is 0 and the
+                ' whole trimmed name is kept. A name ending in a separator gives an empty file
                 ' field.
-                Dim strFilename As String = DEFINE.G_SaveFileName.Trim.Substring(DEFINE.G_SaveFileName.Trim.LastIndexOf("\") + 1, _
-                                                                                 DEFINE.G_SaveFileName.Trim.Length - DEFINE.G_SaveFileName.Trim.LastIndexOf("\") - 1)
+                Dim strFilename As String = DEFINE.G_SaveFileName.Trim.Substring(DEFINE.G_SaveFileName.Trim.LastIndexOfAny("\/".ToCharArray()) + 1, _
+                                                                                 DEFINE.G_SaveFileName.Trim.Length - DEFINE.G_SaveFileName.Trim.LastIndexOfAny("\/".ToCharArray()) - 1)
                 CType(ConvTextField("BAS1-File"), CnText).Text = strFilename
                 ' The date comes from the file on disk, via FileDateTime. If the file is missing,
                 ' the date is left blank, while the name, customer and note are still printed.

@@ -773,11 +773,11 @@ Public Class ReportForm3
         Try
             'ファイル名
             If Not String.IsNullOrEmpty(G_SaveFileName.Trim) Then
-                ' Keeps the part after the last backslash. For "C:\data\a.txt" the last backslash
+                ' Keeps the part after the last \ or /. For "C:\data\a.txt" the last backslash
                 ' is at index 7 and the length is 13, so Substring(8, 5) gives "a.txt". With no
-                ' backslash LastIndexOf returns -1, and the whole trimmed name is kept.
+                ' separator LastIndexOfAny returns -1, and the whole trimmed name is kept.
                 DirectCast(ConvTextField("BAS2-File"), CnText).Text = _
-                G_SaveFileName.Trim.Substring(G_SaveFileName.Trim.LastIndexOf("\") + 1, G_SaveFileName.Trim.Length - G_SaveFileName.Trim.LastIndexOf("\") - 1)
+                G_SaveFileName.Trim.Substring(G_SaveFileName.Trim.LastIndexOfAny("\/".ToCharArray()) + 1, G_SaveFileName.Trim.Length - G_SaveFileName.Trim.LastIndexOfAny("\/".ToCharArray()) - 1)
 
                 ' The date is the file's last-write time and is left blank when the named file
                 ' does not exist.
