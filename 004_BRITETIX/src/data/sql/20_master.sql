@@ -42,7 +42,8 @@ INSERT INTO M_ブランド VALUES ('BL','ブラシレスモーター',1);
 INSERT INTO M_ブランド VALUES ('ST','ステッピングモーター',2);
 INSERT INTO M_ブランド VALUES ('SV','サーボモーター',3);
 
--- M_コンボ情報: 材質 (内容 = density ×10³kg/m³), ねじ部効率, 予圧荷重 (0 = none, -1 = entered, other = axial load / 3).
+-- M_コンボ情報: 材質 (内容 = density ×10³kg/m³), ねじ部効率, 予圧荷重 (0 = none, -1 = entered, other = axial load / 3;
+-- in the order of G_Option(3) that ReportForm2 prints: 0 none, 1 the entered value, 2 the preset as text).
 -- The "その他" entries equal the frmCom labels 000 and 001; "予圧なし" equals label 533 of frmJALNOTIA1M02.
 INSERT INTO M_コンボ情報 VALUES ('材質','鉄',7.85,1);
 INSERT INTO M_コンボ情報 VALUES ('材質','ステンレス',7.93,2);
@@ -54,8 +55,8 @@ INSERT INTO M_コンボ情報 VALUES ('ねじ部効率','ボールねじ (0.9)',
 INSERT INTO M_コンボ情報 VALUES ('ねじ部効率','すべりねじ (0.4)',0.4,2);
 INSERT INTO M_コンボ情報 VALUES ('ねじ部効率','その他',0,3);
 INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧なし',0,1);
-INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧あり（軸方向荷重の1/3）',1,2);
-INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧荷重を入力',-1,3);
+INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧荷重を入力',-1,2);
+INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧あり（軸方向荷重の1/3）',1,3);
 
 -- M_項目初期値: default input per 機構区分 (G_Structure) and 項目番号 (textNum slot of the screen).
 -- 0 ball screw: shaft dia, length, lead [mm], efficiency, mass [kg], external force [N], tilt [deg], friction, density, preload [N], nut friction

@@ -15,7 +15,7 @@ INSERT INTO M_画面構成 (画面構成ID,位置順,タイプ,表示名,画像�
  ('prtPage2Screw','512','ラベル','予圧荷重',NULL),
  ('prtPage2Screw','513','ラベル','N',NULL),
  ('prtPage2Screw','514','ラベル','予圧なし',NULL),
- ('prtPage2Screw','515','ラベル','予圧あり（入力値）',NULL),
+ ('prtPage2Screw','515','ラベル','予圧あり（軸方向荷重の1/3）',NULL),
  ('prtPage2Screw','516','ラベル','予圧ナットの内部摩擦係数',NULL),
  ('prtPage2Screw','517','ラベル','しゅう動面の摩擦係数',NULL),
  ('prtPage2Screw','518','ラベル','傾斜角',NULL),
