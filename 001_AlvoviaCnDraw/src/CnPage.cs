@@ -108,7 +108,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PagePaperLength, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PagePaperLength, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -119,7 +119,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PagePaperWidth, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PagePaperWidth, Unit, EmUnit.Twip1000);
 			}
 		}
 
