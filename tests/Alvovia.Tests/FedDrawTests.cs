@@ -1,19 +1,21 @@
 using System;
+using System.Collections;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
 using Alvovia.CxCommon.Change;
-using Alvovia.CxCommon.Draw;
+using Alvovia.CxCommon.CoReportsFile;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
+using Alvovia.CxCommon.Fed.Printer;
 using Xunit;
 
 namespace Alvovia.Tests
 {
     /// <summary>
     /// The form/document model, its change records and its GDI drawing (CxCommon areas A, B, E).
-    /// GdiDraw draws only for the product's own assemblies, so the drawing tests start behind that
-    /// gate, at the DrawObject that GdiDraw hands every visible object of a layer to.
+    /// GdiDraw draws only for the product's own assemblies, so the drawing tests reach it through
+    /// CxCommon's page thumbnail, as a document's thumbnail is made.
     /// </summary>
     public class FedDrawTests
     {
@@ -44,31 +46,18 @@ namespace Alvovia.Tests
         }
 
         /// <summary>
-        /// Sets up a bitmap as the viewer does (GdiDraw.Init, PrintGraphic), then draws every visible
-        /// object of the first page's layers as GdiDraw does behind its gate (layer offset, then each object).
+        /// Draws the form's page the way the product makes a document's thumbnail: Thumbnail
+        /// creates GdiDraw inside CxCommon (so the usage gate passes) and draws the page onto a
+        /// bitmap at 100 %; the PNG it saves is read back.
         /// </summary>
         private static Bitmap Draw(CxFedObject fed)
         {
-            Bitmap bmp = new Bitmap(400, 300);
-            bmp.SetResolution(96, 96);
-            using (Graphics g = Graphics.FromImage(bmp))
-            {
-                g.Clear(Color.White);
-                GdiDraw gdi = new GdiDraw();
-                gdi.Init(g, 100);
-                gdi.PrintGraphic = g;
-                g.PageUnit = GraphicsUnit.Pixel;
-                DrawObject draw = new DrawObject();
-                draw.Init(g, 100);
-                foreach (CxLayer layer in fed.PageList[0].LayerList)
-                {
-                    draw.Offset = new Point((int)(layer.Page.OffsetX + layer.OffsetX), (int)(layer.Page.OffsetY + layer.OffsetY));
-                    foreach (CxObject obj in layer.ObjectList)
-                    {
-                        if (obj.Visible) draw.Draw(obj);
-                    }
-                }
-            }
+            fed.PrinterList.Add(new CxPrinter());
+            string file = Path.Combine(Path.GetTempPath(), "fed" + Guid.NewGuid().ToString("N") + ".png");
+            new Thumbnail().Save(file, new ArrayList { fed }, 400, 300, 100);
+            Bitmap bmp;
+            using (Bitmap saved = new Bitmap(file)) bmp = new Bitmap(saved);
+            File.Delete(file);
             return bmp;
         }
 
