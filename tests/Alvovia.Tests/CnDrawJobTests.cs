@@ -1,4 +1,6 @@
 using System;
+using System.Drawing;
+using System.Drawing.Imaging;
 using System.Drawing.Printing;
 using System.IO;
 using System.Text;
@@ -82,6 +84,26 @@ namespace Alvovia.Tests
                     doc.Open(written[0], "");
                     CxFedObject page = doc[0];
                     Assert.Equal("モーター選定", ((CxText)page.FindObjectByName("Field1")).Text);
+                }
+            }
+        }
+
+        /// <summary>Two pages go into one TIFF (under Mono the second is joined, as libgdiplus has no SaveAdd).</summary>
+        [Fact]
+        public void FormPagesAreWrittenAsOneTiff()
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                CnForm form = OpenForm(draw);
+                draw.StartJob(new CnFileOutJob(ConFileType.Tiff, "CnDoc.tif"));
+                form.PrintOut();
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+
+                using (Image tiff = Image.FromFile(Path.Combine(dir, "CnDoc.tif")))
+                {
+                    Assert.Equal(2, tiff.GetFrameCount(FrameDimension.Page));
                 }
             }
         }

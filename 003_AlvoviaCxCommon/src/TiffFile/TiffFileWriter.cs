@@ -704,10 +704,7 @@ namespace Alvovia.CxCommon.TiffFile
                 encParams.Param[1] = new EncoderParameter(System.Drawing.Imaging.Encoder.Compression, (long)encoderCompType);
 
                 // タグ情報をセット
-                for (int j = 0; j < propItems.Length; j++)
-                {
-                    bitmap.SetPropertyItem(propItems[j]);
-                }
+                bitmap = SetTags(bitmap);
 
                 if ( stream != null )
                 {
@@ -754,13 +751,19 @@ namespace Alvovia.CxCommon.TiffFile
                             darwFedObjList.Clear();
 
                             // ビットマップにタグ情報をセット
-                            for (int k = 0; k < propItems.Length; k++)
-                            {
-                                bitmapP.SetPropertyItem(propItems[k]);
-                            }
+                            bitmapP = SetTags(bitmapP);
 
                             // 指定ページに格納する
-                            bitmap.SaveAdd(bitmapP, encParams);
+                            try
+                            {
+                                bitmap.SaveAdd(bitmapP, encParams);
+                            }
+                            catch (NotImplementedException)
+                            {
+                                // libgdiplus (Mono) has no SaveAdd: the page is joined to the TIFF
+                                // written so far.
+                                AppendPage(bitmapP);
+                            }
                             bitmapP.Dispose();
                         }
                     }
@@ -768,7 +771,14 @@ namespace Alvovia.CxCommon.TiffFile
                     // 格納終了コードをセット
                     encParams.Param[0] = new EncoderParameter(System.Drawing.Imaging.Encoder.SaveFlag, (long)EncoderValue.Flush);
                     // 格納終了コードを追加
-                    bitmap.SaveAdd(encParams);
+                    try
+                    {
+                        bitmap.SaveAdd(encParams);
+                    }
+                    catch (NotImplementedException)
+                    {
+                        // libgdiplus: the joined pages are already complete in the output.
+                    }
                 }
                 // Disposing the first bitmap after Flush releases the file or stream it was saved
                 // to.
@@ -806,10 +816,7 @@ namespace Alvovia.CxCommon.TiffFile
                         // リスト情報クリア
                         darwFedObjList.Clear();
 
-                        for (int k = 0; k < propItems.Length; k++)
-                        {
-                            bitmap.SetPropertyItem(propItems[k]);
-                        }
+                        bitmap = SetTags(bitmap);
                         //帳票ページ毎にファイルを分ける
                         bitmap.Save(destFileName, tiffCodec, encParams);
                         //帳票ページ毎のファイル名称を登録
@@ -883,6 +890,112 @@ namespace Alvovia.CxCommon.TiffFile
             // 改ページ情報クリア
             pageBreakList.Clear();
         }
+
+        #region TIFF出力処理
+
+        /// <summary>TIFF の型番号 (1-12) ごとの値1つのバイト数</summary>
+        private static readonly int[] TIFF_TYPE_SIZE = { 0, 1, 1, 2, 4, 8, 1, 1, 2, 4, 8, 4, 8 };
+
+        /// <summary>
+        /// ビットマップにタグ情報をセットする
+        /// </summary>
+        /// <remarks>
+        /// libgdiplus (Mono) sets tags only on images read from a file and writes TIFF only from 24
+        /// or 32-bit bitmaps; there the page is drawn into 24 bits and read back from its TIFF first.
+        /// </remarks>
+        private Bitmap SetTags(Bitmap bitmap)
+        {
+            try
+            {
+                bitmap.SetPropertyItem(propItems[0]);
+            }
+            catch (NotSupportedException)
+            {
+                Bitmap rgb = new Bitmap(bitmap.Width, bitmap.Height, PixelFormat.Format24bppRgb);
+                using (Graphics graphics = Graphics.FromImage(rgb))
+                {
+                    graphics.DrawImage(bitmap, 0, 0, bitmap.Width, bitmap.Height);
+                }
+                bitmap.Dispose();
+                MemoryStream tiff = new MemoryStream();
+                rgb.Save(tiff, ImageFormat.Tiff);
+                rgb.Dispose();
+                bitmap = new Bitmap(tiff);
+            }
+            foreach (PropertyItem item in propItems)
+            {
+                bitmap.SetPropertyItem(item);
+            }
+            return bitmap;
+        }
+
+        /// <summary>
+        /// SaveAdd の代わりに、出力済みの TIFF の後ろにページを繋げる
+        /// </summary>
+        /// <remarks>libgdiplus writes a TIFF from the very beginning of the stream, as of a file.</remarks>
+        private void AppendPage(Bitmap page)
+        {
+            MemoryStream one = new MemoryStream();
+            page.Save(one, ImageFormat.Tiff);
+            Stream output = stream ?? File.Open(fileName, FileMode.Open);
+            byte[] tiff = new byte[output.Length];
+            output.Position = 0;
+            output.Read(tiff, 0, tiff.Length);
+            byte[] joined = JoinTiff(tiff, one.ToArray());
+            output.Position = 0;
+            output.Write(joined, 0, joined.Length);
+            if (output != stream)
+            {
+                output.Dispose();
+            }
+        }
+
+        /// <summary>
+        /// Joins a one-page TIFF behind a TIFF, both in the byte order libtiff writes on this machine:
+        /// the page is put at the end with the offsets of its directory moved, and the TIFF's last
+        /// directory is linked to it.
+        /// </summary>
+        private static byte[] JoinTiff(byte[] tiff, byte[] page)
+        {
+            int shift = tiff.Length;
+            byte[] joined = new byte[tiff.Length + page.Length];
+            tiff.CopyTo(joined, 0);
+            page.CopyTo(joined, shift);
+
+            // The header holds the first directory's offset, and each directory the next one's
+            // after its entries.
+            int link = 4;
+            for (int ifd = BitConverter.ToInt32(tiff, 4); ifd != 0; ifd = BitConverter.ToInt32(tiff, link))
+            {
+                link = ifd + 2 + 12 * BitConverter.ToUInt16(tiff, ifd);
+            }
+            int dir = shift + BitConverter.ToInt32(page, 4);
+            BitConverter.GetBytes(dir).CopyTo(joined, link);
+
+            int end = dir + 2 + 12 * BitConverter.ToUInt16(joined, dir);
+            for (int entry = dir + 2; entry < end; entry += 12)
+            {
+                int size = TIFF_TYPE_SIZE[BitConverter.ToUInt16(joined, entry + 2)];
+                int count = BitConverter.ToInt32(joined, entry + 4);
+                int at = entry + 8;
+                // Values longer than 4 bytes stand elsewhere, at an offset that moves with the page.
+                if (size * count > 4)
+                {
+                    at = BitConverter.ToInt32(joined, at) + shift;
+                    BitConverter.GetBytes(at).CopyTo(joined, entry + 8);
+                }
+                // Strip offsets (tag 273, LONG) point at the image data, which moves as well.
+                if (BitConverter.ToUInt16(joined, entry) == 273)
+                {
+                    for (int k = 0; k < count; k++, at += 4)
+                    {
+                        BitConverter.GetBytes(BitConverter.ToInt32(joined, at) + shift).CopyTo(joined, at);
+                    }
+                }
+            }
+            return joined;
+        }
+        #endregion
 
         #region 描画処理
 
@@ -1021,7 +1134,7 @@ namespace Alvovia.CxCommon.TiffFile
             }
             catch(Exception e)
             {
-                // Any failure yields null, and callers then call SetPropertyItem on it, so a
+                // Any failure yields null, and callers then call SetTags on it, so a
                 // drawing error surfaces there.
                 Console.WriteLine(e.Message);
                 // 戻り値の作成
