@@ -835,6 +835,7 @@ namespace Alvovia.CnDraw
                 }
                 pritCount = 0;
                 printingEventArgs.Cancel = false;
+                cxPrinter.CovPrinter.SetDrawResolution(printDoc.DefaultPageSettings);
                 // Print blocks until every page has gone through pd_PrintPage.
                 printDoc.Print();
                 printDoc.PrintPage -= new PrintPageEventHandler(pd_PrintPage);
@@ -1170,6 +1171,7 @@ namespace Alvovia.CnDraw
                 {
                     printingEventArgs.Cancel = false;
                     pritCount = 0;
+                    cxPrinter.CovPrinter.SetDrawResolution(printDoc.DefaultPageSettings);
                     this.printDoc.Print();
                     // A cancel made from the progress UI does not pass through printingEventArgs.
                     // The ended event is therefore raised here, unless a cancel already raised it.

@@ -797,10 +797,11 @@ namespace Alvovia.CxCommon.Draw
             {
                 this.zenFont.realFont.Dispose();
             }
-            // realFont is textFont rescaled from the calc scale to the output scale. It is rebuilt
-            // on every call because it depends on realCalc.
-            this.hanFont.realFont = new Font(this.hanFont.textFont.Name, (float)(this.hanFont.textFont.Size * this.realCalc.Scale / this.calc.Scale), this.hanFont.textFont.Style);
-            this.zenFont.realFont = new Font(this.zenFont.textFont.Name, (float)(this.zenFont.textFont.Size * this.realCalc.Scale / this.calc.Scale), this.zenFont.textFont.Style);
+            // realFont is textFont rescaled from the calc scale to the output scale, sized in the
+            // output's pixels (Mono sizes a point font by the screen's resolution, whatever the
+            // device). It is rebuilt on every call because it depends on realCalc.
+            this.hanFont.realFont = new Font(this.hanFont.textFont.Name, (float)(this.hanFont.textFont.Size * this.realCalc.Scale / this.calc.Scale * this.realCalc.DpiY / 72), this.hanFont.textFont.Style, GraphicsUnit.World);
+            this.zenFont.realFont = new Font(this.zenFont.textFont.Name, (float)(this.zenFont.textFont.Size * this.realCalc.Scale / this.calc.Scale * this.realCalc.DpiY / 72), this.zenFont.textFont.Style, GraphicsUnit.World);
         }
         #endregion
 
@@ -2331,7 +2332,7 @@ namespace Alvovia.CxCommon.Draw
                                     drawWord.word,
                                     drawWord.font.FontFamily,
                                     (int)drawWord.font.Style,
-                                    drawWord.font.Height * this.g.DpiY / this.dspGraphics.DpiY,
+                                    drawWord.font.Height,
                                     new Point((int)drawWord.x, (int)drawWord.y),
                                     stringFormat);
                             }

@@ -1721,6 +1721,7 @@ namespace Alvovia.CxCommon.Control.View
 								printDocument.DefaultPageSettings.Landscape = !printDocument.DefaultPageSettings.Landscape;
 								break;
 						}
+						covPrinter.SetDrawResolution(printDocument.DefaultPageSettings);
 						printDocument.Print();
 
 						// The controller check is done after Print returns, because cancel in the

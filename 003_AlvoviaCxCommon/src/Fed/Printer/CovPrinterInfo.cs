@@ -193,6 +193,23 @@ namespace Alvovia.CxCommon.Fed.Printer
 		}
 
 		/// <summary>
+		/// Sets the resolution a document is printed at. Off Windows (Mono) the printer's Graphics
+		/// places text in points whatever its resolution, while lines follow its pixels, so it
+		/// prints at 72 dpi, where a pixel is a point.
+		/// </summary>
+		public void SetDrawResolution(PageSettings pageSettings)
+		{
+			if (System.Environment.OSVersion.Platform != System.PlatformID.Win32NT)
+			{
+				PrinterResolution resolution = new PrinterResolution();
+				resolution.Kind = PrinterResolutionKind.Custom;
+				resolution.X = 72;
+				resolution.Y = 72;
+				pageSettings.PrinterResolution = resolution;
+			}
+		}
+
+		/// <summary>
 		/// Finds the tray whose RawKind equals the stored number; returns null when the printer has
 		/// no such tray, so callers must check.
 		/// </summary>
@@ -578,48 +595,48 @@ namespace Alvovia.CxCommon.Fed.Printer
 			// dimensions are to be read.
 			long[][] sizeInfo = new long[][] 
 			{
-				new long[]{(int) EmPaperSize.Letter, 8500L, 11000L, (int) EmUnit.Inch100},
-				new long[]{(int) EmPaperSize.LetterSmall, 8500L, 11000L, (int) EmUnit.Inch100},
-				new long[]{(int) EmPaperSize.Tabloid, 11000L, 17000L, (int) EmUnit.Inch100},
-				new long[]{(int) EmPaperSize.Ledger, 17000L, 11000L, (int) EmUnit.Inch100},
-				new long[]{(int) EmPaperSize.Legal, 8500L, 14000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Statement, 5500L, 8500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Executive, 7250L, 10500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.A3, 297L, 420L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.A4, 210L, 297L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.A4Small, 210L, 297L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.A5, 148L, 210L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.B4, 257L, 364L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.B5, 182L, 257L, (int) EmUnit.Mm10},	
-				new long[]{(int) EmPaperSize.Folio, 8500L, 13000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Quarto, 215L, 275L, (int) EmUnit.Mm10},	
-				new long[]{(int) EmPaperSize.Sheet10X14, 10000L, 14000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Sheet11X17, 11000L, 17000L, (int) EmUnit.Inch100},	
-				new long[]{(int) EmPaperSize.Note, 8500L, 11000L, (int) EmUnit.Inch100},	
-				new long[]{(int) EmPaperSize.Env9, 3875L, 8875L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Env10, 4125L, 9500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Env11, 4500L, 10375L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Env12, 4750L, 11000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.Env14, 5000L, 11500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.CSheet, 17000L, 22000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.DSheet, 22000L, 32000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.ESheet, 34000L, 44000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.EnvDL, 110L, 220L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvC5, 162L, 229L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvC3, 324L, 458L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvC4, 229L, 324L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvC6, 114L, 162L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvC65, 114L, 229L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvB4, 250L, 353L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvB5, 176L, 250L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvB6, 176L, 125L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvItaly, 110L, 230L, (int) EmUnit.Mm10},			
-				new long[]{(int) EmPaperSize.EnvMonarch, 3875L, 7500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.EnvPersonal, 3625L, 6500L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.FanfoldUS, 14875L, 11000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.FanfoldStdGerman, 8500L, 12000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.FanfoldLglGerman, 8500L, 13000L, (int) EmUnit.Inch100},			
-				new long[]{(int) EmPaperSize.PostCard, 100L, 148L, (int) EmUnit.Mm10},		
+				new long[]{(int) EmPaperSize.Letter, 8500L, 11000L, (int) EmUnit.Base},
+				new long[]{(int) EmPaperSize.LetterSmall, 8500L, 11000L, (int) EmUnit.Base},
+				new long[]{(int) EmPaperSize.Tabloid, 11000L, 17000L, (int) EmUnit.Base},
+				new long[]{(int) EmPaperSize.Ledger, 17000L, 11000L, (int) EmUnit.Base},
+				new long[]{(int) EmPaperSize.Legal, 8500L, 14000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Statement, 5500L, 8500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Executive, 7250L, 10500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.A3, 297L, 420L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.A4, 210L, 297L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.A4Small, 210L, 297L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.A5, 148L, 210L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.B4, 257L, 364L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.B5, 182L, 257L, (int) EmUnit.Mm},	
+				new long[]{(int) EmPaperSize.Folio, 8500L, 13000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Quarto, 215L, 275L, (int) EmUnit.Mm},	
+				new long[]{(int) EmPaperSize.Sheet10X14, 10000L, 14000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Sheet11X17, 11000L, 17000L, (int) EmUnit.Base},	
+				new long[]{(int) EmPaperSize.Note, 8500L, 11000L, (int) EmUnit.Base},	
+				new long[]{(int) EmPaperSize.Env9, 3875L, 8875L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Env10, 4125L, 9500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Env11, 4500L, 10375L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Env12, 4750L, 11000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.Env14, 5000L, 11500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.CSheet, 17000L, 22000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.DSheet, 22000L, 32000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.ESheet, 34000L, 44000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.EnvDL, 110L, 220L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvC5, 162L, 229L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvC3, 324L, 458L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvC4, 229L, 324L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvC6, 114L, 162L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvC65, 114L, 229L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvB4, 250L, 353L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvB5, 176L, 250L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvB6, 176L, 125L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvItaly, 110L, 230L, (int) EmUnit.Mm},			
+				new long[]{(int) EmPaperSize.EnvMonarch, 3875L, 7500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.EnvPersonal, 3625L, 6500L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.FanfoldUS, 14875L, 11000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.FanfoldStdGerman, 8500L, 12000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.FanfoldLglGerman, 8500L, 13000L, (int) EmUnit.Base},			
+				new long[]{(int) EmPaperSize.PostCard, 100L, 148L, (int) EmUnit.Mm},		
 				
 				new long[]{256L, 0L, 0L, (int) EmUnit.Mm10},				// User
 			};
@@ -637,8 +654,8 @@ namespace Alvovia.CxCommon.Fed.Printer
 				}
 			}
 
-			// Converts the row's width into tenths of a millimetre; for example A4 210 by 297
-			// stays unchanged, while Letter's 8500 is scaled by the converter.
+			// Converts the row's width into tenths of a millimetre; for example A4's 210 by 297 mm
+			// becomes 2100 by 2970, and Letter's 8500 thousandths of an inch becomes 2159.
 			int width = (int) this.unitConvert.GetUnitToUnit(EmUnit.Mm10, sizeInfo[index][1],
 				(EmUnit) sizeInfo[index][3], true);
 
