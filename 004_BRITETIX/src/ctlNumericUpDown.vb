@@ -42,6 +42,17 @@ Imports System.Windows.Forms
         MyBase.OnMouseEnter(e)
     End Sub
 
+    Protected Overrides Sub OnLayout(ByVal e As System.Windows.Forms.LayoutEventArgs)
+        MyBase.OnLayout(e)
+        ' Mono lays the text box under the spin buttons as well, where a right-aligned value is
+        ' hidden behind them: the text box ends where the buttons begin.
+        Dim box As Control = Me.Controls.OfType(Of TextBox)().FirstOrDefault()
+        Dim buttons As Control = Me.Controls.Cast(Of Control)().FirstOrDefault(Function(c) Not TypeOf c Is TextBox)
+        If box IsNot Nothing AndAlso buttons IsNot Nothing AndAlso box.Right > buttons.Left Then
+            box.Width = buttons.Left - box.Left
+        End If
+    End Sub
+
     Protected Overrides Sub OnValidated(ByVal e As System.EventArgs)
         ' There is no mouse-leave override here, so the first-click flag is cleared on validation
         ' instead.
