@@ -14,14 +14,8 @@ Public Class ReportTests
         Return CType(doc(doc.GetPageInfo(page).endIndex).FindObjectByName(name), CxText).Text
     End Function
 
-    <Fact>
-    Public Sub BallScrewReportHoldsTheChosenMotorAndItsValuesOnA4Sheets()
-        Connect()
-        Dim dir = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        SharedValues.PrintWorkPath = dir
-        SharedValues.ErrorLogPath = dir & Path.DirectorySeparatorChar
-        SharedValues.SpoolDocName = "BRITETIX"
+    ''' <summary>The selection a ball screw with the stepping motor STB60 leaves in the program's globals.</summary>
+    Friend Shared Sub SelectBallScrewStepper()
         G_SaveFileName = "/home/user/ねじ.OMD2" : G_CustomerName = "" : G_Note = "" : G_strDataVersion2 = ""
         G_Structure = 0
         Array.Clear(G_Option, 0, G_Option.Length)
@@ -36,6 +30,17 @@ Public Class ReportTests
             .strSeriseName = "STBシリーズ", .strVoltName = "DC24V", .strDrvTypeName = "パルス列入力タイプ", .strGiyaName = "ギヤなし",
             .strElectBrakeName = "なし"}
         CCalcData.GetInstance().InitTransMechInfo()
+    End Sub
+
+    <Fact>
+    Public Sub BallScrewReportHoldsTheChosenMotorAndItsValuesOnA4Sheets()
+        Connect()
+        Dim dir = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        SharedValues.PrintWorkPath = dir
+        SharedValues.ErrorLogPath = dir & Path.DirectorySeparatorChar
+        SharedValues.SpoolDocName = "BRITETIX"
+        SelectBallScrewStepper()
         Try
             Dim rpt As New Report()
             rpt.Create(Report.OutJob.CnFileOutJob)
