@@ -52,6 +52,27 @@ Friend Module ScreenTestEnv
         Return texts
     End Function
 
+    ''' <summary>
+    ''' Runs a test's screens on a thread of their own, so that a screen or message box left
+    ''' waiting fails the test after a minute instead of hanging the run; a failure inside is
+    ''' rethrown as it was.
+    ''' </summary>
+    Friend Sub OnOwnThread(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Dim worker As New Threading.Thread(Sub()
+                                               Try
+                                                   body()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                           End Sub)
+        worker.SetApartmentState(Threading.ApartmentState.STA)
+        worker.IsBackground = True
+        worker.Start()
+        Assert.True(worker.Join(60000), "a screen is still waiting after a minute")
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
     ''' <summary>Shows the screen, lets the test fill it in, then presses Calculation and OK.</summary>
     Friend Sub Confirm(ByVal frm As BaseForm, ByVal fill As Action, ByVal btnCalc As Button, ByVal btnOK As Button)
         Dim shown = ShownMessages(Sub()
