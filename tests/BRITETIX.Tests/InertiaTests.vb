@@ -20,6 +20,7 @@ Public Class InertiaTests
 
     <Fact>
     Public Sub ShapeInertiaReachesOtherInertiaSlot()
+        OnOwnThread(Sub()
         ' Cylinder about its axis, mass typed: 2 × 6 kg × 0.1² m / 8 × 10^4 = 150.
         Dim s03 As New frmOMS1S03 With {.TabKbn = 1, .BtnKbn = 2}
         Confirm(s03, Sub()
@@ -37,10 +38,12 @@ Public Class InertiaTests
         CallPrivate(s11, "SetInertiaData", 2, 1)
         Assert.Equal("150", s11.txtNum02.Text)
         s11.Dispose()
+                    End Sub)
     End Sub
 
     <Fact>
     Public Sub WorkInertiaReachesIndexTableThroughTransmission()
+        OnOwnThread(Sub()
         ' Work cylinder about its axis, mass typed: 6 kg × 0.1² m / 8 = 0.0075 kg·m² = 75 × 10^-4.
         Dim s13 As New frmOMS1S13()
         Confirm(s13, Sub()
@@ -68,6 +71,7 @@ Public Class InertiaTests
         Assert.Equal("18.750", m06.lblNum07.Text)
         Assert.Equal("6.00", m06.lblNum06.Text)
         m06.Dispose()
+                    End Sub)
     End Sub
 
 End Class
