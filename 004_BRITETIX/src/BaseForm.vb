@@ -488,6 +488,9 @@ Partial Public Class BaseForm
             If Not dtRow("項目番号") Is System.DBNull.Value Then
                 If Not textNum(CInt(dtRow("項目番号"))) Is Nothing Then
                     textNum(CInt(dtRow("項目番号"))).DefaultValue = CStr(DataConverter.GetDbNull(dtRow("デフォルト値")))
+                    ' Shown at once, so that a combo whose handler reads the boxes while the form
+                    ' loads (before this box's turn in the tab order) reads the default too.
+                    textNum(CInt(dtRow("項目番号"))).Reset()
                 End If
             End If
             dtRow = Nothing

@@ -383,9 +383,11 @@ Public Class ctlComboBox
                 If dtTempData Is Nothing Then
                     Exit Sub
                 Else
-                    Me.DataSource = dtTempData
+                    ' Members before the source: the SelectedValueChanged that the source raises then
+                    ' carries the first item's text and value (Mono raises none for the members).
                     Me.ValueMember = "内容"
                     Me.DisplayMember = "項目値"
+                    Me.DataSource = dtTempData
                 End If
                 'リセット
                 Me.Reset()

@@ -59,19 +59,20 @@ INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧荷重を入力',-1,
 INSERT INTO M_コンボ情報 VALUES ('予圧荷重','予圧あり（軸方向荷重の1/3）',1,3);
 
 -- M_項目初期値: default input per 機構区分 (G_Structure) and 項目番号 (textNum slot of the screen).
+-- A density default is that of the 材質 combo's first item (鉄 7.85), which the screens put in the density box.
 -- 0 ball screw: shaft dia, length, lead [mm], efficiency, mass [kg], external force [N], tilt [deg], friction, density, preload [N], nut friction
 INSERT INTO M_項目初期値 VALUES (0,2,'20'),(0,3,'500'),(0,4,'10'),(0,5,'0.9'),(0,6,'20'),(0,7,'0'),(0,8,'0'),(0,9,'0.05'),(0,11,'7.85'),(0,12,'0'),(0,13,'0.3');
 -- 1 belt: pulley dia, pulley mass, width, density, quantity, efficiency, belt+load mass, tilt, friction, external force
-INSERT INTO M_項目初期値 VALUES (1,2,'50'),(1,3,'0.5'),(1,4,'20'),(1,5,'2.7'),(1,6,'2'),(1,7,'0.9'),(1,8,'5'),(1,9,'0'),(1,10,'0.05'),(1,11,'0');
+INSERT INTO M_項目初期値 VALUES (1,2,'50'),(1,3,'0.5'),(1,4,'20'),(1,5,'7.85'),(1,6,'2'),(1,7,'0.9'),(1,8,'5'),(1,9,'0'),(1,10,'0.05'),(1,11,'0');
 -- 2 rack & pinion: pinion dia, mass, width, density, efficiency, load mass, tilt, friction, external force, motor/rack mass
 INSERT INTO M_項目初期値 VALUES (2,2,'40'),(2,3,'0.3'),(2,4,'20'),(2,5,'7.85'),(2,6,'0.9'),(2,7,'10'),(2,8,'0'),(2,9,'0.05'),(2,10,'0'),(2,12,'2');
 -- 3 roll feed: roll dia, mass, width, efficiency, density, load mass, tension, tilt, friction, pressure, quantity
 INSERT INTO M_項目初期値 VALUES (3,2,'50'),(3,3,'1'),(3,4,'100'),(3,5,'0.9'),(3,6,'7.85'),(3,7,'2'),(3,8,'10'),(3,9,'0'),(3,10,'0.05'),(3,12,'20'),(3,13,'2');
 -- 4 index table: table dia, thickness, mass, density, work quantity, work distance
-INSERT INTO M_項目初期値 VALUES (4,2,'200'),(4,3,'10'),(4,4,'0.85'),(4,5,'2.7'),(4,8,'4'),(4,9,'100');
+INSERT INTO M_項目初期値 VALUES (4,2,'200'),(4,3,'10'),(4,4,'2.47'),(4,5,'7.85'),(4,8,'4'),(4,9,'100');
 -- 6: reduction ratio used by the shape inertia screen when there is no transmission
 INSERT INTO M_項目初期値 VALUES (6,1,'1');
 -- 7 arm: mass, density, A, B, C, e [mm]
-INSERT INTO M_項目初期値 VALUES (7,4,'1'),(7,5,'2.7'),(7,17,'200'),(7,18,'30'),(7,19,'10'),(7,20,'0');
+INSERT INTO M_項目初期値 VALUES (7,4,'0.47'),(7,5,'7.85'),(7,17,'200'),(7,18,'30'),(7,19,'10'),(7,20,'100');
 -- 8 carriage: wheel dia, mass, width, density, quantity, efficiency, total weight, tilt, friction, external force
-INSERT INTO M_項目初期値 VALUES (8,2,'100'),(8,3,'1'),(8,4,'30'),(8,5,'7.85'),(8,6,'4'),(8,7,'0.9'),(8,8,'100'),(8,9,'0'),(8,10,'0.05'),(8,11,'0');
+INSERT INTO M_項目初期値 VALUES (8,2,'100'),(8,3,'1'),(8,4,'30'),(8,5,'7.85'),(8,6,'4'),(8,7,'0.9'),(8,8,'10'),(8,9,'0'),(8,10,'0.05'),(8,11,'0');

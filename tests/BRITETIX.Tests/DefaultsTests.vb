@@ -1,0 +1,38 @@
+Imports Xunit
+
+''' <summary>
+''' A mechanism screen opened from the menu and left at its default values: every default box
+''' reaches the calculation, and the combos' handlers see the value of the item shown.
+''' </summary>
+Public Class DefaultsTests
+
+    ''' <summary>A combo list as the start (frmOMS1M00) keeps it.</summary>
+    Private Shared Function Combo(ByVal name As String) As G_Mast_Table3()
+        Dim dt = GetM_COMBO(name)
+        Dim rows(dt.Rows.Count) As G_Mast_Table3
+        For i = 0 To dt.Rows.Count - 1
+            rows(i).sngDivision = CSng(dt.Rows(i)("内容"))
+            rows(i).strContents = CStr(dt.Rows(i)("項目値"))
+        Next
+        Return rows
+    End Function
+
+    <Fact>
+    Public Sub BallScrewDefaultsGiveItsLoadTorque()
+        Connect()
+        G_Material = Combo("材質") : G_F0 = Combo("予圧荷重") : G_Efficiency = Combo("ねじ部効率")
+        Array.Clear(G_Option, 0, G_Option.Length)
+        Array.Clear(G_Num, 0, G_Num.Length)
+        Using m02 As New frmJALNOTIA1M02()
+            G_Structure = 0
+            Assert.Empty(ShownMessages(Sub() m02.Show()))
+            ' The friction coefficient's default (box after the combos) is in the load:
+            ' 20 kg × 9.8 × 0.05 × 0.01 m / (2π × 0.9) ≈ 0.017 N·m.
+            CallPrivate(m02, "DispScrewTokusei")
+            Assert.Equal("0.017", m02.lblLoad.Text)
+            ' The preload combo's first item, "no preload" (value 0), locks its box.
+            Assert.False(m02.TextNum12.Enabled)
+        End Using
+    End Sub
+
+End Class
