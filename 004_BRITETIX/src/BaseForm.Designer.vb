@@ -5,6 +5,9 @@ Partial Class BaseForm
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' A screen left to the finalizer stays as it is: Mono's Form.Dispose(False) detaches it
+        ' from its owner and lays the owner out again, whose fonts the finalizers may have freed.
+        If Not disposing Then Exit Sub
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()

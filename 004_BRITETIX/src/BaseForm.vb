@@ -203,6 +203,9 @@ Partial Public Class BaseForm
         ' wired controls.
         MyBase.OnLoad(e)
         _StartFLG = False
+        ' A screen that opened the next one from Load (a file being read) and saw the exit
+        ' confirmed there closes itself, as it stays hidden only for Windows' Application.Exit.
+        If SharedValues.ApplicationExiting Then Me.Close()
     End Sub
 
     ''' <summary>
@@ -222,8 +225,8 @@ Partial Public Class BaseForm
     ''' <remarks></remarks>
     Private Sub BaseForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' With ApplicationEnd False the form closes with no confirmation and the application keeps
-        ' running.
-        If _ApplicationEnd = False Then Exit Sub
+        ' running. Once the exit is confirmed, the screens under the one that asked close unasked.
+        If _ApplicationEnd = False OrElse SharedValues.ApplicationExiting Then Exit Sub
 
         ' Only UserClosing asks for confirmation. The Exit menu reaches here through Close as
         ' UserClosing. Forms closed by Application.Exit or an error arrive with another reason and
@@ -240,7 +243,7 @@ Partial Public Class BaseForm
                     ' forms are closing.
                     SharedValues.ApplicationExiting = True
                     '強制終了
-                    Application.Exit()
+                    If Not Me.Modal Then Application.Exit()
                 End If
             Else
                 ' “×”icon press
@@ -249,11 +252,21 @@ Partial Public Class BaseForm
                 Else
                     SharedValues.ApplicationExiting = True
                     '強制終了
-                    Application.Exit()
+                    If Not Me.Modal Then Application.Exit()
                 End If
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' A screen shown modally leaves Application.Exit to the screen that opened it: Mono's Exit
+    ''' disposes every form but ends only the innermost message loop, so the screens under it
+    ''' would wait on with their windows gone. Hidden by ApplicationExiting, they end their loops
+    ''' one by one, and the last of them, disposed when no screen is modal any more, exits.
+    ''' </summary>
+    Private Sub BaseForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If SharedValues.ApplicationExiting AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f IsNot Me AndAlso f.Modal) Then Application.Exit()
     End Sub
 
     Private Sub Controls_Validated(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -109,7 +109,7 @@ Partial Class frmOMS1S04
         '
         Me.lblURL.Location = New System.Drawing.Point(76, 160)
         Me.lblURL.Name = "lblURL"
-        Me.lblURL.Size = New System.Drawing.Size(220, 13)
+        Me.lblURL.Size = New System.Drawing.Size(220, 20)
         Me.lblURL.TabIndex = 84
         Me.lblURL.TabStop = True
         Me.lblURL.Text = " www.vendor.example"

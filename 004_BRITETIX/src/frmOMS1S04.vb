@@ -308,7 +308,14 @@ Public Class frmOMS1S04
         End With
 
         proc.StartInfo = psi
-        iResult = proc.Start()
+        ' A browser that cannot be started is reported like the other screens' start errors,
+        ' rather than reaching the unhandled-error handler, which ends the program.
+        Try
+            iResult = proc.Start()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+        End Try
 
     End Sub
 
