@@ -10,13 +10,11 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 	/// </remarks>
 	internal class CXRef
 	{
-		private PdfControl control;
 		private PdfWriter writer;
 		private ArrayList objectList = new ArrayList();
 
 		public CXRef(PdfControl control, PdfWriter writer)
 		{
-			this.control = control;
 			this.writer = writer;
 		}
 

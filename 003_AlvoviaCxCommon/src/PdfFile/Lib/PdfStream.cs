@@ -31,9 +31,6 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		/// <summary>グラデーションの先頭</summary>
 		public const int PATTERN_GRADATION = 100;
 
-		/// <summary>4分の1円をベジェ曲線で近似する係数</summary>
-		private const double KAPPA = 0.5522847498;
-
 		private CPage page;
 		private StreamLength length;
 		private bool drawing;

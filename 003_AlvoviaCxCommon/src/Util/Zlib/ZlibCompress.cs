@@ -12,14 +12,12 @@ namespace Alvovia.CxCommon.Util.Zlib
 	/// </remarks>
 	internal class ZlibCompress : Compress
 	{
-		private PdfControl control;
 		private PdfWriter writer;
 		private MemoryStream buffer;
 		private ZOutputStream zout;
 
 		public ZlibCompress(PdfControl control, PdfWriter writer)
 		{
-			this.control = control;
 			this.writer = writer;
 		}
 
