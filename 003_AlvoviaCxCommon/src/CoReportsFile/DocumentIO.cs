@@ -437,17 +437,7 @@ namespace Alvovia.CxCommon.CoReportsFile
 		/// <returns>フォント (ないときは null)</returns>
 		public CxFont GetEditCxFont(long fontNo)
 		{
-			if (binaryReader != null)
-			{
-				foreach (CxFont font in binaryReader.docFontList)
-				{
-					if (font.FontNo == fontNo)
-					{
-						return font;
-					}
-				}
-			}
-			return null;
+			return binaryReader == null ? null : binaryReader.docFontList.GetCxFont(fontNo);
 		}
 
 		/// <summary>

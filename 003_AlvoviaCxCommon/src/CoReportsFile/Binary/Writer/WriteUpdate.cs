@@ -70,14 +70,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
 				{
 					TargetChangesWrite(renewal.LayersList, delegate(PropChange prop)
 					{
-						foreach (CxLayer layer in fedOrg.PageList[0].LayerList)
-						{
-							if ((long)layer.ObjectID == prop.Id)
-							{
-								return layer;
-							}
-						}
-						return null;
+						return fedOrg.FindObjectIdClass((ulong)prop.Id) as CxLayer;
 					}, delegate(CxBaseClass layer)
 					{
 						NumericWriteUint(layer.Index);
