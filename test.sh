@@ -4,7 +4,9 @@
 cd "$(dirname "$0")"
 . ./env.sh
 log=$(mktemp)
-dotnet test BRITETIX.sln 2>&1 | tee "$log"
+# -m:1 runs the test projects one after the other: the print tests of both read back the PDFs
+# the one printer queue writes since they began, and would take each other's.
+dotnet test BRITETIX.sln -m:1 2>&1 | tee "$log"
 rc=${PIPESTATUS[0]}
 passed=$(grep -oE 'Passed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
 failed=$(grep -oE 'Failed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
