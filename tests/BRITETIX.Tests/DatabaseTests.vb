@@ -9,16 +9,6 @@ Imports Xunit
 ''' </summary>
 Public Class DatabaseTests
 
-    ''' <summary>Opens the shipped database on the program's shared connection.</summary>
-    Private Shared Sub Connect()
-        SharedValues.DataFilePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data") & Path.DirectorySeparatorChar
-        SharedValues.MDBFileName = "BRITETIX.db"
-        SharedValues.MDBPassword = "britetix"
-        SharedValues.ImageFilePath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "image") & Path.DirectorySeparatorChar
-        CloseDBConnection()
-        ConnectDataBase()
-    End Sub
-
     ''' <summary>
     ''' Child-process entry: the start-up looks for data/ and image/ beside the running executable
     ''' (Application.StartupPath), so it runs here, beside the shipped data, and prints what it cached.
