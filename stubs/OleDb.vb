@@ -20,6 +20,11 @@ Namespace Global.System.Data.OleDb
 
         Private _sqlite As SqliteConnection
 
+        ''' <summary>CLng を SQLite の関数として一度だけ登録する（登録は接続ごとに積み重なるため）</summary>
+        Shared Sub New()
+            SqliteFunction.RegisterFunction(GetType(JetCLng))
+        End Sub
+
         ''' <summary>接続文字列（Provider=…;Data Source=…;Jet OLEDB:Database Password=…）</summary>
         Public Property ConnectionString As String
 
@@ -45,7 +50,6 @@ Namespace Global.System.Data.OleDb
             Dim csb As New DbConnectionStringBuilder()
             csb.ConnectionString = ConnectionString
             If Not csb.ContainsKey("Data Source") Then Throw New ArgumentException("Data Source is missing.")
-            SqliteFunction.RegisterFunction(GetType(JetCLng))
             _sqlite = New SqliteConnection("Data Source=" & CStr(csb("Data Source")) & ";Read Only=True;FailIfMissing=True")
             _sqlite.Open()
         End Sub
