@@ -754,14 +754,14 @@ namespace Alvovia.CxCommon.TiffFile
                             bitmapP = SetTags(bitmapP);
 
                             // 指定ページに格納する
-                            try
+                            // SaveAdd is Windows GDI+'s; libgdiplus (Mono) has none, and there the
+                            // page is joined to the TIFF written so far.
+                            if (Environment.OSVersion.Platform == PlatformID.Win32NT)
                             {
                                 bitmap.SaveAdd(bitmapP, encParams);
                             }
-                            catch (NotImplementedException)
+                            else
                             {
-                                // libgdiplus (Mono) has no SaveAdd: the page is joined to the TIFF
-                                // written so far.
                                 AppendPage(bitmapP);
                             }
                             bitmapP.Dispose();
@@ -771,13 +771,10 @@ namespace Alvovia.CxCommon.TiffFile
                     // 格納終了コードをセット
                     encParams.Param[0] = new EncoderParameter(System.Drawing.Imaging.Encoder.SaveFlag, (long)EncoderValue.Flush);
                     // 格納終了コードを追加
-                    try
+                    // (off Windows the joined pages are already complete in the output)
+                    if (Environment.OSVersion.Platform == PlatformID.Win32NT)
                     {
                         bitmap.SaveAdd(encParams);
-                    }
-                    catch (NotImplementedException)
-                    {
-                        // libgdiplus: the joined pages are already complete in the output.
                     }
                 }
                 // Disposing the first bitmap after Flush releases the file or stream it was saved

@@ -237,13 +237,10 @@ namespace Alvovia.CxCommon.Control.View
 				if (value != null)
 				{
 					printDocument = value;
-					try
+					// Printer measurement graphics are a Win32 call; elsewhere (Mono) the page is drawn without head offset, as with no gdi32.
+					if (Environment.OSVersion.Platform == PlatformID.Win32NT)
 					{
 						printerGraphics = printDocument.PrinterSettings.CreateMeasurementGraphics();
-					}
-					catch (NotImplementedException)
-					{
-						// Mono has no printer measurement graphics: the page is drawn without head offset, as with no gdi32.
 					}
 				}
 			}
