@@ -4,6 +4,7 @@ Imports Xunit
 ''' The shape-inertia screens handing their result back as the program takes it: frmOMS1S03 into
 ''' slot BtnKbn of the other-inertia list that frmOMS1S11 reads, and frmOMS1S13 into the work
 ''' inertia that the index table shows, referred again through a transmission. Values by hand.
+''' The shape screens name their tabs from the data.
 ''' </summary>
 Public Class InertiaTests
 
@@ -71,6 +72,17 @@ Public Class InertiaTests
         Assert.Equal("18.750", m06.lblNum07.Text)
         Assert.Equal("6.00", m06.lblNum06.Text)
         m06.Dispose()
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ShapeScreensNameTheirTabsFromTheData()
+        OnOwnThread(Sub()
+                        Using s03 As New frmOMS1S03(), s14 As New frmOMS1S14()
+                            Dim tabs = {"円柱", "中空円柱", "角柱", "直線運動"}
+                            Assert.Equal(tabs, s03.TabControl1.TabPages.Cast(Of Windows.Forms.TabPage).Select(Function(p) p.Text))
+                            Assert.Equal(tabs, s14.TabControl1.TabPages.Cast(Of Windows.Forms.TabPage).Select(Function(p) p.Text))
+                        End Using
                     End Sub)
     End Sub
 
