@@ -89,10 +89,10 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public virtual long StartX
 		{
-			get { return (long)GetProperty( EmPropertyId.ObjectStartX, Unit, EmUnit.Mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.ObjectStartX, Unit, EmUnit.Twip1000 ); }
 			set
 			{
-				ChangeProperty( EmPropertyId.ObjectStartX, value, Unit, EmUnit.Mm100 );
+				ChangeProperty( EmPropertyId.ObjectStartX, value, Unit, EmUnit.Twip1000 );
 			}
 		}
 		/// <summary>
@@ -100,10 +100,10 @@ namespace Alvovia.CnDraw
 		/// </summary>
 		public virtual long StartY
 		{
-			get { return (long)GetProperty( EmPropertyId.ObjectStartY, Unit, EmUnit.Mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.ObjectStartY, Unit, EmUnit.Twip1000 ); }
 			set
 			{
-				ChangeProperty( EmPropertyId.ObjectStartY, value, Unit, EmUnit.Mm100 );
+				ChangeProperty( EmPropertyId.ObjectStartY, value, Unit, EmUnit.Twip1000 );
 			}
 		}
 		/// <summary>
@@ -117,7 +117,7 @@ namespace Alvovia.CnDraw
 				// neither read nor changed.
 				if ( !isLpMode )
 				{
-					return (long)GetProperty( EmPropertyId.ObjectWidth, Unit, EmUnit.Mm100 );
+					return (long)GetProperty( EmPropertyId.ObjectWidth, Unit, EmUnit.Twip1000 );
 				}
 				else
 				{
@@ -134,7 +134,7 @@ namespace Alvovia.CnDraw
 					{
 						IsValidTwips( value, Unit );
 					}
-					ChangeProperty( EmPropertyId.ObjectWidth, value, Unit, EmUnit.Mm100 );
+					ChangeProperty( EmPropertyId.ObjectWidth, value, Unit, EmUnit.Twip1000 );
 				}
 				else
 				{
@@ -151,7 +151,7 @@ namespace Alvovia.CnDraw
 			{
 				if ( !isLpMode )
 				{
-					return (long)GetProperty( EmPropertyId.ObjectHeight, Unit, EmUnit.Mm100 );
+					return (long)GetProperty( EmPropertyId.ObjectHeight, Unit, EmUnit.Twip1000 );
 				}
 				else
 				{
@@ -166,7 +166,7 @@ namespace Alvovia.CnDraw
 					{
 						IsValidTwips( value, Unit );
 					}
-					ChangeProperty( EmPropertyId.ObjectHeight, value, Unit, EmUnit.Mm100 );
+					ChangeProperty( EmPropertyId.ObjectHeight, value, Unit, EmUnit.Twip1000 );
 				}
 				else
 				{

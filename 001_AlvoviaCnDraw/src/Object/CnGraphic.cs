@@ -67,7 +67,7 @@ namespace Alvovia.CnDraw.Object
 		/// </summary>
 		public long LineWidth
 		{
-			get { return (long)GetProperty( EmPropertyId.BorderLineWidth, Unit, EmUnit.Mm100 ); }
+			get { return (long)GetProperty( EmPropertyId.BorderLineWidth, Unit, EmUnit.Twip1000 ); }
 			set
 			{
 				if ( ( cxObject == null ) || ( cxObject.ObjectType != EmObjectType.Image ) )
@@ -75,7 +75,7 @@ namespace Alvovia.CnDraw.Object
 					// Line width is checked for every non-image object, unlike Width and Height,
 					// which check only boxes and barcodes.
 					IsValidTwips( value, Unit );
-					ChangeProperty( EmPropertyId.BorderLineWidth, value, Unit, EmUnit.Mm100 );
+					ChangeProperty( EmPropertyId.BorderLineWidth, value, Unit, EmUnit.Twip1000 );
 				}
 			}
 		}

@@ -392,7 +392,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, false, Unit);
 
-                ChangeProperty(EmPropertyId.TextHanFontVert, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextHanFontVert, value, Unit, EmUnit.Point100);
             }
             get
             {
@@ -400,7 +400,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inHanFontHeight;
 
                 return
-                    (long)this.GetProperty(EmPropertyId.TextHanFontVert, Unit, EmUnit.Point);
+                    (long)this.GetProperty(EmPropertyId.TextHanFontVert, Unit, EmUnit.Point100);
             }
         }
 
@@ -457,7 +457,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, true, Unit);
 
-                ChangeProperty(EmPropertyId.TextHanFontHorz, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextHanFontHorz, value, Unit, EmUnit.Point100);
             }     
             get
             {
@@ -465,7 +465,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inHanFontWidth;
 
                 return
-                    (long)this.GetProperty(EmPropertyId.TextHanFontHorz, Unit, EmUnit.Point);
+                    (long)this.GetProperty(EmPropertyId.TextHanFontHorz, Unit, EmUnit.Point100);
             }
         }
 
@@ -509,7 +509,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, false, Unit);
 
-                ChangeProperty(EmPropertyId.TextZenFontVert, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextZenFontVert, value, Unit, EmUnit.Point100);
             }
             get
             {
@@ -517,7 +517,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inZenFontHeight;
 
                 return (long)this.GetProperty(EmPropertyId.TextZenFontVert, 
-                    Unit, EmUnit.Point);
+                    Unit, EmUnit.Point100);
             }
         }
 
@@ -567,7 +567,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック
                 CheckValidFontSize(value, true, Unit);
 
-                ChangeProperty(EmPropertyId.TextZenFontHorz, value, Unit, EmUnit.Point);
+                ChangeProperty(EmPropertyId.TextZenFontHorz, value, Unit, EmUnit.Point100);
             }
             get
             {
@@ -575,7 +575,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inZenFontWidth;
 
                 return (long)this.GetProperty(EmPropertyId.TextZenFontHorz, 
-                    Unit, EmUnit.Point);
+                    Unit, EmUnit.Point100);
             }
         }
 
