@@ -2381,9 +2381,11 @@ namespace Alvovia.CnView
 				this.cmbScale.Items.Insert(0, this.cmbScale.Text + "%");
 				if ( this.cmbScale.Items.Count > 10 ) 
 					this.cmbScale.Items.RemoveAt(1);
+				// Mono leaves index 0 selected after the insert and raises no change for it below.
+				bool selected = this.cmbScale.SelectedIndex == 0;
 				this.cmbScale.SelectedIndex = 0;
 
-				if (!this.plScale.Visible)
+				if (!this.plScale.Visible || selected)
 				{
 					this.cmbScale_SelectedIndexChanged(this, null);
 				}

@@ -14,6 +14,7 @@ namespace Alvovia.Tests
     using ConFileType = Alvovia.CnDraw.Constants.ConFileType;
     using CnView = Alvovia.CnView.CnView;
     using ConError = Alvovia.CnView.ConError;
+    using ConScaleMode = Alvovia.CnView.ConScaleMode;
     using SearchDialog = Alvovia.CxCommon.Control.SearchDialog;
 
     public class CnViewTests
@@ -27,11 +28,12 @@ namespace Alvovia.Tests
             return Path.Combine(dir.FullName, "004_BRITETIX", "src", "data");
         }
 
-        [Fact]
-        public void ViewerPagesAndFindsInADocumentWrittenThroughCnDraw()
+        /// <summary>
+        /// Sheets of Form1, one per name, go into one binary document in a new folder, as the
+        /// report does before the result screen shows it.
+        /// </summary>
+        private static string WriteDocument(params string[] names)
         {
-            // Two sheets of Form1, named Alpha and Beta, go into one binary document, as the
-            // report does before the result screen shows it.
             string dir = Path.Combine(Path.GetTempPath(), "cnview-" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(dir);
             CnDraw draw = new CnDraw();
@@ -41,7 +43,7 @@ namespace Alvovia.Tests
             CnFileOutJob job = new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi");
             job.Start(draw);
             CnForm form = CnForm.Open(draw, "Form1.cfx");
-            foreach (string name in new[] { "Alpha", "Beta" })
+            foreach (string name in names)
             {
                 ((CnTextField)form.CnFields["BAS1-Name"]).Text = name;
                 form.PrintOut();
@@ -49,15 +51,28 @@ namespace Alvovia.Tests
             job.End();
             form.Close();
             draw.Dispose();
+            return dir;
+        }
 
+        /// <summary>A viewer filling the window, shown.</summary>
+        internal static CnView ShowViewer(Form host)
+        {
+            host.Size = new Size(800, 600);
+            CnView view = new CnView();
+            view.Dock = DockStyle.Fill;
+            host.Controls.Add(view);
+            host.Show();
+            Application.DoEvents();
+            return view;
+        }
+
+        [Fact]
+        public void ViewerPagesAndFindsInADocumentWrittenThroughCnDraw()
+        {
+            string dir = WriteDocument("Alpha", "Beta");
             using (Form host = new Form())
             {
-                host.Size = new Size(800, 600);
-                CnView view = new CnView();
-                view.Dock = DockStyle.Fill;
-                host.Controls.Add(view);
-                host.Show();
-                Application.DoEvents();
+                CnView view = ShowViewer(host);
 
                 Assert.Equal(ConError.NoError, view.OpenDocument(Path.Combine(dir, "CnDoc.rsi")));
                 Assert.Equal(1, view.Page);
@@ -85,6 +100,26 @@ namespace Alvovia.Tests
                 Assert.Equal(ConError.NoError, view.FindNext());
                 Assert.Equal(ConError.NoError, view.FindNext());
                 Assert.Equal(1, view.Page);
+                view.CloseDocument();
+            }
+            Directory.Delete(dir, true);
+        }
+
+        /// <summary>Fit width after fit whole shows the page at the width's scale, not the whole's.</summary>
+        [Fact]
+        public void ViewerFitsTheWidthAfterTheWholePage()
+        {
+            string dir = WriteDocument("Alpha");
+            using (Form host = new Form())
+            {
+                CnView view = ShowViewer(host);
+                Assert.Equal(ConError.NoError, view.OpenDocument(Path.Combine(dir, "CnDoc.rsi")));
+                view.ViewScaleMode = ConScaleMode.FitToWidth;
+                int width = view.ViewScale;
+                view.ViewScaleMode = ConScaleMode.FitToWhole;
+                Assert.NotEqual(width, view.ViewScale);
+                view.ViewScaleMode = ConScaleMode.FitToWidth;
+                Assert.Equal(width, view.ViewScale);
                 view.CloseDocument();
             }
             Directory.Delete(dir, true);

@@ -76,12 +76,7 @@ namespace Alvovia.Tests
             DateTime since = DateTime.Now.AddSeconds(-1);
             using (Form host = new Form())
             {
-                host.Size = new Size(800, 600);
-                CnView view = new CnView();
-                view.Dock = DockStyle.Fill;
-                host.Controls.Add(view);
-                host.Show();
-                Application.DoEvents();
+                CnView view = CnViewTests.ShowViewer(host);
                 Assert.Equal(ConError.NoError, view.OpenDocument(Path.Combine(dir, "CnDoc.rsi")));
                 Assert.Equal(ConError.NoError, view.PrintOut());
                 view.CloseDocument();
