@@ -21,12 +21,9 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 			internal DockStyle Site;
 			internal ArrayList Row;
 			internal bool Shown = true;
-			internal bool InMenu = true;
 		}
 
 		private ScrollableControl host;
-		private System.Windows.Forms.Control owner;
-		private ContextMenu contextMenu = new ContextMenu();
 		private bool showContextEnable = true;
 
 		/// <summary>辺（DockStyle）ごとの帯</summary>
@@ -40,16 +37,16 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 		/// コンストラクタ
 		/// </summary>
 		/// <param name="host">ツールバーをドッキングするコントロール</param>
-		/// <param name="owner">コンテキストメニューを表示するコントロール</param>
+		/// <param name="owner">コンテキストメニューを表示するコントロール（メニューは持たないので使いません）</param>
 		public ToolBarManager(ScrollableControl host, System.Windows.Forms.Control owner)
 		{
 			this.host = host;
-			this.owner = owner;
 		}
 
 		/// <summary>
 		/// 帯を右クリックした時にツールバーの表示／非表示メニューを出すかどうか
 		/// </summary>
+		/// <remarks>その唯一の呼び出し元 CnView が false にするので、メニューは持ちません。</remarks>
 		public bool ShowContextEnable
 		{
 			set { showContextEnable = value; }
@@ -92,7 +89,6 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 
 			if (panel.Parent != null) panel.Parent.Controls.Remove(panel);
 			panel.Dock = DockStyle.None;
-			panel.MouseUp += new MouseEventHandler(this.Strip_MouseUp);
 			GetStrip(site).Controls.Add(panel);
 			panel.Visible = true;
 			LayoutStrip(site);
@@ -103,13 +99,12 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 		/// </summary>
 		/// <param name="panel">ツールバー</param>
 		/// <param name="visible">表示するかどうか</param>
-		/// <param name="inMenu">コンテキストメニューに載せるかどうか</param>
+		/// <param name="inMenu">コンテキストメニューに載せるかどうか（メニューは持たないので使いません）</param>
 		public void ShowControl(ToolBarPanel panel, bool visible, bool inMenu)
 		{
 			Entry entry = Find(panel);
 			if (entry == null) return;
 			entry.Shown = visible;
-			entry.InMenu = inMenu;
 			panel.Visible = visible;
 			LayoutStrip(entry.Site);
 		}
@@ -146,7 +141,7 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 		}
 
 		/// <summary>
-		/// 帯とメニューを破棄します。ツールバー自体は帯と一緒に破棄されます。
+		/// 帯を破棄します。ツールバー自体は帯と一緒に破棄されます。
 		/// </summary>
 		public void Close()
 		{
@@ -158,7 +153,6 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 			strips.Clear();
 			rows.Clear();
 			entries.Clear();
-			contextMenu.Dispose();
 		}
 
 		private Entry Find(System.Windows.Forms.Control panel)
@@ -186,7 +180,6 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 			{
 				strip = new Panel();
 				strip.Dock = site;
-				strip.MouseUp += new MouseEventHandler(this.Strip_MouseUp);
 				// Added last, the strip docks before the host's other docked controls and so
 				// spans the whole edge.
 				host.Controls.Add(strip);
@@ -217,37 +210,6 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 			}
 			strip.Height = top;
 			strip.Visible = (top > 0);
-		}
-
-		/// <summary>
-		/// 帯の右クリックで、メニューに載せたツールバーの一覧を出します（チェックが表示中）。
-		/// </summary>
-		private void Strip_MouseUp(object sender, MouseEventArgs e)
-		{
-			if (!showContextEnable || e.Button != MouseButtons.Right) return;
-			contextMenu.MenuItems.Clear();
-			foreach (Entry entry in entries)
-			{
-				if (!entry.InMenu) continue;
-				MenuItem item = new MenuItem(entry.Panel.Text, new System.EventHandler(this.MenuItem_Click));
-				item.Checked = entry.Shown;
-				contextMenu.MenuItems.Add(item);
-			}
-			contextMenu.Show(owner, owner.PointToClient(Cursor.Position));
-		}
-
-		private void MenuItem_Click(object sender, System.EventArgs e)
-		{
-			MenuItem item = (MenuItem)sender;
-			foreach (Entry entry in entries)
-			{
-				if (entry.InMenu && entry.Panel.Text == item.Text)
-				{
-					ShowControl(entry.Panel, !entry.Shown, true);
-					SetTabStop();
-					return;
-				}
-			}
 		}
 	}
 }
