@@ -1546,7 +1546,7 @@ namespace Alvovia.CnDraw
     }
 
     #region /**** 印刷状態変更イベントクラス ****/
-#if false // Duplicate of PrintingEventArgs.cs, which is the copy built; this one stays out of the build.
+#if false // Another version of PrintingEventArgs.cs (on CxCommon's PrintingEventArgs, with a CnPrinter property); PrintingEventArgs.cs is the one built, this one stays out of the build.
     /// <summary>
     /// 印刷状態変更イベントクラス
     /// </summary>

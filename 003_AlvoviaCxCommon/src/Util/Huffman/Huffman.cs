@@ -3,6 +3,14 @@ using System.IO;
 
 namespace Alvovia.CxCommon.Util.Huffman
 {
+#if false // Another version of TY_WORK.cs (the tables alone, without its constants and read state), which is the one built; this one stays out of the build.
+    internal struct TY_WORK
+    {
+        public int[] left;
+        public int[] right;
+    }
+#endif
+
     abstract class HuffmanBase
     {
         protected TY_WORK pwk;
