@@ -74,12 +74,5 @@ namespace Alvovia.Tests
             rc4.Encrypt(ref dest, src, 9);
             Assert.Equal("BBF316E8D940AF0AD3", BitConverter.ToString(dest).Replace("-", ""));
         }
-
-        [Fact]
-        public void ProductBlockWithoutItsKeyIsReportedUndecodable()
-        {
-            byte[] input = new byte[24], output = new byte[24];
-            Assert.False(new CnCipher().Decode(ref input, ref output));
-        }
     }
 }

@@ -3,11 +3,14 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.Drawing.Printing;
 using System.IO;
+using System.Linq;
 using System.Text;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.ExceptionInfo;
 using Alvovia.CnDraw.ExceptionInfo.Supported;
+using Alvovia.CnDraw.Log;
+using Alvovia.CnDraw.Log.Appender;
 using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.CoReportsFile;
 using Alvovia.CxCommon.Fed;
@@ -20,7 +23,7 @@ namespace Alvovia.Tests
     using CnDraw = Alvovia.CnDraw.CnDraw;
 
     /// <summary>
-    /// The report job of the program: open a form, fill it by name, write it as a binary document.
+    /// The report library's jobs as a caller runs them: open a form, fill it by name, write it out.
     /// </summary>
     public class CnDrawJobTests : IDisposable
     {
@@ -62,30 +65,85 @@ namespace Alvovia.Tests
             return CnForm.Open(draw, "Form1.cfx");
         }
 
+        /// <summary>The texts on the first page of the binary document the job wrote.</summary>
+        private CxText[] ReadBack(string file)
+        {
+            using (DocumentIO doc = new DocumentIO(dir))
+            {
+                doc.Open(file, "");
+                return doc[0].PageList[0].LayerList[0].ObjectList.OfType<CxText>().ToArray();
+            }
+        }
+
         [Fact]
-        public void FilledFormIsWrittenAsBinaryDocumentAndReadBack()
+        public void FormIsWrittenToTheCallersStream()
         {
             using (CnDraw draw = new CnDraw())
+            using (MemoryStream stream = new MemoryStream())
             {
                 CnForm form = OpenForm(draw);
                 ((CnTextField)form.CnFields["Field1"]).Text = "モーター選定";
-                form.CnLayers["ステップベース"].VisibleAtPrint = true;
-
-                CnFileOutJob job = new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi");
-                draw.StartJob(job);
+                draw.StartJob(new CnStreamOutJob(ConFileType.Binary, stream));
                 form.PrintOut();
                 draw.EndJob();
                 form.Close();
 
-                string[] written = Directory.GetFiles(dir, "CnDoc*");
-                Assert.Single(written);
-                using (DocumentIO doc = new DocumentIO(dir))
+                string file = Path.Combine(dir, "stream.rsi");
+                File.WriteAllBytes(file, stream.ToArray());
+                Assert.Equal("モーター選定", ReadBack(file).Single(t => t.Name == "Field1").Text);
+            }
+        }
+
+        /// <summary>
+        /// With Unit at 1/100 mm, a field moved and an object drawn at run time land where they
+        /// were set: 20 mm is 1133858 in the form's 1/1000 twip.
+        /// </summary>
+        [Fact]
+        public void ObjectsArePlacedInHundredthsOfAMillimetre()
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.Unit = ConUnit.Mm100;
+                CnForm form = OpenForm(draw);
+                ((CnText)form.CnFields["Field1"]).StartX = 2000;
+                draw.StartJob(new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi"));
+                form.Draw(new CnText(2000, 3000, 5000, 1000, "実行時"));
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+
+                CxText[] texts = ReadBack(Path.Combine(dir, "CnDoc.rsi"));
+                Assert.Equal(1133858, texts.Single(t => t.Name == "Field1").StartX);
+                Assert.Equal(new Point(1133858, 1700787), texts.Single(t => t.Text == "実行時").GetRectangle().Location);
+            }
+        }
+
+        /// <summary>A logger with a file appender, set as the library's logger, writes the calls of a job to its file.</summary>
+        [Fact]
+        public void JobIsLoggedToAFile()
+        {
+            string log = Path.Combine(dir, "CnDraw.log");
+            CnFileAppender appender = new CnFileAppender();
+            appender.LogFileName = log;
+            appender.ActivateOptions();
+            CnLogger logger = new CnLogger();
+            logger.LogLevel = ConLoggingLevel.All;
+            logger.SetAppender(appender);
+            CoReports.Logger = logger;
+            try
+            {
+                using (CnDraw draw = new CnDraw())
                 {
-                    doc.Open(written[0], "");
-                    CxFedObject page = doc[0];
-                    Assert.Equal("モーター選定", ((CxText)page.FindObjectByName("Field1")).Text);
+                    ((CnTextField)OpenForm(draw).CnFields["Field1"]).Text = "モーター選定";
                 }
             }
+            finally
+            {
+                CoReports.Logger = null;
+            }
+            string text = File.ReadAllText(log, Encoding.Unicode);
+            Assert.Contains("Alvovia.CnDraw.Object.CnText\tset_Text", text);
+            Assert.Contains("モーター選定", text);
         }
 
         /// <summary>Two pages go into one TIFF (under Mono the second is joined, as libgdiplus has no SaveAdd).</summary>

@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.Drawing;
+using System.Drawing.Printing;
 using System.IO;
 using System.Linq;
 using System.Text;
@@ -14,14 +15,17 @@ namespace Alvovia.Tests
     using CnDraw = Alvovia.CnDraw.CnDraw;
     using CnForm = Alvovia.CnDraw.CnForm;
     using CnFileOutJob = Alvovia.CnDraw.CnFileOutJob;
+    using CnPrintOutJob = Alvovia.CnDraw.CnPrintOutJob;
+    using CnPrinter = Alvovia.CnDraw.CnPrinter;
     using CnTextField = Alvovia.CnDraw.Object.CnTextField;
     using ConFileType = Alvovia.CnDraw.Constants.ConFileType;
     using CnView = Alvovia.CnView.CnView;
     using ConError = Alvovia.CnView.ConError;
 
     /// <summary>
-    /// The viewer's print: a document shown in CnView goes to the default printer, the cups-pdf
-    /// queue "PDF" that env.sh sets up, and its page is read back from the PDF cups-pdf writes.
+    /// Printing: the viewer's print, CnDraw's print-out jobs and saved documents go to the default
+    /// printer, the cups-pdf queue "PDF" that env.sh sets up, and the pages are read back from the
+    /// PDF cups-pdf writes.
     /// </summary>
     public class PrintTests : IDisposable
     {
@@ -60,18 +64,7 @@ namespace Alvovia.Tests
         [Fact]
         public void ViewerPrintsTheShownDocumentToTheDefaultPrinter()
         {
-            using (CnDraw draw = new CnDraw())
-            {
-                draw.FormPath = dir;
-                draw.DocumentPath = dir;
-                draw.WorkPath = dir;
-                CnForm form = CnForm.Open(draw, "Print.cfx");
-                ((CnTextField)form.CnFields["Field1"]).Text = "VIEW-PRINT-42";
-                draw.StartJob(new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi"));
-                form.PrintOut();
-                draw.EndJob();
-                form.Close();
-            }
+            WriteDocument("CnDoc.rsi", "VIEW-PRINT-42");
 
             DateTime since = DateTime.Now.AddSeconds(-1);
             using (Form host = new Form())
@@ -82,7 +75,49 @@ namespace Alvovia.Tests
                 view.CloseDocument();
             }
 
-            // The job's PDF, once cups-pdf has written it (up to a minute).
+            Assert.Equal(new[] { "VIEW-PRINT-42" }, PrintedPages(since));
+        }
+
+        /// <summary>Opens the form through the draw, its paths set to the test folder.</summary>
+        private CnForm OpenForm(CnDraw draw, string formFile = "Print.cfx")
+        {
+            draw.FormPath = dir;
+            draw.DocumentPath = dir;
+            draw.WorkPath = dir;
+            return CnForm.Open(draw, formFile);
+        }
+
+        /// <summary>Writes the form with the given text as a binary document (a name in the test folder, or a full path).</summary>
+        private void WriteDocument(string name, string text)
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                CnForm form = OpenForm(draw);
+                ((CnTextField)form.CnFields["Field1"]).Text = text;
+                draw.StartJob(new CnFileOutJob(ConFileType.Binary, name));
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+            }
+        }
+
+        /// <summary>The text of each page of a PDF file.</summary>
+        private static string[] PdfPages(string file)
+        {
+            ProcessStartInfo psi = new ProcessStartInfo("pdftotext", "-layout \"" + file + "\" -");
+            psi.UseShellExecute = false;
+            psi.RedirectStandardOutput = true;
+            using (Process p = Process.Start(psi))
+            {
+                string[] pages = p.StandardOutput.ReadToEnd().TrimEnd('\f').Split('\f');
+                p.WaitForExit();
+                return pages.Select(t => t.Trim()).ToArray();
+            }
+        }
+
+        /// <summary>The pages of the PDF that cups-pdf writes for a job printed since then (waiting up to a minute); the PDF is deleted.</summary>
+        private static string[] PrintedPages(DateTime since)
+        {
             FileInfo pdf = null;
             for (int i = 0; i < 120 && pdf == null; i++)
             {
@@ -91,15 +126,70 @@ namespace Alvovia.Tests
             }
             Assert.NotNull(pdf);
             Thread.Sleep(1000);
-            ProcessStartInfo psi = new ProcessStartInfo("pdftotext", "-layout \"" + pdf.FullName + "\" -");
-            psi.UseShellExecute = false;
-            psi.RedirectStandardOutput = true;
-            using (Process p = Process.Start(psi))
+            string[] pages = PdfPages(pdf.FullName);
+            pdf.Delete();
+            return pages;
+        }
+
+        /// <summary>One sheet goes to the printer and to a PDF file through two jobs started together.</summary>
+        [Fact]
+        public void SeveralJobsAtOnceGetTheSameSheet()
+        {
+            DateTime since = DateTime.Now.AddSeconds(-1);
+            using (CnDraw draw = new CnDraw())
             {
-                string[] pages = p.StandardOutput.ReadToEnd().TrimEnd('\f').Split('\f');
-                p.WaitForExit();
-                pdf.Delete();
-                Assert.Equal(new[] { "VIEW-PRINT-42" }, pages.Select(t => t.Trim()).ToArray());
+                CnForm form = OpenForm(draw);
+                ((CnTextField)form.CnFields["Field1"]).Text = "JOBS-42";
+                draw.StartJob(new CnPrintOutJob(), new CnFileOutJob(ConFileType.Pdf, "CnDoc.pdf"));
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+            }
+            Assert.Equal(new[] { "JOBS-42" }, PdfPages(Path.Combine(dir, "CnDoc.pdf")));
+            Assert.Equal(new[] { "JOBS-42" }, PrintedPages(since));
+        }
+
+        /// <summary>Two forms printed overlapped, the first without a page break, share one sheet.</summary>
+        [Fact]
+        public void OverlappedFormsArePrintedOnOneSheet()
+        {
+            File.WriteAllText(Path.Combine(dir, "Lower.cfx"), FORM.Replace("Y=\"1134000\"", "Y=\"5669000\""), Encoding.UTF8);
+            DateTime since = DateTime.Now.AddSeconds(-1);
+            using (CnDraw draw = new CnDraw())
+            {
+                CnForm upper = OpenForm(draw), lower = OpenForm(draw, "Lower.cfx");
+                ((CnTextField)upper.CnFields["Field1"]).Text = "UPPER-1";
+                ((CnTextField)lower.CnFields["Field1"]).Text = "LOWER-2";
+                draw.StartJob(new CnPrintOutJob());
+                upper.OverlappedPrintOut(false);
+                lower.OverlappedPrintOut(true);
+                draw.EndJob();
+                upper.Close();
+                lower.Close();
+            }
+            string[] pages = PrintedPages(since);
+            Assert.Single(pages);
+            Assert.Equal(new[] { "UPPER-1", "LOWER-2" }, pages[0].Split(new[] { '\n' }, StringSplitOptions.RemoveEmptyEntries).Select(t => t.Trim()).ToArray());
+        }
+
+        /// <summary>Saved documents go to the printer one by one (PrintDocument) and by folder (PrintAllDocuments).</summary>
+        [Fact]
+        public void SavedDocumentsArePrintedOneByOneAndByFolder()
+        {
+            string saved = Path.Combine(dir, "saved");
+            Directory.CreateDirectory(saved);
+            WriteDocument(Path.Combine(saved, "A.rsi"), "SAVED-A");
+            WriteDocument(Path.Combine(saved, "B.rsi"), "SAVED-B");
+            using (CnDraw draw = new CnDraw())
+            {
+                CnPrinter printer = draw.CnPrinters[new PrinterSettings().PrinterName];
+                DateTime since = DateTime.Now.AddSeconds(-1);
+                printer.PrintDocument(Path.Combine(saved, "B.rsi"), false);
+                Assert.Equal(new[] { "SAVED-B" }, PrintedPages(since));
+                since = DateTime.Now.AddSeconds(-1);
+                printer.PrintAllDocuments(saved, "", false);
+                // The folder's files come in the order the file system lists them.
+                Assert.Equal(new[] { "SAVED-A", "SAVED-B" }, PrintedPages(since).OrderBy(t => t).ToArray());
             }
         }
     }
