@@ -194,14 +194,14 @@ namespace Alvovia.CnDraw.Object
         {
             get
             {
-                return (long)GetProperty(EmPropertyId.BorderLineWidth, this.Unit, EmUnit.Mm100);
+                return (long)GetProperty(EmPropertyId.BorderLineWidth, this.Unit, EmUnit.Twip1000);
             }
             set
             {
                 // The width is checked in the caller's unit before being converted to the internal
                 // length unit for storage.
                 IsValidTwips(value, this.Unit);
-                ChangeProperty(EmPropertyId.BorderLineWidth, value, this.Unit, EmUnit.Mm100);
+                ChangeProperty(EmPropertyId.BorderLineWidth, value, this.Unit, EmUnit.Twip1000);
             }
         }
         #endregion //end public Attribute
