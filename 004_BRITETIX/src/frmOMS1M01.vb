@@ -1262,6 +1262,7 @@ Public Class frmOMS1M01
                     .intCombo(i) = asReadData(FILE_DATA.OMS1S02_CMBO_1 + i)
                 Next i
                 .strSafe = asReadData(FILE_DATA.OMS1S02_INP_SAFE)
+                G_SafeRate = CSng(CDec(.strSafe))
             End With
 
             '計算結果
