@@ -456,7 +456,7 @@ Partial Public Class frmOMS1S14
                 ' Tab 3 marks its fields without any option or mode check.
                 Case 3
                     TextA(1).BackColor = CST_COLOR_ERRORFOCUS
-                    TextA(3).BackColor = CST_COLOR_ERRORFOCUS
+                    TextM(3).BackColor = CST_COLOR_ERRORFOCUS
                     '個数
                     TextKosuu3.BackColor = CST_COLOR_ERRORFOCUS
 
