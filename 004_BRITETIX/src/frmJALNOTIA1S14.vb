@@ -702,7 +702,7 @@ Partial Public Class frmOMS1S14
     '''' </summary>
     '''' <remarks></remarks>
     Private Sub GetInertiaValue()
-        Dim D, H, B, C, L, M, Φ, I, I0 As Double
+        Dim D, H, B, C, L, M, Φ, I, I0, K As Double
         Dim hensin As Boolean
         Dim cCalc As CCalc = Nothing
 
@@ -776,6 +776,7 @@ Partial Public Class frmOMS1S14
                     hensin = optHensin0(1).Checked
                     If optHensin0(1).Checked Then
                         H = Val(TextH(0).Text) / 1000                           '重量の位置 H(mm→ m)
+                        K = CDec(TextKosuu0.Text)
                     End If
                 Case 1
                     '円環
@@ -835,6 +836,7 @@ Partial Public Class frmOMS1S14
                     hensin = optHensin1(1).Checked
                     If optHensin1(1).Checked Then
                         H = Val(TextH(1).Text) / 1000                           '重量の位置 H(mm→ m)
+                        K = CDec(TextKosuu1.Text)
                     End If
                 Case 2
                     '四角 
@@ -893,6 +895,7 @@ Partial Public Class frmOMS1S14
                     hensin = optHensin2(1).Checked
                     If optHensin2(1).Checked Then
                         H = Val(TextH(2).Text) / 1000                           '重量の位置 H(mm→ m)
+                        K = CDec(TextKosuu2.Text)
                     End If
 
                 Case 3
@@ -908,9 +911,9 @@ Partial Public Class frmOMS1S14
             End Select
 
             If hensin Then
-                ' Parallel-axis term. It adds M·H² to the centroid inertia. H is read only when
-                ' the offset option is chosen, so it stays 0 otherwise.
-                I += M * H ^ 2
+                ' Parallel-axis term. It adds M·H² to the centroid inertia of each of the K bodies.
+                ' H and K are read only when the offset option is chosen.
+                I += M * H ^ 2 * K
             End If
 
             I = I * 10000       'kg・cm2
