@@ -364,12 +364,12 @@ Public Class frmOMS1S02
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, Me.Shown
         'TASK-017:20090512
         Dim bDispMsg As Boolean = False
-        ' Activated fires on every activation. The flag limits the check to the first activation
-        ' after Load and is cleared at once. When Load opened the results screen directly
-        ' (ShowOnReadCSV), the check is skipped.
+        ' Activated fires on every activation (and not at all without a window manager, hence
+        ' Shown). The flag limits the check to the first of these after Load and is cleared at
+        ' once. When Load opened the results screen directly (ShowOnReadCSV), the check is skipped.
         If L_KeisyaFlg = True Then
             Select Case G_Structure
                 Case 0
