@@ -301,10 +301,16 @@ Public Class frmOMS1S04
 
         With psi
             ' The homepage string itself is the file name, so the shell opens it with the default
-            ' browser; the leading space added to lblURL.Text is for display only.
+            ' browser; the leading space added to lblURL.Text is for display only. Elsewhere
+            ' (Mono) the shell opens no URL: the system's opener takes it as its argument.
             .FileName = DEFINE.G_sttHomePage
             .CreateNoWindow = False
             .WindowStyle = System.Diagnostics.ProcessWindowStyle.Normal
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+                .FileName = "xdg-open"
+                .Arguments = """" & DEFINE.G_sttHomePage & """"
+                .UseShellExecute = False
+            End If
         End With
 
         proc.StartInfo = psi
