@@ -121,6 +121,47 @@ Public Class OmdFileTests
     End Sub
 
     <Fact>
+    Public Sub OpenedSelectionGivesTheReportItWasSavedWith()
+        ' A stepping-motor selection made with safety factor 1.5, as frmOMS1S02 leaves it after Next.
+        ClearSelection()
+        ReportTests.SelectBallScrewStepper()
+        ReDim G_OMS1S02_Param.intCombo(5)
+        G_OMS1S02_Param.strSafe = "1.5" : G_OMS1S02_Param.strMountAngle = "" : G_SafeRate = 1.5!
+        Dim dir = Path.Combine(Path.GetTempPath(), "omd-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        SharedValues.PrintWorkPath = dir
+        SharedValues.ErrorLogPath = dir & Path.DirectorySeparatorChar
+        SharedValues.SpoolDocName = "BRITETIX"
+        ' The safety factor on page 1 (base value) and page 3 (Sf1) of the report in CnDoc.rsi.
+        Dim safety = Function() As String()
+                         Using doc As New Alvovia.CxCommon.CoReportsFile.DocumentIO(dir)
+                             doc.Open(Path.Combine(dir, "CnDoc.rsi"))
+                             Return {ReportTests.TextOf(doc, 0, "STB1-SafetyBase"), ReportTests.TextOf(doc, 2, "STI2-Sf1")}
+                         End Using
+                     End Function
+        Try
+            Call New Report().Create(Report.OutJob.CnFileOutJob)
+            Dim saved = safety()
+            Assert.Equal({"1.5", "1.5"}, saved)
+
+            ' Saved, then opened as OMCS.exe file.OMD2 opens it: the report is built again.
+            Using s05 As New frmOMS1S05(), m01 As New frmOMS1M01()
+                Assert.True(CBool(CallPrivate(s05, "DataWrite", m_strFile)))
+                CDefCom.p_strKickFile = m_strFile
+                strSaveFile = Path.Combine(dir, "SaveData.TXT")
+                Dim opened As Object = Nothing
+                Assert.Empty(ShownMessages(Sub() opened = CallPrivate(m01, "DirectKickFile")))
+                Assert.True(CBool(opened))
+            End Using
+            Assert.Equal(saved, safety())
+        Finally
+            CDefCom.p_strKickFile = String.Empty
+            File.Delete(m_strFile)
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RecordShortOfAFieldIsRefusedWithERR3078()
         File.WriteAllText(m_strFile, "MORTORDATA-1" & Environment.NewLine & String.Join(",", Enumerable.Repeat("0", 373)), Encoding.GetEncoding(932))
         Try

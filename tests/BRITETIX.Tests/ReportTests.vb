@@ -10,7 +10,7 @@ Imports Xunit
 ''' </summary>
 Public Class ReportTests
 
-    Private Shared Function TextOf(ByVal doc As DocumentIO, ByVal page As Integer, ByVal name As String) As String
+    Friend Shared Function TextOf(ByVal doc As DocumentIO, ByVal page As Integer, ByVal name As String) As String
         Return CType(doc(doc.GetPageInfo(page).endIndex).FindObjectByName(name), CxText).Text
     End Function
 
