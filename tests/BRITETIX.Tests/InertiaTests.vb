@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
@@ -38,6 +39,28 @@ Public Class InertiaTests
         CallPrivate(s11, "SetInertiaData", 2, 1)
         Assert.Equal("150", s11.txtNum02.Text)
         s11.Dispose()
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StandAloneCalculatorAddsTheOffsetForEachBody()
+        OnOwnThread(Sub()
+        ' Two cylinders of 2 kg, D 100 mm, about an axis 100 mm off their own, as frmOMS1S03 counts
+        ' them: (2 × 0.1² / 8 + 2 × 0.1²) × 2 = (0.0025 + 0.02) × 2 = 0.045 kg·m² = 450 × 10^-4.
+        Using s14 As New frmOMS1S14()
+            Assert.Empty(ShownMessages(Sub()
+                                           s14.Show()
+                                           Application.DoEvents()
+                                           s14.radMode00.Checked = True
+                                           s14.TextD10.Text = "100"
+                                           s14.TextM0.Text = "2"
+                                           s14.radHensin01.Checked = True
+                                           s14.TextH0.Text = "100"
+                                           s14.TextKosuu0.Text = "2"
+                                           s14.btnCalc.PerformClick()
+                                       End Sub))
+            Assert.Equal("450.000", s14.lblInertia0.Text)
+        End Using
                     End Sub)
     End Sub
 
