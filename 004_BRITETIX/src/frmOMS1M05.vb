@@ -434,7 +434,7 @@ Public Class frmOMS1M05
                             Case 6
                                 '材質
                                 Dim D_Index As Integer = -1
-                                For j As Integer = 0 To G_Efficiency.Length - 1
+                                For j As Integer = 0 To G_Material.Length - 1
                                     ' The imported density is matched against the material values
                                     ' as text. With no match the "other" material is selected, so
                                     ' the density stays editable.
