@@ -6,17 +6,6 @@ Imports Xunit
 ''' </summary>
 Public Class DefaultsTests
 
-    ''' <summary>A combo list as the start (frmOMS1M00) keeps it.</summary>
-    Private Shared Function Combo(ByVal name As String) As G_Mast_Table3()
-        Dim dt = GetM_COMBO(name)
-        Dim rows(dt.Rows.Count) As G_Mast_Table3
-        For i = 0 To dt.Rows.Count - 1
-            rows(i).sngDivision = CSng(dt.Rows(i)("内容"))
-            rows(i).strContents = CStr(dt.Rows(i)("項目値"))
-        Next
-        Return rows
-    End Function
-
     <Fact>
     Public Sub BallScrewDefaultsGiveItsLoadTorque()
         Connect()

@@ -4,8 +4,9 @@ Imports Xunit
 ''' <summary>
 ''' The belt/pulley, rack &amp; pinion and roll-feed screens opened as the menu opens them, filled
 ''' in and recalculated by the user's last choice, showing the load torque and inertia worked out
-''' by hand; and the manual input (frmOMS1M07) handing its load to the motor list (frmOMS1S02),
-''' which judges each motor of the shipped catalogue against it.
+''' by hand; the roll-feed screen opened on a selection read from a file showing its material;
+''' and the manual input (frmOMS1M07) handing its load to the motor list (frmOMS1S02), which judges
+''' each motor of the shipped catalogue against it.
 ''' </summary>
 Public Class MechanismTests
 
@@ -45,6 +46,22 @@ Public Class MechanismTests
         Return shown
     End Function
 
+    ''' <summary>The brand list, list headings, safety factors and motor screens' values as the start and the menu set them.</summary>
+    Private Shared Sub StartAndMenu()
+        Dim brands = GetM_BRAND()
+        ReDim G_Brand(brands.Rows.Count)
+        For i = 0 To brands.Rows.Count - 1
+            G_Brand(i).strKBN = CStr(brands.Rows(i)("ブランド"))
+            G_Brand(i).strNaiyou = CStr(brands.Rows(i)("ブランド名"))
+        Next
+        G_MotorListTitle = CDisplayInfo.GetInstance.GetLstHead("frmOMS1S02", "リストヘッダ").Cast(Of CDefCom.REC_LBL).Select(Function(l) l.strDispName).ToArray()
+        G_DefaultSafe = CInt(GetM_CONST("Sd")("定数"))
+        G_SafeRate = 2
+        ReDim G_OMS1S01_Param.dblNum(8) : ReDim G_OMS1S01_Param.NumErr(8)
+        G_OMS1S02_Param = New G_JALNOTIA1S02_INTERFACE
+        ReDim G_OMS1S02_Param.intCombo(5)
+    End Sub
+
     <Fact>
     Public Sub BeltPulleyShowsItsLoadTorqueAndInertia()
         ' Diameter 100, pulley mass 1 (mass mode), 2 pulleys, efficiency 0.9, belt and load 10 kg, 30°, μ 0.1, 5 N:
@@ -73,22 +90,40 @@ Public Class MechanismTests
     End Sub
 
     <Fact>
+    Public Sub RollFeedReadFromAFileShowsItsMaterial()
+        Dim workPath = SharedValues.PrintWorkPath
+        Try
+            OnOwnThread(Sub()
+                            ' The start's material lists and name of the "other" material, and resin (1.2), the fifth
+                            ' material, as a file read leaves it.
+                            StartAndMenu()
+                            G_Material = Combo("材質") : G_Efficiency = Combo("ねじ部効率") : CDefCom.p_strZaisitu_Sonota = "その他"
+                            SharedValues.PrintWorkPath = IO.Path.GetTempPath()
+                            G_Structure = 3
+                            G_Num(6) = 1.2
+                            SharedValues.ShowOnReadCSV = True
+                            Using m05 As New frmOMS1M05(), t As New Timer With {.Interval = 100}
+                                ' Its Load goes on to the conditions, the motor list and the report; Back on each returns to it.
+                                AddHandler t.Tick, Sub()
+                                                       Dim top = Application.OpenForms(Application.OpenForms.Count - 1)
+                                                       If top IsNot m05 AndAlso TypeOf top Is BaseForm Then CType(top.Controls.Find("btnBack", True)(0), Button).PerformClick()
+                                                   End Sub
+                                t.Start()
+                                Assert.Empty(ShownMessages(Sub() m05.Show()))
+                                Assert.Equal("樹脂", m05.cboMaterial.Text)
+                            End Using
+                        End Sub)
+        Finally
+            SharedValues.ShowOnReadCSV = False
+            SharedValues.PrintWorkPath = workPath
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ManualInputMarksTheMotorsThatSuit()
         OnOwnThread(Sub()
-                        ' The brand list, list headings and safety factors as the start and the menu set them.
-                        Dim brands = GetM_BRAND()
-                        ReDim G_Brand(brands.Rows.Count)
-                        For i = 0 To brands.Rows.Count - 1
-                            G_Brand(i).strKBN = CStr(brands.Rows(i)("ブランド"))
-                            G_Brand(i).strNaiyou = CStr(brands.Rows(i)("ブランド名"))
-                        Next
-                        G_MotorListTitle = CDisplayInfo.GetInstance.GetLstHead("frmOMS1S02", "リストヘッダ").Cast(Of CDefCom.REC_LBL).Select(Function(l) l.strDispName).ToArray()
-                        G_DefaultSafe = CInt(GetM_CONST("Sd")("定数"))
-                        G_SafeRate = 2
+                        StartAndMenu()
                         G_Structure = 6
-                        ReDim G_OMS1S01_Param.dblNum(8) : ReDim G_OMS1S01_Param.NumErr(8)
-                        G_OMS1S02_Param = New G_JALNOTIA1S02_INTERFACE
-                        ReDim G_OMS1S02_Param.intCombo(5)
 
                         ' Brushless, 0.25 N·m and 1 × 10^-4 kg·m² at 1000 r/min, 0.2 s up and down in 1 s, 0.5 s still:
                         ' acceleration torque Ta = (J0 + 1e-4) × 1000 / 0.2 × 2π/60, rated / peak torque at 1000 r/min.

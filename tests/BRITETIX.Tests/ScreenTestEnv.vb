@@ -28,6 +28,17 @@ Friend Module ScreenTestEnv
         G_PI = CSng(Math.PI)
     End Sub
 
+    ''' <summary>A combo list as the start (frmOMS1M00) keeps it.</summary>
+    Friend Function Combo(ByVal name As String) As G_Mast_Table3()
+        Dim dt = GetM_COMBO(name)
+        Dim rows(dt.Rows.Count) As G_Mast_Table3
+        For i = 0 To dt.Rows.Count - 1
+            rows(i).sngDivision = CSng(dt.Rows(i)("内容"))
+            rows(i).strContents = CStr(dt.Rows(i)("項目値"))
+        Next
+        Return rows
+    End Function
+
     Friend Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
     End Function
