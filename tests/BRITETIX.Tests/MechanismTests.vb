@@ -11,7 +11,8 @@ Public Class MechanismTests
 
     Public Sub New()
         Connect()
-        ' As the menu's mechanism buttons leave them: no transmission, density mode, no motor type.
+        ' As the menu's mechanism buttons leave them: no transmission, no other inertia, density mode, no motor type.
+        CCalcData.GetInstance().InitOtherInertiaInfo()
         Array.Clear(G_Num, 0, G_Num.Length)
         Array.Clear(G_Option, 0, G_Option.Length)
         G_Option(1) = 1
