@@ -311,13 +311,10 @@ Partial Public Class BaseForm
         End If
         Try
             ' Passing a file path opens it with the program Windows associates with that file
-            ' type. Elsewhere (Mono) the shell opens no document: the system's opener takes it as
-            ' its argument.
-            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
-                Process.Start(strFileName)
-            Else
-                Process.Start(New ProcessStartInfo("xdg-open", """" & strFileName & """") With {.UseShellExecute = False})
-            End If
+            ' type; elsewhere the system's opener does.
+            psInfo.FileName = strFileName
+            UseSystemOpener(psInfo)
+            Process.Start(psInfo)
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message, "File open error", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             '2.3.2.5 ログ出力

@@ -1334,6 +1334,18 @@ Module Library
     End Function
 
     ''' <summary>
+    ''' Where the platform is not Windows, the URL or document the start information names goes to
+    ''' the system's opener as its argument: Mono's shell opens neither.
+    ''' </summary>
+    Public Sub UseSystemOpener(ByVal psi As ProcessStartInfo)
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+            psi.Arguments = """" & psi.FileName & """"
+            psi.FileName = "xdg-open"
+            psi.UseShellExecute = False
+        End If
+    End Sub
+
+    ''' <summary>
     ''' エラーログの出力
     ''' </summary>
     ''' <param name="ProgramId">プログラムID</param>

@@ -301,17 +301,13 @@ Public Class frmOMS1S04
 
         With psi
             ' The homepage string itself is the file name, so the shell opens it with the default
-            ' browser; the leading space added to lblURL.Text is for display only. Elsewhere
-            ' (Mono) the shell opens no URL: the system's opener takes it as its argument.
+            ' browser (elsewhere the system's opener); the leading space added to lblURL.Text is
+            ' for display only.
             .FileName = DEFINE.G_sttHomePage
             .CreateNoWindow = False
             .WindowStyle = System.Diagnostics.ProcessWindowStyle.Normal
-            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
-                .FileName = "xdg-open"
-                .Arguments = """" & DEFINE.G_sttHomePage & """"
-                .UseShellExecute = False
-            End If
         End With
+        UseSystemOpener(psi)
 
         proc.StartInfo = psi
         ' A browser that cannot be started is reported like the other screens' start errors,

@@ -1048,19 +1048,14 @@ Public Class frmOMS1S05
                     psi = New System.Diagnostics.ProcessStartInfo
                     p = New System.Diagnostics.Process
                     ' Using a URL as FileName relies on shell execution, the .NET Framework
-                    ' default for ProcessStartInfo, which opens the URL in the default browser.
-                    ' Elsewhere (Mono) the shell opens no URL: the system's opener takes it as its
-                    ' argument.
+                    ' default for ProcessStartInfo, which opens the URL in the default browser
+                    ' (elsewhere the system's opener).
                     With psi
                         .FileName = strUrl
                         .CreateNoWindow = False
                         .WindowStyle = System.Diagnostics.ProcessWindowStyle.Normal
-                        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
-                            .FileName = "xdg-open"
-                            .Arguments = """" & strUrl & """"
-                            .UseShellExecute = False
-                        End If
                     End With
+                    UseSystemOpener(psi)
                     p.StartInfo = psi
                     p.Start()
                     Exit Sub
