@@ -85,8 +85,8 @@ Public Class QaTests
                         Connect()
                         ' A ball screw tilted 10° with a stepping motor (speed control).
                         G_Structure = 0 : G_Option(2) = 1 : G_Num(8) = 10
-                        G_DefaultSafe = 2 : G_blnRestoreFlg = False : SharedValues.ShowOnReadCSV = False
-                        G_MotorListTitle = CDisplayInfo.GetInstance.GetLstHead("frmOMS1S02", "リストヘッダ").Cast(Of CDefCom.REC_LBL).Select(Function(l) l.strDispName).ToArray()
+                        StartAndMenu()
+                        G_blnRestoreFlg = False : SharedValues.ShowOnReadCSV = False
                         Using s02 As New frmOMS1S02()
                             Dim shown = ShownMessages(Sub()
                                                           s02.Show()

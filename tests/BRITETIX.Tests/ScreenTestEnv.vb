@@ -39,6 +39,22 @@ Friend Module ScreenTestEnv
         Return rows
     End Function
 
+    ''' <summary>The brand list, list headings, safety factors and motor screens' values as the start and the menu set them.</summary>
+    Friend Sub StartAndMenu()
+        Dim brands = GetM_BRAND()
+        ReDim G_Brand(brands.Rows.Count)
+        For i = 0 To brands.Rows.Count - 1
+            G_Brand(i).strKBN = CStr(brands.Rows(i)("ブランド"))
+            G_Brand(i).strNaiyou = CStr(brands.Rows(i)("ブランド名"))
+        Next
+        G_MotorListTitle = CDisplayInfo.GetInstance.GetLstHead("frmOMS1S02", "リストヘッダ").Cast(Of CDefCom.REC_LBL).Select(Function(l) l.strDispName).ToArray()
+        G_DefaultSafe = CInt(GetM_CONST("Sd")("定数"))
+        G_SafeRate = 2
+        ReDim G_OMS1S01_Param.dblNum(8) : ReDim G_OMS1S01_Param.NumErr(8)
+        G_OMS1S02_Param = New G_JALNOTIA1S02_INTERFACE
+        ReDim G_OMS1S02_Param.intCombo(5)
+    End Sub
+
     Friend Function CallPrivate(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, args)
     End Function
