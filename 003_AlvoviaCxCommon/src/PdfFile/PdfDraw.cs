@@ -1488,9 +1488,10 @@ namespace Alvovia.CxCommon.PdfFile {
                 if ( font == null ) {
                     fixedPitch = drawText.IsFixedPitch(drawWord.zenFontFlg ? drawText.ZenFont.realFont : drawText.HanFont.realFont, graphics);
                 }
+                // The real font is sized in the screen's pixels; the PDF takes its size in 1/100 pt.
                 stream.SetFont(drawWord.zenFontFlg ? fontsName[1] : fontsName[0]
                                , (int)drawWord.font.Style
-                               , (int)(drawWord.font.Size * 100.0)
+                               , (int)(drawWord.font.SizeInPoints * 100.0)
                                , fixedPitch);
                 stream.SetTextColor(obj.TextColor);
                 stream.SetRenderingMode( EmPdfTextRendering.Fill );
@@ -1513,9 +1514,9 @@ namespace Alvovia.CxCommon.PdfFile {
                 if ( drawWord.zenFontFlg ) {
                     // The baseline offset is measured at text size and scaled to the real font
                     // size.
-                    stream.SetBaseLine((int)(drawText.ZenFont.baseLineOffset * drawText.ZenFont.realFont.Size / drawText.ZenFont.textFont.Size));
+                    stream.SetBaseLine((int)(drawText.ZenFont.baseLineOffset * drawText.ZenFont.realFont.SizeInPoints / drawText.ZenFont.textFont.Size));
                 } else {
-                    stream.SetBaseLine((int)(drawText.HanFont.baseLineOffset * drawText.HanFont.realFont.Size / drawText.HanFont.textFont.Size));
+                    stream.SetBaseLine((int)(drawText.HanFont.baseLineOffset * drawText.HanFont.realFont.SizeInPoints / drawText.HanFont.textFont.Size));
                 }
 
                 stream.SetLineStyle(EmLineStyle.Solid);
