@@ -141,7 +141,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageBottomMargin, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageBottomMargin, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -152,7 +152,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageLeftMargin, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageLeftMargin, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -163,7 +163,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageRightMargin, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageRightMargin, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -174,7 +174,7 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageTopMargin, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageTopMargin, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -185,13 +185,13 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageOffsetX, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageOffsetX, Unit, EmUnit.Twip1000);
 			}
 			set
 			{
 				// Offset changes are sent to the form's page change list, not only to the page
 				// object.
-				ChangeProperty(EmPropertyId.PageOffsetX, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.PageOffsetX, value, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -202,11 +202,11 @@ namespace Alvovia.CnDraw
 		{
 			get
 			{
-				return (long)GetProperty(EmPropertyId.PageOffsetY, Unit, EmUnit.Twips);
+				return (long)GetProperty(EmPropertyId.PageOffsetY, Unit, EmUnit.Twip1000);
 			}
 			set
 			{
-				ChangeProperty(EmPropertyId.PageOffsetY, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.PageOffsetY, value, Unit, EmUnit.Twip1000);
 			}
 		}
 

@@ -212,7 +212,7 @@ namespace Alvovia.CnDraw.Object
 				{
 					// In LP mode the position snaps to the grid: 4 * 240 = 960 twips, not 1000.
 					inStartX = inStartColumn * gridX;
-					ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -245,7 +245,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inStartY = inStartRow * gridY;
-					ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -279,7 +279,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inWidth = inNumColumns * gridX;
-					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -312,7 +312,7 @@ namespace Alvovia.CnDraw.Object
 				if (isLpMode)
 				{
 					inHeight = inNumRows * gridY;
-					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -331,7 +331,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (!isLpMode)
 				{
-					return (long)GetProperty(EmPropertyId.RoundBoxRoundSize, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.RoundBoxRoundSize, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -351,7 +351,7 @@ namespace Alvovia.CnDraw.Object
 					{
 						CoReports.WriteLogProperty(EmLogLevel.LIB_INFO, value, new CnException("Alvovia.CnDraw.Error.InvalIdRoundSize"));
 					}
-					ChangeProperty(EmPropertyId.RoundBoxRoundSize, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.RoundBoxRoundSize, value, Unit, EmUnit.Twip1000);
 					// Logging is off for the style change so that one RoundSize assignment gives
 					// one log entry.
 					CoReports.Logger.outLogFlg = false;
@@ -394,7 +394,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.ObjectColumn, gridX, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectColumn, gridX, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -419,7 +419,7 @@ namespace Alvovia.CnDraw.Object
 					// from the twips position instead.
 					inStartColumn = value;
 				}
-				ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.ObjectColumn, inStartX, value, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -432,7 +432,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.ObjectRow, gridY, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectRow, gridY, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -451,7 +451,7 @@ namespace Alvovia.CnDraw.Object
 				{
 					inStartRow = value;
 				}
-				ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twips);
+				ChangeProperty(EmPropertyId.ObjectRow, inStartY, value, Unit, EmUnit.Twip1000);
 			}
 		}
 
@@ -498,7 +498,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.ObjectColumnWidth, gridX, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectColumnWidth, gridX, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -520,7 +520,7 @@ namespace Alvovia.CnDraw.Object
 					{
 						inNumColumns = value;
 					}
-					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectColumnWidth, inWidth, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -538,7 +538,7 @@ namespace Alvovia.CnDraw.Object
 			{
 				if (IsLpMode())
 				{
-					return (long)GetProperty(EmPropertyId.ObjectRowHeight, gridY, Unit, EmUnit.Twips);
+					return (long)GetProperty(EmPropertyId.ObjectRowHeight, gridY, Unit, EmUnit.Twip1000);
 				}
 				else
 				{
@@ -560,7 +560,7 @@ namespace Alvovia.CnDraw.Object
 					{
 						inNumRows = value;
 					}
-					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twips);
+					ChangeProperty(EmPropertyId.ObjectRowHeight, inHeight, value, Unit, EmUnit.Twip1000);
 				}
 				else
 				{

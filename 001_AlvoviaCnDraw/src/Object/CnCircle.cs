@@ -148,30 +148,30 @@ namespace Alvovia.CnDraw.Object {
 		public long CenterX {
 			// Values are stored in twips and converted to and from the current Unit when read or
 			// written.
-			get{ return (long)GetProperty(EmPropertyId.CircleCenterX,Unit,EmUnit.Twips);}
+			get{ return (long)GetProperty(EmPropertyId.CircleCenterX,Unit,EmUnit.Twip1000);}
 
-			set{ ChangeProperty(EmPropertyId.CircleCenterX,value,Unit,EmUnit.Twips); }
+			set{ ChangeProperty(EmPropertyId.CircleCenterX,value,Unit,EmUnit.Twip1000); }
 		}
 
 		/// <summary>
 		/// 円の中心の Y 座標を取得または設定します。
 		/// </summary>
 		public long CenterY {
-			get{ return (long)GetProperty(EmPropertyId.CircleCenterY,Unit,EmUnit.Twips);}
+			get{ return (long)GetProperty(EmPropertyId.CircleCenterY,Unit,EmUnit.Twip1000);}
 			
-			set{ ChangeProperty(EmPropertyId.CircleCenterY,value,Unit,EmUnit.Twips); }
+			set{ ChangeProperty(EmPropertyId.CircleCenterY,value,Unit,EmUnit.Twip1000); }
 		}
 
 		/// <summary>
 		/// 円のX軸半径を取得または設定します。
 		/// </summary>
 		public long RadiusX {
-			get{ return (long)GetProperty(EmPropertyId.CircleHankeiX,Unit,EmUnit.Twips);}
+			get{ return (long)GetProperty(EmPropertyId.CircleHankeiX,Unit,EmUnit.Twip1000);}
 			
 			// Only the radii are checked for a valid twips range. The centre coordinates are not
 			// checked.
 			set { IsValidTwips(value, Unit);
-				ChangeProperty(EmPropertyId.CircleHankeiX,value,Unit,EmUnit.Twips);
+				ChangeProperty(EmPropertyId.CircleHankeiX,value,Unit,EmUnit.Twip1000);
 			}
 		}
 
@@ -179,10 +179,10 @@ namespace Alvovia.CnDraw.Object {
 		/// 円のY軸半径を取得または設定します。
 		/// </summary>
 		public long RadiusY {
-			get{ return (long)GetProperty(EmPropertyId.CircleHankeiY,Unit,EmUnit.Twips);}
+			get{ return (long)GetProperty(EmPropertyId.CircleHankeiY,Unit,EmUnit.Twip1000);}
 			
 			set { IsValidTwips(value, Unit);
-				ChangeProperty(EmPropertyId.CircleHankeiY,value,Unit,EmUnit.Twips);
+				ChangeProperty(EmPropertyId.CircleHankeiY,value,Unit,EmUnit.Twip1000);
 			}
 		}
 
@@ -207,7 +207,7 @@ namespace Alvovia.CnDraw.Object {
 				// 50 gives centre 150.
 				long centerX = value + this.RadiusX;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CircleCenterX,centerX,value,this.Unit,EmUnit.Twips);
+				this.ChangeProperty(EmPropertyId.CircleCenterX,centerX,value,this.Unit,EmUnit.Twip1000);
 				
 			}
 		}
@@ -222,7 +222,7 @@ namespace Alvovia.CnDraw.Object {
 				CoReports.Logger.outLogFlg = false;
 				long centerY = value + this.RadiusY;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CircleCenterY,centerY,value,this.Unit,EmUnit.Twips);
+				this.ChangeProperty(EmPropertyId.CircleCenterY,centerY,value,this.Unit,EmUnit.Twip1000);
 			}
 		}
 
@@ -241,7 +241,7 @@ namespace Alvovia.CnDraw.Object {
 				// the centre goes to 200 and the radius to 100.
 				this.CenterX = this.GetRectangle().X + halfResSize;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CircleHankeiX,halfResSize,value,this.Unit,EmUnit.Twips);
+				this.ChangeProperty(EmPropertyId.CircleHankeiX,halfResSize,value,this.Unit,EmUnit.Twip1000);
 
 			}
 		}
@@ -257,7 +257,7 @@ namespace Alvovia.CnDraw.Object {
 				long halfResSize = value / 2;
 				this.CenterY = this.GetRectangle().Y + halfResSize;
 				CoReports.Logger.outLogFlg = true;
-				this.ChangeProperty(EmPropertyId.CircleHankeiY,halfResSize,value,this.Unit,EmUnit.Twips);
+				this.ChangeProperty(EmPropertyId.CircleHankeiY,halfResSize,value,this.Unit,EmUnit.Twip1000);
 			}
 		}
 

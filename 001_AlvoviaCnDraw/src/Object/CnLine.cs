@@ -322,7 +322,7 @@ namespace Alvovia.CnDraw.Object {
                     // that is off the grid is never returned.
                     return this.inEndColumn * this.gridX;
                 } else {
-                    return (long)GetProperty(EmPropertyId.ObjectEndX, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectEndX, this.Unit, EmUnit.Twip1000);
                 }
             }
             set {
@@ -340,20 +340,20 @@ namespace Alvovia.CnDraw.Object {
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
                     } else {
                         this.inEndX = this.inEndColumn * this.gridX;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, value, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, value, this.Unit, EmUnit.Twip1000);
 
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
                     }
                 } else {
                     this.inEndX = value;
-                    ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.Unit, EmUnit.Twip1000);
                 }
             }
         }
@@ -368,7 +368,7 @@ namespace Alvovia.CnDraw.Object {
                     // ignored in LP mode.
                     return this.inEndRow * this.gridY;
                 } else {
-                    return (long)GetProperty(EmPropertyId.ObjectEndY, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectEndY, this.Unit, EmUnit.Twip1000);
                 }
             }
             set {
@@ -383,20 +383,20 @@ namespace Alvovia.CnDraw.Object {
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
                     } else {
                         this.inEndY = this.inEndRow * this.gridY;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, value, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, value, this.Unit, EmUnit.Twip1000);
 
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
                     }
                 } else {
                     this.inEndY = value;
-                    ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.Unit, EmUnit.Twip1000);
                 }
             }
         }
@@ -489,13 +489,13 @@ namespace Alvovia.CnDraw.Object {
                         this.inStartX = this.inEndColumn * this.gridX;
                         this.inStartColumn = this.inEndColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twip1000);
                     } else {
                         this.inStartX = this.inStartColumn * this.gridX;
                         this.inEndY = this.inStartRow * this.gridY;
                         this.inEndRow = this.inStartRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
                     }
                 } else {
                     this.inStartX = value;
@@ -529,13 +529,13 @@ namespace Alvovia.CnDraw.Object {
                         this.inStartY = this.inEndRow * this.gridY;
                         this.inStartRow = this.inEndRow;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twip1000);
                     } else {
                         this.inStartY = this.inStartRow * this.gridY;
                         this.inEndX = this.inStartColumn * this.gridX;
                         this.inEndColumn = this.inStartColumn;
                         // プロパティの変更
-                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                        ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
                     }
                 } else {
                     this.inStartY = value;
@@ -622,7 +622,7 @@ namespace Alvovia.CnDraw.Object {
         public long StartColumn {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.ObjectColumn, this.gridX, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectColumn, this.gridX, this.Unit, EmUnit.Twip1000);
                 } else {
                     // Reading in non-LP mode switches the object to LP mode first, so this getter
                     // changes state and reads inStartColumn after the switch.
@@ -656,11 +656,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndY = this.inStartRow * this.gridY;
                     this.inEndRow = this.inStartRow;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectColumn, this.inStartX, this.inStartColumn, this.Unit, EmUnit.Twip1000);
             }
         }
 
@@ -670,7 +670,7 @@ namespace Alvovia.CnDraw.Object {
         public long StartRow {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.ObjectRow, this.gridY, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectRow, this.gridY, this.Unit, EmUnit.Twip1000);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inStartRow;
@@ -694,11 +694,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndX = this.inStartColumn * this.gridX;
                     this.inEndColumn = this.inStartColumn;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectRow, this.inStartY, this.inStartRow, this.Unit, EmUnit.Twip1000);
             }
         }
 
@@ -708,7 +708,7 @@ namespace Alvovia.CnDraw.Object {
         public long EndColumn {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.ObjectEndColumn, this.gridX, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectEndColumn, this.gridX, this.Unit, EmUnit.Twip1000);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inEndColumn;
@@ -736,11 +736,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndY = this.inStartRow * this.gridY;
                     this.inEndRow = this.inStartRow;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndRow, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectEndX, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
             }
         }
 
@@ -750,7 +750,7 @@ namespace Alvovia.CnDraw.Object {
         public long EndRow {
             get {
                 if (this.IsLpMode()) {
-                    return (long)GetProperty(EmPropertyId.ObjectEndRow, this.gridY, this.Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectEndRow, this.gridY, this.Unit, EmUnit.Twip1000);
                 } else {
                     EnableLpMode(this.gridX, this.gridY);
                     return this.inEndRow;
@@ -778,11 +778,11 @@ namespace Alvovia.CnDraw.Object {
                     this.inEndX = this.inStartColumn * this.gridX;
                     this.inEndColumn = this.inStartColumn;
                     // プロパティの変更
-                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectEndColumn, this.inEndX, this.inEndColumn, this.Unit, EmUnit.Twip1000);
                 }
 
                 // プロパティの変更
-                ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectEndY, this.inEndY, this.inEndRow, this.Unit, EmUnit.Twip1000);
             }
         }
 

@@ -236,9 +236,8 @@ namespace Alvovia.CnDraw.Object
 		{ 
 			get
 			{
-				// The stored value is converted from Unit to centimetres and then truncated to a
-				// whole number by the long cast.
-				return (long) GetProperty(EmPropertyId.ListVisibleWidth, Unit, EmUnit.Twips);
+				// The stored value is converted from the model's unit to Unit.
+				return (long) GetProperty(EmPropertyId.ListVisibleWidth, Unit, EmUnit.Twip1000);
 			}
 		}
 		
@@ -251,7 +250,7 @@ namespace Alvovia.CnDraw.Object
 		{ 
 			get
 			{
-				return (long) GetProperty(EmPropertyId.ListVisibleHeight, Unit, EmUnit.Twips);
+				return (long) GetProperty(EmPropertyId.ListVisibleHeight, Unit, EmUnit.Twip1000);
 			}
 		}
 	

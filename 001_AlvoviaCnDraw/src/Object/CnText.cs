@@ -366,7 +366,7 @@ namespace Alvovia.CnDraw.Object
                     return;
                 }
 
-                ChangeProperty(EmPropertyId.TextHanFontPitch, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextHanFontPitch, value, Unit, EmUnit.Twip1000);
             }
             get
             {
@@ -374,7 +374,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inHanCharacterPitch;
 
                 return (long)this.GetProperty(EmPropertyId.TextHanFontPitch, 
-                    Unit, EmUnit.Twips);
+                    Unit, EmUnit.Twip1000);
             }
         }
 
@@ -484,7 +484,7 @@ namespace Alvovia.CnDraw.Object
                 IsValidTwips(value, Unit);
 
                 ChangeProperty(EmPropertyId.TextZenFontPitch, 
-                    value, Unit, EmUnit.Twips);
+                    value, Unit, EmUnit.Twip1000);
             }
             get
             {
@@ -492,7 +492,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inZenCharacterPitch;
 
                 return (long)this.GetProperty(EmPropertyId.TextZenFontPitch, 
-                    Unit, EmUnit.Twips);
+                    Unit, EmUnit.Twip1000);
             }
         }
 
@@ -605,14 +605,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.TextOffsetTop, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetTop, value, Unit, EmUnit.Twip1000);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inMarginTop;
 
-                return (long)GetProperty(EmPropertyId.TextOffsetTop, Unit, EmUnit.Twips);
+                return (long)GetProperty(EmPropertyId.TextOffsetTop, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -630,7 +630,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.TextOffsetBottom, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetBottom, value, Unit, EmUnit.Twip1000);
             }
             get
             {
@@ -638,7 +638,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inMarginBottom;
 
                 return (long)GetProperty(EmPropertyId.TextOffsetBottom, 
-                    Unit, EmUnit.Twips);
+                    Unit, EmUnit.Twip1000);
             }
         }
 
@@ -656,7 +656,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.TextOffsetLeft, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetLeft, value, Unit, EmUnit.Twip1000);
             }
             get
             {
@@ -664,7 +664,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inMarginLeft;
 
                 return (long)GetProperty(EmPropertyId.TextOffsetLeft,
-                    Unit, EmUnit.Twips);
+                    Unit, EmUnit.Twip1000);
             }
         }
 
@@ -682,7 +682,7 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.TextOffsetRight, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextOffsetRight, value, Unit, EmUnit.Twip1000);
             }
             get
             {
@@ -690,7 +690,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode == true) return inMarginRight;
 
                 return (long)GetProperty(EmPropertyId.TextOffsetRight,
-                    Unit, EmUnit.Twips);
+                    Unit, EmUnit.Twip1000);
             }
         }
 
@@ -798,14 +798,14 @@ namespace Alvovia.CnDraw.Object
                 //値チェック twips
                 IsValidTwips(value, Unit);
 
-                ChangeProperty(EmPropertyId.TextLinePitch, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.TextLinePitch, value, Unit, EmUnit.Twip1000);
             }
             get
             {
                 //Lpモード時は推奨値返却
                 if (isLpMode == true) return inLinePitch;
 
-                return (long)GetProperty(EmPropertyId.TextLinePitch, Unit, EmUnit.Twips);
+                return (long)GetProperty(EmPropertyId.TextLinePitch, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -966,7 +966,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inStartX = inStartColumn * gridX;
-                    ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twip1000);
                 }
                 else
                 {
@@ -995,7 +995,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inStartY = inStartRow * gridY;
-                    ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twip1000);
                 }
                 else
                 {
@@ -1026,7 +1026,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inWidth = inNumColumns * gridX;
-                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twip1000);
 
                 }
                 else
@@ -1055,7 +1055,7 @@ namespace Alvovia.CnDraw.Object
                 if (isLpMode)
                 {
                     inHeight = inNumRows * gridY;
-                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twip1000);
                 }
                 else
                 {
@@ -1111,7 +1111,7 @@ namespace Alvovia.CnDraw.Object
                 else inStartColumn = value;
 
                 
-                ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectStartX, inStartX, value, Unit, EmUnit.Twip1000);
             }
             // In grid mode, this returns the stored StartX converted through gridX. Outside grid
             // mode, the getter itself calls EnableLpMode, which changes state before the value is
@@ -1120,7 +1120,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //Lpモード時は長方形返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.ObjectStartX,gridX, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectStartX,gridX, Unit, EmUnit.Twip1000);
 
                 //ロジカルモードに変換
                 EnableLpMode(gridX, gridY);
@@ -1142,13 +1142,13 @@ namespace Alvovia.CnDraw.Object
                 if(!isLpMode) EnableLpMode(gridX, gridY);
                 else inStartRow = value;  
 
-                ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twips);
+                ChangeProperty(EmPropertyId.ObjectStartY, inStartY, value, Unit, EmUnit.Twip1000);
             }
             get
             {
                 //Lpモード時は長方形返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.ObjectStartY, gridY, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectStartY, gridY, Unit, EmUnit.Twip1000);
 
                 //ロジカルモードに変換
                 EnableLpMode(gridX, gridY);
@@ -1220,7 +1220,7 @@ namespace Alvovia.CnDraw.Object
                     else inNumColumns = value;
 
 
-                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectWidth, inWidth, value, Unit, EmUnit.Twip1000);
                     return;
                 }
 
@@ -1231,7 +1231,7 @@ namespace Alvovia.CnDraw.Object
             {
                 //LpモードならTwips返却
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.ObjectWidth, gridX, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectWidth, gridX, Unit, EmUnit.Twip1000);
 
                 //ロジカルモードに変更
                 EnableLpMode(gridX, gridY);
@@ -1245,7 +1245,7 @@ namespace Alvovia.CnDraw.Object
             get
             {
                 if (IsLpMode()) 
-                    return (long)GetProperty(EmPropertyId.ObjectHeight, gridY, Unit, EmUnit.Twips);
+                    return (long)GetProperty(EmPropertyId.ObjectHeight, gridY, Unit, EmUnit.Twip1000);
 
                 EnableLpMode(gridX, gridY);
                 
@@ -1262,7 +1262,7 @@ namespace Alvovia.CnDraw.Object
                     if (!isLpMode) EnableLpMode(gridX, gridY);
                     else inNumRows = value; 
 
-                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twips);
+                    ChangeProperty(EmPropertyId.ObjectHeight, inHeight, value, Unit, EmUnit.Twip1000);
                     return; 
                 }
 
