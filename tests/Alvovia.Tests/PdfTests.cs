@@ -1,13 +1,16 @@
 using System;
 using System.Diagnostics;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.Document;
 using Alvovia.CnDraw.Object;
+using Alvovia.CxCommon.CoReportsFile;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.PdfFile;
 using Alvovia.CxCommon.PdfFile.Lib;
@@ -70,16 +73,36 @@ namespace Alvovia.Tests
             }
         }
 
+        /// <summary>Opens the form through the draw, its paths set to the test folder.</summary>
+        private CnForm OpenForm(CnDraw draw)
+        {
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM, Encoding.UTF8);
+            draw.FormPath = dir;
+            draw.DocumentPath = dir;
+            draw.WorkPath = dir;
+            return CnForm.Open(draw, "Form1.cfx");
+        }
+
+        /// <summary>The box of each word on the first page of a PDF (in points from the top left), as pdftotext -bbox reads it.</summary>
+        private static ILookup<string, RectangleF> WordBoxes(string file)
+        {
+            int exit;
+            return Regex.Matches(Run("pdftotext", "-bbox -l 1 " + file + " -", out exit),
+                    @"<word xMin=""([\d.]+)"" yMin=""([\d.]+)"" xMax=""([\d.]+)"" yMax=""([\d.]+)"">([^<]*)</word>")
+                .Cast<Match>()
+                .ToLookup(m => m.Groups[5].Value, m =>
+                {
+                    float[] v = Enumerable.Range(1, 4).Select(i => float.Parse(m.Groups[i].Value, CultureInfo.InvariantCulture)).ToArray();
+                    return RectangleF.FromLTRB(v[0], v[1], v[2], v[3]);
+                });
+        }
+
         [Fact]
         public void FilledFormIsWrittenAsPasswordProtectedPdfWithReadableJapaneseText()
         {
-            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM, Encoding.UTF8);
             using (CnDraw draw = new CnDraw())
             {
-                draw.FormPath = dir;
-                draw.DocumentPath = dir;
-                draw.WorkPath = dir;
-                CnForm form = CnForm.Open(draw, "Form1.cfx");
+                CnForm form = OpenForm(draw);
                 ((CnTextField)form.CnFields["Title"]).Text = "モーター選定結果";
 
                 CnFileOutJob job = new CnFileOutJob(ConFileType.Pdf, "Report.pdf");
@@ -105,6 +128,58 @@ namespace Alvovia.Tests
             string content = File.ReadAllText(qdf, Encoding.GetEncoding("iso-8859-1"));
             Assert.Matches(@"\n72 ([\d.]+) m 432 \1 l S", content);
             Assert.Matches(@"\n72 [\d.]+ 360 72 re\s+S", content);
+        }
+
+        /// <summary>The stream job's PDF writes a filled field's text at the size the form sets (12 pt).</summary>
+        [Fact]
+        public void FilledFieldIsWrittenAtItsSetSize()
+        {
+            string file = Path.Combine(dir, "stream.pdf");
+            using (CnDraw draw = new CnDraw())
+            using (MemoryStream stream = new MemoryStream())
+            {
+                CnForm form = OpenForm(draw);
+                ((CnTextField)form.CnFields["Title"]).Text = "モーター選定";
+                draw.StartJob(new CnStreamOutJob(ConFileType.Pdf, stream));
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+                File.WriteAllBytes(file, stream.ToArray());
+            }
+
+            Assert.Equal(12f, WordBoxes(file)["モーター選定"].Single().Height, 1);
+        }
+
+        /// <summary>
+        /// Lengths set in draw.Unit (1/100 mm) reach the output: a text's left margin of 50 mm
+        /// moves its text 50 mm (141.73 pt) in the PDF, and a box's round size of 5 mm is written
+        /// to the document as 283465 (1/1000 twip).
+        /// </summary>
+        [Fact]
+        public void LengthsSetInTheDrawUnitReachTheOutput()
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.Unit = ConUnit.Mm100;
+                CnForm form = OpenForm(draw);
+                draw.StartJob(new CnFileOutJob(ConFileType.Pdf, "Lengths.pdf"), new CnFileOutJob(ConFileType.Binary, "Lengths.rsi"));
+                form.Draw(new CnText(2000, 20000, 10000, 1500, "余白なし"));
+                CnText margin = new CnText(2000, 23000, 10000, 1500, "余白あり");
+                margin.MarginLeft = 5000;
+                form.Draw(margin);
+                form.Draw(new CnBox(2000, 10000, 8000, 3000, 500));
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+            }
+
+            ILookup<string, RectangleF> words = WordBoxes(Directory.GetFiles(dir, "Lengths*.pdf").Single());
+            Assert.Equal(141.73f, words["余白あり"].Single().X - words["余白なし"].Single().X, 1);
+            using (DocumentIO doc = new DocumentIO(dir))
+            {
+                doc.Open(Directory.GetFiles(dir, "Lengths*.rsi").Single(), "");
+                Assert.Contains(283465L, doc[0].PageList[0].LayerList[0].ObjectList.OfType<CxRoundBox>().Select(b => b.RoundSize));
+            }
         }
 
         [Theory]
