@@ -91,11 +91,11 @@ namespace Alvovia.CnDraw {
                 this.Init();
             }
             /// <summary>
-            /// The finalizer calls the public Dispose, so the cleanup in Dispose(bool) also runs on
-            /// the finalizer thread when the component was never disposed.
+            /// The finalizer calls Dispose(false), so the managed cleanup in Dispose(bool) is skipped
+            /// on the finalizer thread when the component was never disposed.
             /// </summary>
             ~CnDraw() {
-                this.Dispose();
+                this.Dispose(false);
             }
 
             /// <summary>
@@ -144,6 +144,10 @@ namespace Alvovia.CnDraw {
                     if (components != null) {
                         components.Dispose();
                     }
+                    // Forms and printers are released only when disposing is true, so this does
+                    // not run from the finalizer.
+                    cnForms.CloseAllForm();
+                    cnPrinters.Clear();
                 }
                 // Nulled after disposing so that a second Dispose call, such as one from the
                 // finalizer, skips it.
@@ -151,10 +155,6 @@ namespace Alvovia.CnDraw {
                     workFile.Dispose();
                     workFile = null;
                 }
-                // Forms and printers are released even when disposing is false, so this also runs
-                // from the finalizer.
-                cnForms.CloseAllForm();
-                cnPrinters.Clear();
                 base.Dispose(disposing);
             }
             #endregion
@@ -633,6 +633,9 @@ namespace Alvovia.CnDraw {
                         tmpCnPrinter.CxPrinter.SetPrinterSettings(ref tmpPD);
                     }
                     tmpCnPrinter = cnPrinters.Item(printDialog.PrinterSettings.PrinterName);
+                    if (tmpCnPrinter == null) {
+                        CoReports.WriteLogMethod(1, job, new CnPrinterNotFoundException());
+                    }
                     tmpCnPrinter.PrintDoc = printDialog.Document;
                     tmpCnPrinter.CxPrinter.ResetInfoByPrinter(tmpCnPrinter.PrintDoc);
                     // The choice is stored on the job only; the component's active printer stays
@@ -685,7 +688,11 @@ namespace Alvovia.CnDraw {
                         this.activePrinter.CxPrinter.SetPrinterSettings(ref tmpPD);
                     }
                     // Item can return null if the chosen printer is not in the supported list.
-                    this.activePrinter = cnPrinters.Item(printDialog.PrinterSettings.PrinterName);
+                    CnPrinter selectedPrinter = cnPrinters.Item(printDialog.PrinterSettings.PrinterName);
+                    if (selectedPrinter == null) {
+                        CoReports.WriteLogMethod(1, printerName, new CnPrinterNotFoundException());
+                    }
+                    this.activePrinter = selectedPrinter;
                     this.activePrinter.PrintDoc = printDialog.Document;
                     this.activePrinter.CxPrinter.ResetInfoByPrinter(this.activePrinter.PrintDoc);
                     cnRslt = Constants.ConDialogResult.Ok;
