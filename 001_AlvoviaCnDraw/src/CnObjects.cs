@@ -253,9 +253,8 @@ namespace Alvovia.CnDraw
                     foreach (CnObject cnObject in group.CnObjects)
                     {
                         // Each member's name maps to the group object itself, so looking up a
-                        // member name returns its group, and the group appears once more in the
-                        // list for each member.
-                        this.Add(cnObject.Name, cn);
+                        // member name returns its group; the group appears only once in the list.
+                        nameList.Add(cnObject.Name, cn);
                     }
                 }
             }
@@ -273,8 +272,8 @@ namespace Alvovia.CnDraw
             }
             for (int i = 0; i < list.Count; i++)
             {
-                // Assumes cxObjectList has at least as many entries as list. The extra entries
-                // added for group members would make this index run past the end.
+                // Assumes cxObjectList has at least as many entries as list. Group members are
+                // registered by name only, so they add no entries to list.
                 CxObject fedObject = cxObjectList[i];
                 for (int j = 0; j < this.Count; j++)
                 {
