@@ -838,7 +838,6 @@ namespace Alvovia.CnDraw
                 cxPrinter.CovPrinter.SetDrawResolution(printDoc.DefaultPageSettings);
                 // Print blocks until every page has gone through pd_PrintPage.
                 printDoc.Print();
-                printDoc.PrintPage -= new PrintPageEventHandler(pd_PrintPage);
                 printPageList = null;
 
                 PrintDocument _printDoc = printDoc;
@@ -847,6 +846,7 @@ namespace Alvovia.CnDraw
                 cxPrinter.SetAllReflectingToPrinterSettings(ref _printDoc);
             }
             finally {
+                printDoc.PrintPage -= new PrintPageEventHandler(pd_PrintPage);
                 if (pDevMode != IntPtr.Zero) {
                     GlobalFree(pDevMode);
                 }
@@ -1532,10 +1532,14 @@ namespace Alvovia.CnDraw
             if (m_event_printing != null)
             {
                 PrintingEventArgs printingEvent = new PrintingEventArgs(cance, this.pritCount, this);
-                // The shared cancel flag is copied from the new arguments before handlers run. It
-                // is read again on the next PrintPage call.
-                this.printingEventArgs.Cancel = printingEvent.Cancel;
+                // A cancel in the new arguments is added to the shared flag before and after
+                // handlers run. It is read again on the next PrintPage call.
+                this.printingEventArgs.Cancel = this.printingEventArgs.Cancel || printingEvent.Cancel;
                 m_event_printing(this, printingEvent);
+                if (printingEvent.Cancel)
+                {
+                    this.printingEventArgs.Cancel = true;
+                }
             }
         }
         #endregion
