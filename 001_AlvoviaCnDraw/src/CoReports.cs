@@ -108,7 +108,7 @@ namespace Alvovia.CnDraw {
 		//--------------------------------------
 		internal static void WriteLogConstructor()
 		{
-			WriteLogConstructor(1);
+			WriteLogConstructor(2);
 		}
 		//--------------------------------------
 		//コンストラクタログ出力
