@@ -664,6 +664,7 @@ namespace Alvovia.CnDraw.Document
             this.Compress = pdf_document.Compress;
             this.CreationTime = pdf_document.CreationTime;
             this.Creator = pdf_document.Creator;
+            this.CryptoType = pdf_document.CryptoType;
             this.DocumentName = pdf_document.DocumentName;
             this.JpegQuality = pdf_document.JpegQuality;
             this.Keywords = pdf_document.Keywords;
