@@ -358,16 +358,16 @@ namespace Alvovia.CnDraw.Log
 				if(ex != null)
 				{
 					// A CnException is logged as Warning and any other exception as Severe. At
-					// level Severe a CnException is not written, yet the early return below also
-					// skips the rethrow at the end of the method.
+					// level Severe a CnException is not written, but it is still rethrown to the
+					// caller.
 					if(ex is CnException)
 					{
 						if(logLevel == ConLoggingLevel.Severe)
 						{
-							// This return leaves the method without rethrowing, so at level Severe
-							// the caller's CnException ends here instead of reaching the throw
-							// below.
-							return;
+							// At level Severe the CnException is not written, but it is still
+							// passed back to the caller in the same way as the throw below.
+							ex.Source = getTypeName;
+							throw ex;
 						}
 						muchLogLevel = ConLoggingLevel.Warning;
 					}
