@@ -600,8 +600,8 @@ namespace Alvovia.CnDraw.Object
 					StartRow = UnitConv.dRound(Convert.ToDouble(oldStartY) / gridY);
 					NumColumns = UnitConv.dRound(Convert.ToDouble(oldWidth) / gridX);
 					NumRows = UnitConv.dRound(Convert.ToDouble(oldHeight) / gridY);
-					// The flag is left false when this method ends.
-					isLpMode = false;
+					// The flag is left true when this method ends.
+					isLpMode = true;
 				}
 			}
 			CoReports.WriteLogMethod(EmLogLevel.LIB_INFO, "", null);
