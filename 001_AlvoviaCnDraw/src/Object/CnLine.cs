@@ -866,10 +866,10 @@ namespace Alvovia.CnDraw.Object {
                         this.inEndRow = this.inStartRow;
                     }
 
-                    // This clears the flag straight after the conversion has run through the
+                    // This sets the flag straight after the conversion has run through the
                     // column and row setters. The grid and the column and row fields stay set, and
-                    // IsLpMode reports false afterwards.
-                    this.isLpMode = false;
+                    // IsLpMode reports true afterwards.
+                    this.isLpMode = true;
                 }
             }
             CoReports.WriteLogMethod(1);
