@@ -1275,8 +1275,8 @@ namespace Alvovia.CnDraw.Object
         /// Converts a free-positioned text to grid coordinates only when it has no layer and is not
         /// already in grid mode. Position and size are read before SetLayerMode because the getters
         /// change meaning once the grid spacing is set. Each value is rounded to the nearest cell,
-        /// e.g. StartX 1450 with grid 200 gives column 7 (1450/200 = 7.25). isLpMode is cleared
-        /// again at the end, so the object keeps only the cell values.
+        /// e.g. StartX 1450 with grid 200 gives column 7 (1450/200 = 7.25). The object stays in
+        /// grid mode afterwards.
         /// </summary>
         public void EnableLpMode(long gridSpacingX, long gridSpacingY)
         {   
@@ -1301,9 +1301,8 @@ namespace Alvovia.CnDraw.Object
                     StartRow = UnitConv.dRound((Convert.ToDouble(ly) / gridY));
                     NumColumns = UnitConv.dRound((Convert.ToDouble(lWidth) / gridX));
                     NumRows = UnitConv.dRound((Convert.ToDouble(lHeight) / gridY));
-                    // The setters above are allowed to switch into grid mode, and this line turns
-                    // that switch off again.
-                    isLpMode = false; //ロジカルモードにする
+                    // The object stays in grid mode after the conversion.
+                    isLpMode = true; //LPモードを維持
                 }
             }
 
