@@ -1477,6 +1477,7 @@ namespace Alvovia.CnView
 			}
 			catch  ( System.ArgumentNullException ae )
 			{
+				docOpened = false;
 				FileInfo finfo = new FileInfo(fileName);
 				MessageBox.Show(
 					ae.Message + ((finfo == null) ? "" : "(" + finfo.Name + ")"),
@@ -1487,6 +1488,7 @@ namespace Alvovia.CnView
 			}
 			catch ( System.Exception e )
 			{
+				docOpened = false;
 				if ( status == -2 )
 				{
 					de.Status = ConDownloadedStatus.InvalidFile;
@@ -2247,13 +2249,14 @@ namespace Alvovia.CnView
 						idx = txtPostion.Text;
 
 					// Only plain digits are accepted, so signs, spaces and letters never reach
-					// Convert.ToInt32.
+					// the page number conversion.
 					System.Text.RegularExpressions.Regex reg = new Regex("^[0-9]+$");
 					Match m = reg.Match(idx);
 
-					if ( m.Success )
+					int pageNo;
+					if ( m.Success && int.TryParse(idx, out pageNo) )
 					{
-						viewCtl.SelectPage(System.Convert.ToInt32(idx));
+						viewCtl.SelectPage(pageNo);
 						if ( this.PageChanged != null )
 							this.PageChanged(this, new EventArgs());
 					}
