@@ -302,9 +302,9 @@ namespace Alvovia.CxCommon.Barcode
 
 			info.barWidth = PixelToBase(Math.Abs(startX - barX),
 				workStruct.dpi);
-			// The output text is always set to the local buffer, even when the caller supplied its
-			// own outText.
-			info.outText = cptr1;
+			// The output text is set to the buffer that received the digits, which is the caller's
+			// own outText when one was supplied.
+			info.outText = cptr2;
 
 			return (long)barNo;
 		}
