@@ -633,9 +633,9 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
         {
             if (reader != null)
             {
-                // The reader is closed but not set to null, so reads afterwards that do not reopen
-                // it will fail until it is replaced.
+                // The reader is closed and set to null, so the next read opens the new file.
                 reader.Close();
+                reader = null;
             }
             // The old work file is removed from the work area before the new name is used.
             this.pageList.WorkFile.RemoveAtWorkFile(this.tempFile);
