@@ -94,11 +94,12 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 			objBlowFish.Initialize(keys, password.Export ? EXPORET_REGULATION_KEY_LENGTH : (int)(BLOCK_BITS-8));
 
 			byte[] decodeBuf = new byte[HEADER_SIZE];
+			byte[] headerBuf = (byte[])this.headerInfo.Clone();
 			if (JavaDoc)
 			{
-				SwapByteOrder(ref this.headerInfo, HEADER_SIZE);
+				SwapByteOrder(ref headerBuf, HEADER_SIZE);
 			}
-			objBlowFish.Decode( ref headerInfo,
+			objBlowFish.Decode( ref headerBuf,
 							    ref decodeBuf,
 							    HEADER_SIZE
 							  );
@@ -345,7 +346,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 		private int Encrypt( string outFileName, string inFileName, bool isExport )
 		{
 			// ファイルアクセスクラスのインスタンスを生成
-			BinaryWriter writeFile = new BinaryWriter( File.OpenWrite( outFileName ), System.Text.Encoding.Default );
+			BinaryWriter writeFile = new BinaryWriter( File.Create( outFileName ), System.Text.Encoding.Default );
 			BinaryReader readFile  = new BinaryReader( File.OpenRead( inFileName ) );
 
 			int result = Encrypt( writeFile, readFile, isExport );
@@ -408,6 +409,15 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 				{
 					// ファイルから読み込む
 					int len = reader.BaseStream.Read( pTxtBuf, 0, (int)BUFFER_SIZE );
+					while( len > 0 && len < (int)BUFFER_SIZE )
+					{
+						int n = reader.BaseStream.Read( pTxtBuf, len, (int)BUFFER_SIZE - len );
+						if( n <= 0 )
+						{
+							break;
+						}
+						len += n;
+					}
 					uiInSize = (uint) len;
 					if( len <= 0 )
 					{
@@ -454,8 +464,8 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 			}
 			catch
 			{
+				return -1;
 			}
-			return 0;
 		}
 
 		// 復号化メソッド
@@ -489,7 +499,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 		private int Decrypt( string outFileName, string inFileName )
 		{
 			// ファイルアクセスクラスのインスタンスを作成
-			BinaryWriter writeFile = new BinaryWriter( File.OpenWrite( outFileName ), System.Text.Encoding.Default );
+			BinaryWriter writeFile = new BinaryWriter( File.Create( outFileName ), System.Text.Encoding.Default );
 			BinaryReader readFile  = new BinaryReader( File.OpenRead( inFileName ) );
 
 			int result = Decrypt( writeFile, readFile );
