@@ -34,7 +34,7 @@ namespace Alvovia.CxCommon.CoReportsFile
 		/// <summary>
 		/// セキュリティパスワード
 		/// </summary>
-		private const string SECURITY_PASSWORD = "converted doc to pdf";
+		private static readonly string SECURITY_PASSWORD = System.Guid.NewGuid().ToString("N");
 
 		/// <summary>
 		/// 文書XML出力コンバート(文字コード識別も考慮したタイプ)
@@ -251,7 +251,7 @@ namespace Alvovia.CxCommon.CoReportsFile
 			{
 				// 印刷不可の場合、セキュリティ設定付きで保存
 				pdfFileWriter.Control.SecurityPassword = SECURITY_PASSWORD;
-				// Printing is withheld by passing -2 as the access value together with the fixed
+				// Printing is withheld by passing -2 as the access value together with the
 				// security password, so the PDF opens freely but carries the print restriction.
 				pdfFileWriter.Control.Access = -2;
 			}
