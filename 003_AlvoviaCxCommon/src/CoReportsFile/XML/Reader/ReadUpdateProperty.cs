@@ -849,7 +849,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                             (int)EmLineStyle.Solid);
                         break;
                     case "EdgeBottomLineStyle":
-                        id = EmPropertyId.BorderLeftLineStyle;
+                        id = EmPropertyId.BorderBottomLineStyle;
                         data = readCom.ReadEnumValue(
                             typeof(EmLineStyle), 
                             System.Convert.ToInt32(readValue), 
