@@ -344,11 +344,15 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 
 			// circle is the same instance as obj, not a copy. These two assignments overwrite the
 			// object's own StartX/StartY with the centre. The Object block then records the centre
-			// as the start, and the change stays on obj after the call.
+			// as the start, and the original values are put back afterwards.
 			CxCircle circle = obj;
+			var orgStartX = obj.StartX;
+			var orgStartY = obj.StartY;
 			circle.StartX = obj.CenterX;
 			circle.StartY = obj.CenterY;
 			WriteGraphic( ref writer, circle );
+			circle.StartX = orgStartX;
+			circle.StartY = orgStartY;
 
 			WriteBorder( ref writer, obj.Border );
 			// The radii come from HankeiX/HankeiY. Width and Height are written separately in the
@@ -667,6 +671,8 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 			// The element name is "EndtArrowStyle" as spelled here. Readers must use the same
 			// spelling.
 			writer.WriteElementString( "EndtArrowStyle", ((int)obj.EndArrowStyle).ToString() );
+
+			if( formFlg ) writer.WriteEndElement();
 		}
 
 		/// <summary>
