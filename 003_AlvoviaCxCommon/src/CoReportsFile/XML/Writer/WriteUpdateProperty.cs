@@ -546,13 +546,16 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
             long rc = 0;
             object data;
 
-            // setData is allocated only on the first barcode change seen by this instance and is
-            // never cleared here. A later barcode with a larger AdjustCount reuses the smaller
-            // array.
+            // setData is allocated on the first barcode change seen by this instance and is
+            // never cleared here. It is enlarged whenever every slot is already in use.
             if (setData == null)
             {
                 CxBarcode barcodeObj = (CxBarcode)obj;
                 setData = new barSizeData[barcodeObj.AdjustCount];
+            }
+            if (barSizeCount >= setData.Length)
+            {
+                Array.Resize(ref setData, barSizeCount + 1);
             }
             data = change.Data;
 
@@ -585,9 +588,8 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
                 case EmPropertyId.BarcodeAdjustData1:
                     // AdjustCount and AdjustData1 share this branch, so a change to either is
                     // stored with index 0. Each stored entry advances barSizeCount, and setData is
-                    // sized once from the first barcode's AdjustCount. More adjust changes than
-                    // that size, from this or a later barcode, overrun the array until
-                    // WriteBarcodeBarSize resets the counter.
+                    // first sized from the first barcode's AdjustCount and enlarged above when
+                    // full, until WriteBarcodeBarSize resets the counter.
                     this.setData[barSizeCount].index = 0;
                     this.setData[barSizeCount].data = data.ToString();
                     barSizeCount++;
