@@ -93,8 +93,9 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 		/// </summary>
 		~XmlDocWriter()
 		{
-			// Dispose resets all state through init, so calling it again from the finalizer after
-			// EndJob or AbortJob only closes a writer that is still open and resets fields again.
+			// The writer's underlying stream may already be finalized, so the finalizer drops the
+			// writer without closing it and Dispose only resets fields.
+			this.writer = null;
 			this.Dispose();
             stream = null;
 		}
@@ -1016,6 +1017,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 			
 			foreach(CxPage page in pageList)
 			{
+				if (page != this.cxPage)
+				{
+					continue;
+				}
 				foreach(CxLayer layer in page.LayerList)
 				{
 					// Added objects are matched to layers by layer.Index as the SortedList key,
