@@ -104,8 +104,11 @@ namespace Alvovia.CxCommon.Control.DockingToolBar
 						= (this.Controls[i] as ComboBox).SelectedIndex;
 					(this.Controls[i] as ComboBox).Font = new Font((this.Controls[i] as ComboBox).Font.Name,
 						(float)((this.Controls[i] as ComboBox).Font.Size * number));
-					(this.Controls[i] as ComboBox).SelectedIndex 
-						= (this.Controls[i] as ComboBox).SelectionLength = 0;
+					(this.Controls[i] as ComboBox).SelectionLength = 0;
+					if((this.Controls[i] as ComboBox).Items.Count > 0)
+					{
+						(this.Controls[i] as ComboBox).SelectedIndex = 0;
+					}
 					(this.Controls[i] as ComboBox).SelectedIndex 
 						= (this.Controls[i] as ComboBox).SelectedIndex = topIndex;
 				}
