@@ -1107,10 +1107,6 @@ namespace Alvovia.CxCommon.Control.Edit
                             objectList.Add(text);
                             
                             this.Invalidate(this.defaultText);
-                            if (this.freeCursorAfterOnDraw == true)
-                            {
-                                this.SelectMode = EmSelectMode.Select;
-                            }
                             if (this.textEdit != null)
                             {
                                 this.textEditing = text;
@@ -1138,6 +1134,11 @@ namespace Alvovia.CxCommon.Control.Edit
                             }
                             break;
                         case EmObjectType.Poly:
+                            this.defaultFreehand.DeleteAll();
+                            foreach (Point pt in this.pointList)
+                            {
+                                this.defaultFreehand.AddPoint(pt);
+                            }
                             CxPolygon cxPolygon = (CxPolygon)this.defaultFreehand.Clone();
                             cxPolygon.CreateObjectID();
                             cxPolygon.Offset(offset);
@@ -1180,6 +1181,8 @@ namespace Alvovia.CxCommon.Control.Edit
                     isChanged = true;
                 }
                 Rectangle rect = this.netSelectBox.GetRectangle();
+                Point pageOffset = this.DocumentIO.GetPageInfo(this.ViewIndex).offset;
+                rect.Offset(-pageOffset.X, -pageOffset.Y);
                 if (rect.Height > 0 && rect.Width > 0)
                 {
                     CxObjectList objectList = this.GetEditList();
@@ -1294,7 +1297,7 @@ namespace Alvovia.CxCommon.Control.Edit
                     CxPolygon cxPolygon = (CxPolygon)this.selectTool[0];
                     // The vertex was dragged live. It is put back at its original position and the
                     // new point is re-applied through ChangeProperty.
-                    if (!cxPolygon.PointArray[this.undoPointIndex].Equals(this.undoPoint))
+                    if (this.undoPointIndex >= 0 && !cxPolygon.PointArray[this.undoPointIndex].Equals(this.undoPoint))
                     {
                         Point chgPoint = cxPolygon.PointArray[this.undoPointIndex];
                         cxPolygon.PointArray[this.undoPointIndex] = this.undoPoint;
@@ -2121,11 +2124,19 @@ namespace Alvovia.CxCommon.Control.Edit
                     if (this.selectMode == EmSelectMode.New)
                     {
                         objectList.Remove(this.textEditing);
+                        if (this.freeCursorAfterOnDraw == true)
+                        {
+                            this.SelectMode = EmSelectMode.Select;
+                        }
                     }
                 }
                 else if (this.selectMode == EmSelectMode.New)
                 {
                     this.textEditing.Text = this.textEdit.Text;
+                    if (this.freeCursorAfterOnDraw == true)
+                    {
+                        this.SelectMode = EmSelectMode.Select;
+                    }
                     if (this.EditObjectsAdded != null)
                     {
                         this.EditObjectsAdded(this, new EventArgs());
