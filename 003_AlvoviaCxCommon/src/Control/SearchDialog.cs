@@ -344,13 +344,13 @@ namespace Alvovia.CxCommon.Control
 			}
 
 			data = (SearchData)wordSearch.SearchDataList[--index];
-			// After switching tabs the search runs again, and the hit is read at index + 1, so the
-			// new list is taken to line up with the old one shifted by one place.
+			// After switching tabs the search runs again, and the hit is read at the same index,
+			// since the new list lines up with the old one.
 			if(viewSearchAll.Checked == true && tabControl.SelectedIndex != data.ViewIndex)
 			{
 				tabControl.SelectedIndex = data.ViewIndex;
 				StartSearch();
-				data = (SearchData)wordSearch.SearchDataList[index + 1];
+				data = (SearchData)wordSearch.SearchDataList[index];
 				Form form = GetParentForm(tabControl);
 				viewCtl = (ViewControl)form.ActiveMdiChild.Controls[0];
 			}
@@ -429,7 +429,7 @@ namespace Alvovia.CxCommon.Control
 			{
 				tabControl.SelectedIndex = data.ViewIndex;
 				StartSearch();
-				data = (SearchData)wordSearch.SearchDataList[index - 1];
+				data = (SearchData)wordSearch.SearchDataList[index];
 				Form form = GetParentForm(tabControl);
 				viewCtl = (ViewControl)form.ActiveMdiChild.Controls[0];
 			}
@@ -481,7 +481,7 @@ namespace Alvovia.CxCommon.Control
 			// タブコントロールが無い場合は非表示にしておく
 			if(tabControl == null)
 			{
-				groupBox1.Visible = false;
+				SetSearchVisible(false);
 			}
 
 			if(wordSearch.SearchDataList.Count == 0)
