@@ -151,15 +151,15 @@ namespace Alvovia.CxCommon.Draw
             if (onCtrlButton == true && this.currentObject != null) //論理グループのドリルスルー対応
             {
                 CxLayer cxParentLayer = this.currentObject.layer;
+                Point localPoint = point;
                 if (cxParentLayer != null)
                 {
-                    // This offset is applied to the point that is later passed to each object
-                    // test, and each test applies its own layer offset again. The drill-through
-                    // path therefore tests objects with both offsets taken off.
-                    point.Offset(-(int)(cxParentLayer.Page.OffsetX + cxParentLayer.OffsetX),
+                    // This offset is applied to a copy of the point used only for the current
+                    // object test. Each object test applies its own layer offset to the original.
+                    localPoint.Offset(-(int)(cxParentLayer.Page.OffsetX + cxParentLayer.OffsetX),
                         -(int)(cxParentLayer.Page.OffsetY + cxParentLayer.OffsetY));
                 }
-                if (this.currentObject.GetRectangle().Contains(point) == true)
+                if (this.currentObject.GetRectangle().Contains(localPoint) == true)
                 {
                     cxObj = this.currentObject;
                 }
@@ -254,9 +254,9 @@ namespace Alvovia.CxCommon.Draw
 		}
 
         /// <summary>
-        /// Same drill-through selection as the layer overload, over a bare object list. The point
-        /// is shifted here, so list items are tested with a point that already has the current
-        /// object's layer offset taken off.
+        /// Same drill-through selection as the layer overload, over a bare object list. Only the
+        /// current object test uses a shifted copy of the point; list items are tested with the
+        /// original point.
         /// </summary>
         public CxObject ObjectAt(CxObjectList objectList, Point point)
         {
@@ -266,12 +266,13 @@ namespace Alvovia.CxCommon.Draw
             if (onCtrlButton == true && this.currentObject != null) //論理グループのドリルスルー対応
             {
                 CxLayer cxParentLayer = this.currentObject.layer;
+                Point localPoint = point;
                 if (cxParentLayer != null)
                 {
-                    point.Offset(-(int)(cxParentLayer.Page.OffsetX + cxParentLayer.OffsetX),
+                    localPoint.Offset(-(int)(cxParentLayer.Page.OffsetX + cxParentLayer.OffsetX),
                         -(int)(cxParentLayer.Page.OffsetY + cxParentLayer.OffsetY));
                 }
-                if (this.currentObject.GetRectangle().Contains(point) == true)
+                if (this.currentObject.GetRectangle().Contains(localPoint) == true)
                 {
                     cxObject = this.currentObject;
                 }
