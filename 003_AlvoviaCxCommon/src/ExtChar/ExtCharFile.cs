@@ -415,7 +415,7 @@ namespace Alvovia.CxCommon.ExtChar
 			{
 				ous.Write(data, 0, data.Length);
 				ous.Close();
-				return ms.GetBuffer();
+				return ms.ToArray();
 			}
 #pragma warning disable 168
 			catch(Exception e)
