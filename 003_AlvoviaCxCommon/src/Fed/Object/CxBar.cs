@@ -270,15 +270,18 @@ namespace Alvovia.CxCommon.Fed.Object
 			// Only the stated length is copied, so the source array must hold at least that many
 			// bytes.
 			inputDataLength = obj2.InputDataLength;
-			// With a length of zero the old inputData of this instance is kept as it was.
+			// With a length of zero the inputData of this instance becomes empty, or null like the source.
 			if (inputDataLength>0)
 			{
 				inputData = new byte[inputDataLength];
 				Array.Copy(obj2.inputData,0,inputData,0,inputData.Length);
 			}
+			else
+				inputData = (obj2.inputData == null) ? null : new byte[0];
 			inputDataType = obj2.inputDataType;
 			adjustType = obj2.adjustType;
 			barcodeColor = obj2.barcodeColor;
+			dummyData = obj2.dummyData;
 			// The base part is copied last, after the barcode fields.
 			base.Copy(obj);
 		}
