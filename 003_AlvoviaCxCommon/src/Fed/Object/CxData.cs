@@ -205,7 +205,7 @@ namespace Alvovia.CxCommon.Fed.Object
 				return rect;
 			}
 			// Only the origin cell, whose mergeObj is itself, reports the merged area.
-			if (mergeObj.ObjectID != this.ObjectID)
+			if (mergeObj == null || mergeObj.ObjectID != this.ObjectID)
 			{
 				return rect;
 			}
