@@ -77,11 +77,17 @@ namespace Alvovia.CxCommon.Fed.Object
 				{
 					// x
 					if (baseRect.X > testRect.X)
+					{
+						baseRect.Width += baseRect.X - testRect.X;
 						baseRect.X = testRect.X;
+					}
 					
 					// y
 					if (baseRect.Y > testRect.Y)
+					{
+						baseRect.Height += baseRect.Y - testRect.Y;
 						baseRect.Y = testRect.Y;
+					}
 
 					// width
 					if (baseRect.Right < testRect.Right)
@@ -272,10 +278,10 @@ namespace Alvovia.CxCommon.Fed.Object
 		{
 			// Original 대비 New Rectangle의 비율
 			// 전체 배율
-			double ratioW = (double) rectNew.Width / (double) rectOrg.Width;
-			// A zero original width or height produces infinity or NaN here, and the int casts
-			// below give undefined coordinates.
-			double ratioH = (double) rectNew.Height / (double) rectOrg.Height;
+			double ratioW = rectOrg.Width == 0 ? 1.0 : (double) rectNew.Width / (double) rectOrg.Width;
+			// A zero original width or height keeps member sizes on that axis and places members
+			// at the new left or top edge.
+			double ratioH = rectOrg.Height == 0 ? 1.0 : (double) rectNew.Height / (double) rectOrg.Height;
 
 			Rectangle r, reOrg;
 			double disRatioSP, disRatioSY;
@@ -285,8 +291,8 @@ namespace Alvovia.CxCommon.Fed.Object
 				r = obj.GetRectangle();
 				reOrg = r;
 				// DisRatio SP,SY
-				disRatioSP = (double) (r.Left - rectOrg.Left) / (double) rectOrg.Width; 
-				disRatioSY = (double) (r.Top - rectOrg.Top) / (double) rectOrg.Height;
+				disRatioSP = rectOrg.Width == 0 ? 0.0 : (double) (r.Left - rectOrg.Left) / (double) rectOrg.Width; 
+				disRatioSY = rectOrg.Height == 0 ? 0.0 : (double) (r.Top - rectOrg.Top) / (double) rectOrg.Height;
 
 				// Maps that offset into the new bounds: 0.5 of a new width 200 starting at 10
 				// gives X 110.
