@@ -32,8 +32,8 @@ namespace Alvovia.CxCommon.Fed.Object
 		//------------------------------------------------------------------------------
 		public override void Copy(CxBaseClass obj)
 		{
-			// The cast makes a source that is not a CxLabelField throw before anything is copied.
-			CxLabelField obj2 = (CxLabelField)obj;
+			// A source that is not a CxLabelField yields null here and is passed on to the base class.
+			CxLabelField obj2 = obj as CxLabelField;
 
 			base.Copy(obj);
 		}
