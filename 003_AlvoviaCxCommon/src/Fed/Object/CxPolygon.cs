@@ -188,15 +188,15 @@ namespace Alvovia.CxCommon.Fed.Object {
             Drawing.Rectangle tRect = rect;
             //拡張の場合の調整
             if(polyType == EmPolyType.Curve || polyType == EmPolyType.CloseCurve) {
-                tRect.X += tRect.X * tRect.X / saveRect.X;
-                tRect.Y += tRect.Y * tRect.Y / saveRect.Y;
-                tRect.Width += tRect.Width * tRect.Width /saveRect.Width;
-                tRect.Height += tRect.Height * tRect.Height / saveRect.Height;
+                if(saveRect.X != 0) tRect.X += tRect.X * tRect.X / saveRect.X;
+                if(saveRect.Y != 0) tRect.Y += tRect.Y * tRect.Y / saveRect.Y;
+                if(saveRect.Width != 0) tRect.Width += tRect.Width * tRect.Width /saveRect.Width;
+                if(saveRect.Height != 0) tRect.Height += tRect.Height * tRect.Height / saveRect.Height;
             }
             Drawing.Point offset = new Drawing.Point(tRect.X- saveRect.X,tRect.Y - saveRect.Y);
 
-            double widthScele =(double) tRect.Width/(double)saveRect.Width;
-            double heightScele = (double)tRect.Height/(double)saveRect.Height;
+            double widthScele = (saveRect.Width != 0) ? (double) tRect.Width/(double)saveRect.Width : 1.0;
+            double heightScele = (saveRect.Height != 0) ? (double)tRect.Height/(double)saveRect.Height : 1.0;
 
             for(int i = 0;i < pointArray.Length;i++) {
                 pointArray[i].X = (int)((double)(saveArray[i].X - saveRect.X) * widthScele  + saveRect.X + offset.X);
@@ -308,6 +308,7 @@ namespace Alvovia.CxCommon.Fed.Object {
                         plotPoints[i] = pt;
                     }
                 } else {
+                    plotPoints = new Drawing.Point[this.Count];
                     for(int i = 0; i < this.Count;i ++) {
                         plotPoints[i] = this.PointArray[i];
                     }
@@ -813,6 +814,7 @@ namespace Alvovia.CxCommon.Fed.Object {
                 case Alvovia.CxCommon.Change.EmPropertyId.PolygonPointList:
                     Alvovia.CxCommon.Change.ChangeData.ChangeSub(ref before,propertyId,ref pointArray,data);
                     count = pointArray.Length;
+                    allocCount = pointArray.Length;
                     break;
                 case Alvovia.CxCommon.Change.EmPropertyId.SlidePointX:
                     iSubValue =(int)(data) * -1;
