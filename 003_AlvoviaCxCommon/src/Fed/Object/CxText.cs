@@ -934,10 +934,10 @@ namespace Alvovia.CxCommon.Fed.Object
 				//--------------
 				if (parameter.matchFull)	
 				{
-					// Full match compares against the raw search word, not the upper-cased one,
-					// and never changes pos, so a full match always reports StartPos 0 and yields
-					// at most one hit.
-					if(serchText != parameter.serchWord)
+					// Full match compares against the converted search word, honouring case
+					// distinction, and never changes pos, so a full match always reports StartPos 0
+					// and yields at most one hit.
+					if((parameter.distinction ? serchText : serchText.ToUpper()) != serchWord)
 						break;
 					// 2003.10.11 Add
 					info = new StringInfo(serchText);
@@ -993,9 +993,8 @@ namespace Alvovia.CxCommon.Fed.Object
 
 				if(this is CxData)
 				{
-					// Both lines set Row, so the second one overwrites the first with Column.
+					// Stores the row of the hit cell (SearchData holds no column).
 					data.Row = ((CxData)this).Row;
-					data.Row = ((CxData)this).Column;
 				}
 
 				if(arrayList==null)
