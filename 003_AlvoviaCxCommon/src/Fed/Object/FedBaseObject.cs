@@ -358,8 +358,8 @@ namespace Alvovia.CxCommon.Fed.Object {
         /// <returns>座標</returns>
         public Point GetPosAtChangeDirection(EmDirection newDirection, long dwidth, long dheight){
 			
-			// The result comes from the stored rectangle, which always has its top-left at the
-			// start point, and ignores the current direction.
+			// The result comes from GetRectangle, which the objects that turn (text, barcode, QR,
+			// image) override to follow the current direction, so the start point may be any corner.
 			Point pos = new Point((int)startX, (int)startY);
         
 			// 現在と同じ座標系場合は現在の座標(つまり動作なし)
