@@ -499,6 +499,8 @@ public class CxImage :CxBox
 		
 		// Width and height may be negative here when the drag crossed the opposite edge; the
 		// handle checks below depend on that.
+		int		oldRight  = rect.Right;
+		int		oldBottom = rect.Bottom;
 		rect.Width  = size.Width;
 		rect.Height = size.Height;
 		switch( handle )
@@ -506,8 +508,8 @@ public class CxImage :CxBox
 		case Control.Edit.EmTrackerHandle.Left_Top:
 			// For handles on the left or top, the position is moved so that the right and bottom
 			// edges stay fixed.
-			point.X = rect.Right - size.Width;
-			point.Y = rect.Bottom - size.Height;
+			point.X = oldRight - size.Width;
+			point.Y = oldBottom - size.Height;
 			rect.X = point.X;
 			rect.Y = point.Y;
 			// When the rectangle has been flipped, the handle is changed to the corner now under
