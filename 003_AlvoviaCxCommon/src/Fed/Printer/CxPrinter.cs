@@ -962,7 +962,7 @@ namespace Alvovia.CxCommon.Fed.Printer
 							// first offered resolution with that X is applied and yResolution is
 							// updated to match it. If none matches, the current resolution and
 							// yResolution stay as they are.
-							if(settingTemp.DefaultPageSettings.PrinterResolution.X==printQuality)
+							if(printDocument.DefaultPageSettings.PrinterResolution.X==printQuality)
 							{
 								break;
 							}
