@@ -1,3 +1,4 @@
+using System;
 using System.Text;
 using Alvovia.CxCommon.Util;
 using Alvovia.CxCommon.Util.Arc4;
@@ -201,11 +202,11 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 SetCryptoKey();
             }
 
-            // AES input is UTF-8 bytes written as two hex digits per byte, with no byte-order
-            // mark.
+            // AES input is the same UTF-16BE text after a U+FEFF byte-order mark, written as two
+            // hex digits per encrypted byte.
             if (control.CryptoType == CRYPTO_TYPE_AESV2)
             {
-                lpData = Encoding.UTF8.GetBytes(lpszDataSrc);
+                lpData = Encoding.BigEndianUnicode.GetBytes("\uFEFF" + lpszDataSrc);
                 byte[] oto = aes128.Encrypt(lpData);
                 for (int i = 0; i < oto.Length; i++)
                 {
@@ -223,10 +224,10 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 {
                     back[0] = 0x00 ; 
                     back[1] = 0x00 ;
-                    // Encoding.Unicode gives little-endian bytes, so the low byte is encrypted
-                    // first. A char outside the BMP is split into two surrogates, each handled on
-                    // its own.
-                    arc4.Encrypt(ref back, Encoding.Unicode.GetBytes(chr.ToString()), 2);
+                    // Encoding.BigEndianUnicode gives big-endian bytes, so the high byte is
+                    // encrypted first. A char outside the BMP is split into two surrogates, each
+                    // handled on its own.
+                    arc4.Encrypt(ref back, Encoding.BigEndianUnicode.GetBytes(chr.ToString()), 2);
                     wrk += string.Format("{0:x4}", ((int)back[0] << 8) + (int)back[1]);
                 }
             }
@@ -279,6 +280,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                     }
                 }
                 nDestSize = nRetCnt;
+                Array.Resize(ref baszDataDest, nDestSize);
                 pDataEncrypted = baszDataDest;
             } else {
                 switch (control.CryptoType) {
