@@ -142,6 +142,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			this.txtScaleX = obj.txtScaleX;
 			this.txtScaleY = obj.txtScaleY;
 			this.baseLine = obj.baseLine;
+			this.fixedPitch = obj.fixedPitch;
 		}
 		/// <summary>
 		/// 背景色
