@@ -350,6 +350,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			pageCount = 0;
 			fileIdentifier = null;
 			cryptoKey = null;
+			cryptoInfo = null;
 			objectNo = 0;
 			rootPageTreeID = -1;
 			imageNo = 0;
