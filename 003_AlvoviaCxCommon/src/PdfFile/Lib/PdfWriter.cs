@@ -37,7 +37,9 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		// デストラクタ
 		~PdfWriter()
 		{
-			CloseWriter();
+			// The writer's underlying stream may already be finalized, so the finalizer drops the
+			// writer without closing it.
+			writer = null;
 		}
 
 		private void CloseWriter()
@@ -327,9 +329,9 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		/// <returns>EmPdfError</returns>
 		public EmPdfError Write(double value)
 		{
-			// Uses ToString with the current culture, unlike WriteFloat, so the decimal separator
-			// follows that culture.
-			return Write(value.ToString());
+			// Uses ToString with the invariant culture, unlike WriteFloat, so the decimal separator
+			// is always a period.
+			return Write(value.ToString(System.Globalization.CultureInfo.InvariantCulture));
 		}
 
 		/// <summary>
@@ -393,6 +395,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 				// 暗号化
 				else if ( arc4Encode != null )
 				{
+					Flush();
 					wsize += (uint)Arc4Encrypt( newData ); 
 				}
 				else
@@ -415,6 +418,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 				// 暗号化
 				else if ( arc4Encode != null )
 				{
+					Flush();
 					wsize += (uint)Arc4Encrypt( data );
 				}
 				else
@@ -555,7 +559,10 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			EmPdfError error = EmPdfError.NoError;
 			compress = false;
 			// The compressed size is known only when the compressor closes, so it is added here.
-			wsize += comp.Close();
+			if ( comp != null )
+			{
+				wsize += comp.Close();
+			}
 			return error;
 		}
 
@@ -574,9 +581,11 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 				// zlib.
 				case Pixels.PDF_IMAGE_COMP_JPEG: 
 					comp = null;
+					compress = false;
 					break;
 				case Pixels.PDF_IMAGE_COMP_CCITT3: 
 					comp = null;
+					compress = false;
 					break;
 				case Pixels.PDF_IMAGE_COMP_ZLIB: 
 				default:
