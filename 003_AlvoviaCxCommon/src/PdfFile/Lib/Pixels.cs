@@ -120,12 +120,17 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			{
 				try
 				{
-					// Any load failure is swallowed and yields null.
+					// Any load failure is passed on to the caller.
 					image = new Bitmap( fileName );
 				}
 				catch
 				{
+					throw;
 				}
+			}
+			else
+			{
+				throw new ArgumentException( "File name is empty.", "fileName" );
 			}
 
 			return image;
