@@ -207,7 +207,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                         {
                             this.ReadInt(fileStream);
                         }
-                        else if ("PLTE".Equals(str))
+                        else if ("PLTE".Equals(str) && (num == 3))
                         {
                             int num4;
                             // Three bytes per entry, so a 768-byte PLTE gives 256 entries. Any
