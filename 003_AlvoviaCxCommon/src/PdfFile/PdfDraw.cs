@@ -167,7 +167,8 @@ namespace Alvovia.CxCommon.PdfFile {
             CxLayer layer = fedObject.PageList[0].LayerList[j];
             if ( !layer.VisibleAtPrint ) continue;
             //---> 実際の描画
-            this.Draw(layer);
+            EmPdfError layerErr = this.Draw(layer);
+            if ( err == EmPdfError.NoError ) err = layerErr;
         }
         //<--- 各レイヤの描画
         if ( err != EmPdfError.NoError ) {
@@ -210,6 +211,7 @@ namespace Alvovia.CxCommon.PdfFile {
             layer = fedObjList[fedObjectIndex].PageList[0].LayerList[firstLayer];
         } else {
             layer = fedObject.PageList[0].LayerList[firstLayer];
+            fedObjectIndex = fedObjList.Count;
         }
         stream.BeginDraw(false);
 
@@ -234,7 +236,8 @@ namespace Alvovia.CxCommon.PdfFile {
                 CxLayer localLayer = fedObj.PageList[0].LayerList[j];
                 if ( !localLayer.VisibleAtPrint ) continue;
                 //---> 実際の描画
-                this.Draw(localLayer);
+                EmPdfError layerErr = this.Draw(localLayer);
+                if ( err == EmPdfError.NoError ) err = layerErr;
             }
             // Only the object where the opaque layer was found starts partway; the ones after it
             // are drawn from layer 0.
@@ -247,7 +250,8 @@ namespace Alvovia.CxCommon.PdfFile {
             CxLayer localLayer = fedObject.PageList[0].LayerList[i];
             if ( !localLayer.VisibleAtPrint )
                 continue;
-            this.Draw(localLayer);
+            EmPdfError layerErr = this.Draw(localLayer);
+            if ( err == EmPdfError.NoError ) err = layerErr;
         }
 
         if ( err != EmPdfError.NoError ) {
@@ -570,6 +574,7 @@ namespace Alvovia.CxCommon.PdfFile {
                 // only the first run of outline points is kept.
                 for ( int i=0; i < pts.Length; i++ ) {
                     oval.AddPoint(arcCalc.PixelToTwips(Point.Ceiling(pts[i])));
+                    if ( i + 1 == pts.Length ) break;
                     Point p1 = Point.Ceiling(pts[i]);
                     Point p2 = Point.Ceiling(pts[i + 1]);
                     if ((p1.X == p2.X || p1.X == p2.X - 1 || p1.X == p2.X + 1)
