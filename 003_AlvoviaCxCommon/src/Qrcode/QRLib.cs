@@ -29,11 +29,15 @@ namespace Alvovia.CxCommon.Qrcode
             CxQR child;
             // 親QRのデータを変数にセット（こうしないと、バイナリデータが書き換わる？）
             byte[] parentData;
-            // A file-name input contributes no bytes here, so the parent and every child end up
-            // with empty fixed data.
+            // A file-name input is read from the file; when nothing can be read, the parent and
+            // every child end up with empty fixed data.
             if (parent.InputDataType == EmDataType.FileName)
             {
-                parentData = new byte[0];
+                parentData = parent.GetDataFromFile();
+                if (parentData == null)
+                {
+                    parentData = new byte[0];
+                }
             }
             else
             {
