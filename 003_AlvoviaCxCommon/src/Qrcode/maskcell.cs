@@ -187,14 +187,14 @@ namespace Alvovia.CxCommon.Qrcode
 
                     // A pair of columns scores when both rows are dark at both columns, or when
                     // both rows are light there, which the OR mask test checks.
-                    if (((data.word & 0x03) == 0x03) || ((System.Convert.ToInt32(p.word) | 0xfffc) == 0xfffc)) score++;
-                    if (((data.word & 0x06) == 0x06) || ((System.Convert.ToInt32(p.word) | 0xfff9) == 0xfff9)) score++;
-                    if (((data.word & 0x0c) == 0x0c) || ((System.Convert.ToInt32(p.word) | 0xfff3) == 0xfff3)) score++;
-                    if (((data.word & 0x18) == 0x18) || ((System.Convert.ToInt32(p.word) | 0xffe7) == 0xffe7)) score++;
-                    if (((data.word & 0x30) == 0x30) || ((System.Convert.ToInt32(p.word) | 0xffcf) == 0xffcf)) score++;
-                    if (((data.word & 0x60) == 0x60) || ((System.Convert.ToInt32(p.word) | 0xff9f) == 0xff9f)) score++;
-                    if (((data.word & 0xc0) == 0xc0) || ((System.Convert.ToInt32(p.word) | 0xff3f) == 0xff3f)) score++;
-                    if (((data.word & 0x180) == 0x180) || ((System.Convert.ToInt32(p.word) | 0xfe7f) == 0xfe7f)) score++;
+                    if (((data.word & 0x03) == 0x03) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xfffc) == 0xfffc)) score++;
+                    if (((data.word & 0x06) == 0x06) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xfff9) == 0xfff9)) score++;
+                    if (((data.word & 0x0c) == 0x0c) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xfff3) == 0xfff3)) score++;
+                    if (((data.word & 0x18) == 0x18) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xffe7) == 0xffe7)) score++;
+                    if (((data.word & 0x30) == 0x30) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xffcf) == 0xffcf)) score++;
+                    if (((data.word & 0x60) == 0x60) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xff9f) == 0xff9f)) score++;
+                    if (((data.word & 0xc0) == 0xc0) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xff3f) == 0xff3f)) score++;
+                    if (((data.word & 0x180) == 0x180) || (((System.Convert.ToInt32(p.word) & 0xffff) | 0xfe7f) == 0xfe7f)) score++;
                 }
 
                 // size - 1が 8 で割り切れない時のビット単位での検査
