@@ -788,9 +788,9 @@ namespace Alvovia.CxCommon.TiffFile
                 int i = 1;
                 FileInfo fi = new FileInfo(fileName);
                 // Per-page files take the name with "(n)" before the extension, for example
-                // out.tif becomes out(1).tif, out(2).tif; Replace swaps every occurrence of the
-                // extension text in the full path.
-                string dirPath = fi.FullName.Replace(fi.Extension, "({0})" + fi.Extension);
+                // out.tif becomes out(1).tif, out(2).tif; only the extension at the end of the
+                // full path is moved after the number.
+                string dirPath = fi.FullName.Substring(0, fi.FullName.Length - fi.Extension.Length) + "({0})" + fi.Extension;
                 // The requested file itself is removed because only the numbered files are
                 // produced in this mode.
                 fi.Delete();
