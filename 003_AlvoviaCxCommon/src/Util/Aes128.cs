@@ -66,8 +66,7 @@ namespace Alvovia.CxCommon.Util
             // Key is set after KeySize, so a key that is not 16 bytes can override the 128-bit
             // size.
             TypeAes.GetProperty("Key").SetValue(aesCrypto, key, null);
-            // The IV is generated once per Init, so every Encrypt until the next Init reuses the
-            // same IV.
+            // An IV is generated here, and each Encrypt generates a fresh one for its message.
             TypeAes.GetMethod("GenerateIV").Invoke(aesCrypto, null);
 
         }
@@ -80,6 +79,7 @@ namespace Alvovia.CxCommon.Util
             }
             System.Security.Cryptography.ICryptoTransform desencrypt = null;
             Type TypeAes = aesCrypto.GetType();
+            TypeAes.GetMethod("GenerateIV").Invoke(aesCrypto, null);
             System.Reflection.MethodInfo GetCreateEncryptorInvoke = TypeAes.GetMethod("CreateEncryptor", new Type[] { });
             desencrypt = (ICryptoTransform)GetCreateEncryptorInvoke.Invoke(aesCrypto, new object[] { });
             byte[] iv = (byte[])TypeAes.GetProperty("IV").GetValue(aesCrypto, null);
