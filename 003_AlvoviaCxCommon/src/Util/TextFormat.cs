@@ -233,6 +233,7 @@ namespace Alvovia.CxCommon.Util
 			alignment = cxData.Alignment;
 			commaFlag = cxData.CommaFlag;
 			beforeString = cxData.BeforeString;
+			nullBlankType = cxData.NullBlank;
 		}
 
 		/// <summary>
@@ -806,6 +807,7 @@ namespace Alvovia.CxCommon.Util
 		
 						dataInteger64++;
 						dataInteger = dataInteger64.ToString();
+						dataIntCnt = dataInteger.Length;
 					}
 				}
 				else
