@@ -63,6 +63,31 @@ namespace Alvovia.Tests
         }
 
         [Fact]
+        public void DocumentEncryptedOverALongerFileStillDecrypts()
+        {
+            string plain = Path.GetTempFileName(), crypted = Path.GetTempFileName(), decoded = Path.GetTempFileName();
+            try
+            {
+                byte[] body = Encoding.ASCII.GetBytes(string.Concat(Enumerable.Repeat("CoReports document body ", 700)));
+                File.WriteAllBytes(plain, body);
+                File.WriteAllBytes(crypted, new byte[body.Length * 2]);
+                var writer = new DocCipher(true);
+                writer.SetPasswrd("s3cret");
+                writer.Run(crypted, plain);
+
+                var reader = new DocCipher(false);
+                Assert.True(reader.IsCryptoDocument(crypted));
+                Assert.True(reader.IsPasswordCheck("s3cret"));
+                Assert.Equal(0, reader.Run(decoded, crypted));
+                Assert.Equal(body, File.ReadAllBytes(decoded));
+            }
+            finally
+            {
+                File.Delete(plain); File.Delete(crypted); File.Delete(decoded);
+            }
+        }
+
+        [Fact]
         public void Md5AndArc4MatchKnownVectors()
         {
             char[] digest = new MD5("abc".ToCharArray(), 3).GetDigest();

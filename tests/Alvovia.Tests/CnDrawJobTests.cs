@@ -13,6 +13,7 @@ using Alvovia.CnDraw.Log;
 using Alvovia.CnDraw.Log.Appender;
 using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.CoReportsFile;
+using Alvovia.CxCommon.CoReportsFile.Binary.Writer;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -118,6 +119,30 @@ namespace Alvovia.Tests
             }
         }
 
+        /// <summary>
+        /// A text put on a grid of one-inch columns with EnableLpMode stays on it: moved to column
+        /// 3, it lands at 3 inches (4320000 in 1/1000 twip).
+        /// </summary>
+        [Fact]
+        public void TextOnAGridIsPlacedByItsColumn()
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.Unit = ConUnit.Mm100;
+                CnForm form = OpenForm(draw);
+                draw.StartJob(new CnFileOutJob(ConFileType.Binary, "CnDoc.rsi"));
+                CnText text = new CnText(2000, 3000, 5000, 1000, "升目");
+                text.EnableLpMode(2540, 500);
+                text.StartColumn = 3;
+                form.Draw(text);
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+
+                Assert.Equal(4320000, ReadBack(Path.Combine(dir, "CnDoc.rsi")).Single(t => t.Text == "升目").StartX);
+            }
+        }
+
         /// <summary>A logger with a file appender, set as the library's logger, writes the calls of a job to its file.</summary>
         [Fact]
         public void JobIsLoggedToAFile()
@@ -163,6 +188,46 @@ namespace Alvovia.Tests
                 {
                     Assert.Equal(2, tiff.GetFrameCount(FrameDimension.Page));
                 }
+            }
+        }
+
+        /// <summary>
+        /// A group on a layer is one object of the layer and of the form, however many members
+        /// it holds; a member's name finds its group.
+        /// </summary>
+        [Fact]
+        public void GroupIsListedOnceAndFoundByItsMembersNames()
+        {
+            CxFedObject fed = new CxFedObject(dir);
+            CxPage page = new CxPage();
+            page.PaperWidth = 11906000;
+            page.PaperLength = 16838000;
+            fed.PageList.Add(page);
+            CxLayer layer = new CxLayer();
+            layer.Name = "ステップベース";
+            page.LayerList.Add(layer);
+            CxGroup group = new CxGroup();
+            group.Name = "Group";
+            foreach (string name in new[] { "Member1", "Member2" })
+            {
+                CxLabel label = new CxLabel();
+                label.Name = name;
+                group.ObjectList.Add(label);
+            }
+            layer.ObjectList.Add(group);
+            using (BinaryWriter writer = new BinaryWriter(File.Create(Path.Combine(dir, "Grouped.cfx"))))
+            {
+                new WriteForm(writer, false).FedObjectWrite(fed);
+            }
+
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.FormPath = dir;
+                draw.WorkPath = dir;
+                CnForm form = CnForm.Open(draw, "Grouped.cfx");
+                Assert.Equal(1, form.CnObjects.Count);
+                Assert.Same(form.CnObjects["Group"], form.CnLayers["ステップベース"].CnObjects["Member2"]);
+                form.Close();
             }
         }
 

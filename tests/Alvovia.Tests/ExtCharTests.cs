@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using Alvovia.CxCommon.ExtChar;
 using Alvovia.CxCommon.Fed.Object;
+using Alvovia.CxCommon.Util.Zlib;
 using Xunit;
 
 namespace Alvovia.Tests
@@ -40,14 +41,43 @@ namespace Alvovia.Tests
             }
         }
 
+        [Fact]
+        public void GlyphOfACompressedExternalCharacterFileKeepsItsLength()
+        {
+            string path = Path.GetTempFileName();
+            try
+            {
+                var packed = new MemoryStream();
+                var zout = new ZOutputStream(packed, zlibConst.Z_DEFAULT_COMPRESSION);
+                zout.Write(new byte[] { 1, 2, 3 }, 0, 3);
+                zout.Close();
+                File.WriteAllBytes(path, ExtFile(0xE001, packed.ToArray(), ExtCharFile.FLAG_COMPRESS));
+                ExtCharManager job = new ExtCharManager();
+                Assert.True(job.ExtFileOpen(path));
+                job.SetFontList(null, null);
+                CxText text = new CxText();
+                text.Text = "\uE001";
+                job.CreateExtCharList(text);
+                job.ExtFileClose();
+
+                ExtCharManager document = new ExtCharManager();
+                document.BinaryRead(job.BinaryWrite());
+                Assert.Equal(new byte[] { 1, 2, 3 }, document.GetExtCharList.GetGlyph(0xE001, 0, "").Data);
+            }
+            finally
+            {
+                File.Delete(path);
+            }
+        }
+
         // External character file (big-endian): header, one code table under the empty tag with
         // one style table ("NOML") holding one code, and the glyph table.
-        private static byte[] ExtFile(uint code, byte[] data)
+        private static byte[] ExtFile(uint code, byte[] data, uint flags = 0)
         {
             MemoryStream ms = new MemoryStream();
             Action<uint> u4 = v => ms.Write(new[] { (byte)(v >> 24), (byte)(v >> 16), (byte)(v >> 8), (byte)v }, 0, 4);
             Action<string> tag = s => ms.Write(System.Text.Encoding.ASCII.GetBytes(s), 0, 4);
-            u4(1); u4(0);           // version, flags (not compressed)
+            u4(1); u4(flags << 24); // version, flags (first byte: compressed)
             u4(64);                 // glyph table
             u4(1); u4(0); u4(24);   // one table: empty tag, at 24
             tag("CODE"); u4((40u << 16) | 50u); u4(1);

@@ -273,5 +273,27 @@ namespace Alvovia.Tests
             Assert.Equal("form", text.Text);
             Assert.Same(work.PageList[0], layer.Page);
         }
+
+        [Fact]
+        public void GroupBoundsTakeInAMemberLeftOfAndAboveTheFirst()
+        {
+            CxGroup group = new CxGroup();
+            group.ObjectList.Add(Place(new CxRoundBox(), "right", 100, 100, 50, 50));
+            group.ObjectList.Add(Place(new CxRoundBox(), "left", 20, 40, 30, 30));
+
+            Assert.Equal(new Rectangle(20 * PX, 40 * PX, 130 * PX, 110 * PX), group.GetRectangle());
+        }
+
+        [Fact]
+        public void VerticalPolygonLineKeepsItsXWhenResized()
+        {
+            CxPolygon line = new CxPolygon();
+            line.AddPoint(new Point(100 * PX, 20 * PX));
+            line.AddPoint(new Point(100 * PX, 80 * PX));
+
+            line.SetRectangle(new Rectangle(120 * PX, 20 * PX, 0, 120 * PX));
+
+            Assert.Equal(new Rectangle(120 * PX, 20 * PX, 0, 120 * PX), line.GetRectangle());
+        }
     }
 }

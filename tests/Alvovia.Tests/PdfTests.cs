@@ -182,6 +182,28 @@ namespace Alvovia.Tests
             }
         }
 
+        /// <summary>Two forms overlapped into a PDF, the later one with an opaque layer, give one page with the later form's text.</summary>
+        [Fact]
+        public void OverlappedFormWithAnOpaqueLayerIsWrittenToPdf()
+        {
+            File.WriteAllText(Path.Combine(dir, "Opaque.cfx"), FORM.Replace("<Layer Name=\"帳票\">", "<Layer Name=\"帳票\"><TransparentAtPrint>False</TransparentAtPrint>"), Encoding.UTF8);
+            using (CnDraw draw = new CnDraw())
+            {
+                CnForm upper = OpenForm(draw), lower = CnForm.Open(draw, "Opaque.cfx");
+                ((CnTextField)upper.CnFields["Title"]).Text = "上段帳票";
+                ((CnTextField)lower.CnFields["Title"]).Text = "下段帳票";
+                draw.StartJob(new CnFileOutJob(ConFileType.Pdf, "Overlap.pdf"));
+                upper.OverlappedPrintOut(false);
+                lower.OverlappedPrintOut(true);
+                draw.EndJob();
+                upper.Close();
+                lower.Close();
+            }
+
+            int exit;
+            Assert.Contains("下段帳票", Run("pdftotext", Directory.GetFiles(dir, "Overlap*.pdf").Single() + " -", out exit));
+        }
+
         [Theory]
         [InlineData(-1)]
         [InlineData((int)EmPdfCrypto.Bit40)]
@@ -231,6 +253,57 @@ namespace Alvovia.Tests
                 Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-upw user " + file, out exit));
                 Assert.Matches(@"Encrypted:\s+yes", Run("pdfinfo", "-opw owner " + file, out exit));
             }
+        }
+
+        /// <summary>An RC4-encrypted PDF's title decrypts to UTF-16BE after its byte-order mark, as an unencrypted title is written.</summary>
+        [Fact]
+        public void EncryptedTitleIsBigEndianUnicode()
+        {
+            string file = Path.Combine(dir, "title.pdf"), qdf = Path.Combine(dir, "qdf.pdf");
+            var control = new PdfControl();
+            control.Title = "選定";
+            control.SecurityPassword = "owner";
+            control.OpenPassword = "user";
+            control.CryptoType = (int)EmPdfCrypto.Bit128;
+            control.Crypto = true;
+            control.Open(file, dir);
+            control.CryptoInit();
+            control.NewPage().SetPaperSize(11905512, 16837795);
+            control.OutputPage();
+            control.Close();
+
+            int exit;
+            Run("qpdf", "--password=user --decrypt --qdf " + file + " " + qdf, out exit);
+            Assert.Contains("/Title <feff90785b9a>", File.ReadAllText(qdf, Encoding.GetEncoding("iso-8859-1")));
+        }
+
+        /// <summary>A truecolour PNG that carries a suggested palette (PLTE) stays an RGB image in the PDF.</summary>
+        [Fact]
+        public void TruecolourPngWithAPaletteStaysRgb()
+        {
+            string png = Path.Combine(dir, "rgb.png"), file = Path.Combine(dir, "png.pdf");
+            using (var bitmap = new Bitmap(4, 4, System.Drawing.Imaging.PixelFormat.Format24bppRgb))
+            {
+                bitmap.SetPixel(1, 1, Color.Red);
+                bitmap.Save(png, System.Drawing.Imaging.ImageFormat.Png);
+            }
+            byte[] bytes = File.ReadAllBytes(png);
+            byte[] plte = { 0, 0, 0, 3, (byte)'P', (byte)'L', (byte)'T', (byte)'E', 255, 0, 0, 0x19, 0xe2, 0x09, 0x37 };   // one red entry and its CRC
+            File.WriteAllBytes(png, bytes.Take(33).Concat(plte).Concat(bytes.Skip(33)).ToArray());   // after the 8-byte signature and the 25-byte IHDR
+            var control = new PdfControl();
+            control.Unit = EmUnit.None;
+            control.Open(file, dir);
+            CPage page = control.NewPage();
+            page.SetPaperSize(11905512, 16837795);
+            PdfStream stream = page.NewStream();
+            stream.BeginDraw(false);
+            Assert.Equal(EmPdfError.NoError, stream.DrawImage(png, 1440000, 1440000, 1440000, 1440000));
+            stream.EndDraw();
+            control.OutputPage();
+            control.Close();
+
+            int exit;
+            Assert.Matches(@"\n\s*\d+\s+0\s+image\s+4\s+4\s+rgb\s+3\s+8 ", Run("pdfimages", "-list " + file, out exit));
         }
 
         [Theory]

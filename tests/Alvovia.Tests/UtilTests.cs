@@ -4,6 +4,7 @@ using System.Globalization;
 using System.IO;
 using System.Threading;
 using System.Windows.Forms;
+using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.PdfFile.Lib.Font;
 using Alvovia.CxCommon.Util;
 using Xunit;
@@ -114,6 +115,16 @@ namespace Alvovia.Tests
                     Assert.Equal(new Size(32, 32), cursor.Size);
                 }
             }
+        }
+
+        [Fact]
+        public void RoundingThatCarriesIntoTheIntegerPartFitsThePicture()
+        {
+            CxData data = new CxData();
+            data.Text = "9.996";
+            data.Format = "99.99";
+            data.Replace = "*";
+            Assert.Equal("10.00", new TextFormat(data).GetFormat());
         }
     }
 }

@@ -80,5 +80,22 @@ namespace Alvovia.Tests
                 Directory.Delete(dir, true);
             }
         }
+
+        // Whole-text search with case distinction off finds a text that differs from the word
+        // only in letter case.
+        [Fact]
+        public void FullMatchWithoutCaseDistinctionFindsTextInOtherCase()
+        {
+            Alvovia.CxCommon.Fed.Object.CxLabel text = new Alvovia.CxCommon.Fed.Object.CxLabel();
+            text.Text = "Motor";
+            SearchParameter parameter = new SearchParameter();
+            parameter.serchWord = "MOTOR";
+            parameter.matchFull = true;
+
+            System.Collections.ArrayList hits = text.Search(parameter);
+
+            Assert.NotNull(hits);
+            Assert.Single(hits);
+        }
     }
 }
