@@ -283,8 +283,7 @@ namespace Alvovia.CnDraw.Object {
 			int StartY = (int)(this.CenterY - this.RadiusY);
 			int Width = (int)(this.RadiusX * 2);
 			int Height = (int)(this.RadiusY * 2);
-			System.Drawing.Rectangle Work = new System.Drawing.Rectangle( StartX, StartY, Width, Height);
-			return Work;
+			return new System.Drawing.Rectangle( StartX, StartY, Width, Height);
 		}
 
 		/// <summary>

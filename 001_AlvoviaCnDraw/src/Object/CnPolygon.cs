@@ -397,8 +397,7 @@ namespace Alvovia.CnDraw.Object
         /// <returns>作成したオブジェクトを返す</returns>
         public static CnPolygon CreateRegularPolygon(ConFigureType figureType, int radius, Point center)
         {
-            CnPolygon ret = CreateRegularPolygon(figureType, radius, center.X, center.Y);
-            return ret;
+            return CreateRegularPolygon(figureType, radius, center.X, center.Y);
         }
 
         /// <summary>
