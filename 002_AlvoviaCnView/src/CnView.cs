@@ -999,7 +999,7 @@ namespace Alvovia.CnView
 				// The value is a bit mask: 1 for the main bar, 2 for the page bar, 4 for the scale
 				// bar. For example 5 shows the main and scale bars and hides the page bar. Values
 				// outside 0 to 7 are rejected.
-				if ( value < 0 || value > 7 )
+				if ( value < 0 || value > ALL_BARS )
 				{
 					ThrowError("Alvovia.CnView.Error.InvalIdShowToolBars");
 					return;
