@@ -116,7 +116,7 @@ namespace Alvovia.CnDraw {
                     PrintDocument tmpPrinter = new PrintDocument();
                     try {
                         defualtParinterName = tmpPrinter.PrinterSettings.PrinterName;
-                        activePrinter = cnPrinters.Item(defualtParinterName) as CnPrinter;
+                        activePrinter = cnPrinters.Item(defualtParinterName);
                     } catch {
                         defualtParinterName = string.Empty;
                     }
@@ -127,7 +127,7 @@ namespace Alvovia.CnDraw {
                 if (activePrinter == null) {
                     // Runs both when no printer is installed and when the default name is not in
                     // the list.
-                    activePrinter = cnPrinters[0] as CnPrinter;
+                    activePrinter = cnPrinters[0];
                 }
                 #endregion
                 CoReports.Logger.outLogFlg = true;
@@ -380,9 +380,9 @@ namespace Alvovia.CnDraw {
                 if (defualtParinterName != string.Empty) {
                     // Item returns null when the saved default printer has since disappeared from
                     // the list.
-                    activePrinter = cnPrinters.Item(defualtParinterName) as CnPrinter;                    
+                    activePrinter = cnPrinters.Item(defualtParinterName);                    
                 } else {
-                    activePrinter = cnPrinters[0] as CnPrinter;
+                    activePrinter = cnPrinters[0];
                 }
 
                 foreach (CnPrinter cnPr in cnPrinters) {

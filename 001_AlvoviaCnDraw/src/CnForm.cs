@@ -518,7 +518,7 @@ namespace Alvovia.CnDraw
                 hasFont = this.fontList.CreateCxFont(drawFont.Name);
                 // Unlike the name overload, this one always appends to the shared list without
                 // checking it, and does not add the font to the form's own list.
-                hasFont.FontNo = (long)((this.CnDraw.AddFontList.Count + 1) * -1);
+                hasFont.FontNo = (this.CnDraw.AddFontList.Count + 1) * -1;
                 this.CnDraw.AddFontList.Add(hasFont);
             }
             return hasFont.FontNo;

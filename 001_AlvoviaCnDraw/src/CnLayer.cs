@@ -311,9 +311,9 @@ namespace Alvovia.CnDraw
             // Only an object that is not yet attached to a layer is queued. It is cloned with an
             // empty name, so the converted print copy never changes the designed object, and it is
             // added to the print list of this layer.
-            if (((CxObject) cnObj.cxObject).Layer == null)
+            if (cnObj.cxObject.Layer == null)
             {
-                CxBaseClass obj = ((CxBaseClass) cnObj.cxObject).Clone ();
+                CxBaseClass obj = cnObj.cxObject.Clone ();
                 obj.Name = string.Empty;
                 DrawObjectSetting (cnObj, obj);
 
@@ -354,7 +354,7 @@ namespace Alvovia.CnDraw
                             {
                                 foreach (CnText cnT in cnText)
                                 {
-                                    PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnT.cxObject)).ObjectID, EmPropertyId.TextText, changeList);
+                                    PropertyControl.DeleteChangeIdData ((long) cnT.cxObject.ObjectID, EmPropertyId.TextText, changeList);
                                     ((CxText) (cnT.cxObject)).Text = string.Empty;
                                 }
                             }
@@ -362,22 +362,22 @@ namespace Alvovia.CnDraw
                         case EmObjectType.Text:                 // 文字列オブジェクト(依存フィールドクリア対象)
                         case EmObjectType.LabelField:             // 時刻オブジェクト  (依存フィールドクリア対象)
                         case EmObjectType.DataField:               // 定型文オブジェクト(依存フィールドクリア対象)
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.TextText, changeList);
+                            PropertyControl.DeleteChangeIdData ((long) cnObj.cxObject.ObjectID, EmPropertyId.TextText, changeList);
                             ((CxText) (cnObj.cxObject)).Text = string.Empty;
                             break;
                         case EmObjectType.Image:                // 依存フィールド画像　
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.ImageFileName, changeList);
+                            PropertyControl.DeleteChangeIdData ((long) cnObj.cxObject.ObjectID, EmPropertyId.ImageFileName, changeList);
                             ((CxImage) (cnObj.cxObject)).FileName = string.Empty;
                             break;
                         case EmObjectType.Barcode:              // 依存フィールドバーコード
                         case EmObjectType.BarcodeField:
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.BarInputData, changeList);
+                            PropertyControl.DeleteChangeIdData ((long) cnObj.cxObject.ObjectID, EmPropertyId.BarInputData, changeList);
                             ((CxBarcode) (cnObj.cxObject)).InputData = null;
                             ((CxBarcode) (cnObj.cxObject)).InputDataLength = 0;
                             break;
                         case EmObjectType.QR:                   // 依存フィールドＱＲコード
                         case EmObjectType.QRField:
-                            PropertyControl.DeleteChangeIdData ((long) ((CxBaseClass) (cnObj.cxObject)).ObjectID, EmPropertyId.BarInputData, changeList);
+                            PropertyControl.DeleteChangeIdData ((long) cnObj.cxObject.ObjectID, EmPropertyId.BarInputData, changeList);
                             ((CxQR) (cnObj.cxObject)).InputData = null;
                             ((CxQR) (cnObj.cxObject)).InputDataLength = 0;
                             break;
@@ -532,7 +532,7 @@ namespace Alvovia.CnDraw
             // Per-property logging is suppressed while the many ChangeProperty calls below run.
             CoReports.Logger.outLogFlg = false;
             UnitConv uConv = CnDraw.unitConvert;
-            EmUnit unitType = (EmUnit) EnumConv.EnumToUnit(Unit);
+            EmUnit unitType = EnumConv.EnumToUnit(Unit);
             long gridSpacingX = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridCpi);
             long gridSpacingY = (long) PropertyControl.GetProperty (cxLayer, EmPropertyId.LayerGridLpi);
 
@@ -553,10 +553,10 @@ namespace Alvovia.CnDraw
                     // read from cxLayer. Example: StartColumn 3 with a spacing of 120 stores 360.
                     // The spacing is read here without unit conversion, unlike the GridSpacingX
                     // property.
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn,  (long) (cnObjBox.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow,     (long) (cnObjBox.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth,   (long) (cnObjBox.NumColumns * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight,      (long) (cnObjBox.NumRows * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn,  cnObjBox.StartColumn * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow,     cnObjBox.StartRow * gridSpacingY);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth,   cnObjBox.NumColumns * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight,      cnObjBox.NumRows * gridSpacingY);
                 }
                 else
                 {
@@ -575,10 +575,10 @@ namespace Alvovia.CnDraw
                     {
                         cnLine.EnableLpMode (GridSpacingX, GridSpacingY);
                     }
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, (long) (cnLine.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, (long) (cnLine.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndColumn, (long) (cnLine.EndColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndRow, (long) (cnLine.EndRow * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, cnLine.StartColumn * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, cnLine.StartRow * gridSpacingY);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndColumn, cnLine.EndColumn * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectEndRow, cnLine.EndRow * gridSpacingY);
                 }
                 else
                 {
@@ -597,18 +597,18 @@ namespace Alvovia.CnDraw
                     {
                         cnObjText.EnableLpMode (GridSpacingX, GridSpacingY);
                     }
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, (long) (cnObjText.StartColumn * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, (long) (cnObjText.StartRow * gridSpacingY));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth, (long) (cnObjText.NumColumns * gridSpacingX));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight, (long) (cnObjText.NumRows * gridSpacingY));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumn, cnObjText.StartColumn * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRow, cnObjText.StartRow * gridSpacingY);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectColumnWidth, cnObjText.NumColumns * gridSpacingX);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.ObjectRowHeight, cnObjText.NumRows * gridSpacingY);
                     // In LP mode the font size follows the grid, not the object's own font fields.
                     // Half-width width and height are gridSpacing / 200 × 0.9, so a grid spacing
                     // of 400 gives 1.8; full-width width is twice that (3.6) while its height
                     // stays at 1.8.
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontHorz, (double) ((double) (gridSpacingX / 200.0 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontVert, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontHorz, (double) ((double) (gridSpacingX / 200.0 * 2 * FONT_SIZE_CHANGE_LP)));
-                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontVert, (double) ((double) (gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP)));
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontHorz, gridSpacingX / 200.0 * FONT_SIZE_CHANGE_LP);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextHanFontVert, gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontHorz, gridSpacingX / 200.0 * 2 * FONT_SIZE_CHANGE_LP);
+                    PropertyControl.ChangeProperty (obj, EmPropertyId.TextZenFontVert, gridSpacingY / 200.0 * FONT_SIZE_CHANGE_LP);
                 }
                 else
                 {

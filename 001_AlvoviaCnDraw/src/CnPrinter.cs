@@ -295,7 +295,7 @@ namespace Alvovia.CnDraw
                 if (cxPrinter.DummyPrinter)
                 {
                     // Without a real printer, the size is looked up by paper kind alone.
-                    paperSize = CxPrinter.CovPrinter.GetPaperSize(cxPrinter.GetPaperKind(), (PrinterSettings)null);
+                    paperSize = CxPrinter.CovPrinter.GetPaperSize(cxPrinter.GetPaperKind(), null);
                 }
                 else
                 {
@@ -416,7 +416,7 @@ namespace Alvovia.CnDraw
             ChangeProperty(EmPropertyId.PrinterPaperWidth, wkInsert);
             ChangeProperty(EmPropertyId.PrinterPaperSize, EnumConv.EnumToPaperSize(form.PaperSize));
             ChangeProperty(EmPropertyId.PrinterOrientation, form.Orientation);
-            ChangeProperty(EmPropertyId.PrinterPaperName, ((object)form.PaperSize).ToString());
+            ChangeProperty(EmPropertyId.PrinterPaperName, form.PaperSize.ToString());
             CoReports.WriteLogMethod(Logger.CONTROL, "", null);
         }
 

@@ -214,7 +214,7 @@ namespace Alvovia.CnDraw
             }
 
             // Flag 16 asks the document to output null fields as blanks; 0 leaves them out.
-            cnDocument.PrintOut(outForm, (long)(OutputNullBlank ? 16 : 0), pageBreak);
+            cnDocument.PrintOut(outForm, OutputNullBlank ? 16 : 0, pageBreak);
         }
         #endregion
     }

@@ -102,7 +102,7 @@ namespace Alvovia.CnView
 				{
 					CnView.ThrowError("Alvovia.CnView.IndexError");
 				}
-				return (CnPrinter)printers[index];
+				return printers[index];
 			}
 		}
 
@@ -121,7 +121,7 @@ namespace Alvovia.CnView
 				{
 					if (printer.PrinterName == name)
 					{
-						return (CnPrinter)printer;
+						return printer;
 					}
 				}
 				CnView.ThrowError("Alvovia.CnView.IndexError");
@@ -138,7 +138,7 @@ namespace Alvovia.CnView
 		public IEnumerator GetEnumerator()
 		{
 			// The enumerator is non-generic, so foreach yields object.
-			return (IEnumerator)printers.GetEnumerator();
+			return printers.GetEnumerator();
 		}
 
 		/// <summary>

@@ -314,7 +314,7 @@ namespace Alvovia.CnDraw.Document
             {
                 // The long is narrowed through Convert.ToInt32, so a value outside the int range
                 // raises an OverflowException instead of being stored.
-                pdfWriter.Control.Resolution = (long)(Convert.ToInt32(WriteLogger((object)value)));
+                pdfWriter.Control.Resolution = Convert.ToInt32(WriteLogger((object)value));
             }
         }
 
@@ -382,7 +382,7 @@ namespace Alvovia.CnDraw.Document
 			}
 			if(cmap != null && cmap != String.Empty)
 			{
-				this.cMaphashtable.Add(fontName, (string)cmap);
+				this.cMaphashtable.Add(fontName, cmap);
 			}
 		}
 		/// <summary>
@@ -568,7 +568,7 @@ namespace Alvovia.CnDraw.Document
 					// key; a key with no matching layer drops its objects.
 					foreach(CxLayer lay in fedObjectWork.PageList[0].LayerList)
 					{
-						if((int)lay.Index == index)
+						if(lay.Index == index)
 						{
                             foreach (CxObject fedObject in xObjList)
                             {

@@ -308,11 +308,11 @@ namespace Alvovia.CnDraw.Document
 					{
 						// Data objects go only into the first page's layer whose index matches;
 						// other pages get no data objects.
-						if (((CxBaseClass)layer).Index == index)
+						if (layer.Index == index)
 						{
 							foreach (CxObject copyObject in outObjectList)
 							{
-								layer.ObjectList.Add((CxObject)((CxBaseClass)copyObject).Clone());
+								layer.ObjectList.Add((CxObject)copyObject.Clone());
 							}
 							break;
 						}

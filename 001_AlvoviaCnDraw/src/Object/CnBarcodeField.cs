@@ -208,7 +208,7 @@ namespace Alvovia.CnDraw.Object
 			//浮動データの削除
 			PropertyControl.DeleteChangeIdData((long)this.cxObject.ObjectID, EmPropertyId.BarInputData, this.UpdateDataList);
 
-			((CxBar)(this.cxObject as CxBarcode)).InputData = null;
+			(this.cxObject as CxBarcode).InputData = null;
 		}
 
 		#endregion 公開メソッド

@@ -633,7 +633,7 @@ namespace Alvovia.CnDraw.Object
 			// The result is false only for a CxDataField with no merge. Any other kind of cell
 			// object reports true.
 			if ((cell.cxObject is CxDataField) &&
-				(((CxData)(cell.cxObject as CxDataField)).MergeObj == null))
+				((cell.cxObject as CxDataField).MergeObj == null))
 			{
 				return false;
 			}
@@ -675,12 +675,12 @@ namespace Alvovia.CnDraw.Object
 			CnText cell)
 		{
 			if ((cell.cxObject is CxDataField) &&
-				(((CxData)(cell.cxObject as CxDataField)).MergeObj != null))
+				((cell.cxObject as CxDataField).MergeObj != null))
 			{
 				// The origin is looked up by MergeObj's column and row in columns.
 				return columns[
-					((CxData)(cell.cxObject as CxDataField)).MergeObj.Column,
-					((CxData)(cell.cxObject as CxDataField)).MergeObj.Row];
+					(cell.cxObject as CxDataField).MergeObj.Column,
+					(cell.cxObject as CxDataField).MergeObj.Row];
 			}
 			// A cell that is not merged is its own origin.
 			return cell;

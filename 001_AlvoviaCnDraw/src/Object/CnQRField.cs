@@ -529,7 +529,7 @@ namespace Alvovia.CnDraw.Object
             // The pending DATA change is dropped and the object's input bytes are reset to null.
             PropertyControl.DeleteChangeIdData((long)cxObject.ObjectID, EmPropertyId.BarInputData, UpdateDataList);
 
-            ((CxBar)(cxObject as CxQR)).InputData = null;
+            (cxObject as CxQR).InputData = null;
         }
 
 
