@@ -1,4 +1,0 @@
-Partial Class frmOMS1S14
-    Inherits BaseForm
-
-End Class
