@@ -491,7 +491,7 @@ Public Class CCalc
     Try
       ' rpm × dblNum(7) / 60 undoes the / dblNum(7) × 60 in CalcOMS1M07RotationSpeedAcceleration,
       ' and the result is then scaled by adecPrice.
-      Return CDec(CDec(decRotationSpeed) * G_OMS1S01_Param.dblNum(7) / 60 * adecPrice)
+      Return CDec(decRotationSpeed * G_OMS1S01_Param.dblNum(7) / 60 * adecPrice)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -524,7 +524,7 @@ Public Class CCalc
   Public Function CalcOMS1M07MoveSpeedRunningSelf(ByVal decRotationSpeed As Decimal) As Decimal
     Try
       ' Same as CalcOMS1M07MoveSpeedRunning, with dblNum(1) in place of adecPrice.
-      Return CDec(CDec(decRotationSpeed) * G_OMS1S01_Param.dblNum(7) / 60 * G_OMS1S01_Param.dblNum(1))
+      Return CDec(decRotationSpeed * G_OMS1S01_Param.dblNum(7) / 60 * G_OMS1S01_Param.dblNum(1))
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -545,7 +545,7 @@ Public Class CCalc
       ' × 60 = 120. CalcOMS1M07RotationSpeedSelf uses the same formula without this check.
       If G_OMS1S01_Param.dblNum(7) = 0 Then Return CDec(0)
 
-      Return CDec((CDec(adecMoveSpeed) / G_OMS1S01_Param.dblNum(7)) * 60)
+      Return CDec((adecMoveSpeed / G_OMS1S01_Param.dblNum(7)) * 60)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -560,7 +560,7 @@ Public Class CCalc
   ''' <remarks></remarks>
   Public Function CalcOMS1M07RotationSpeedSelf(ByVal adecMoveSpeed As Decimal) As Decimal
     Try
-      Return CDec(CDec(adecMoveSpeed) / G_OMS1S01_Param.dblNum(7) * 60)
+      Return CDec(adecMoveSpeed / G_OMS1S01_Param.dblNum(7) * 60)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex

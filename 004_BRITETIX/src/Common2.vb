@@ -162,7 +162,7 @@ Module Common2
                         '前回ギア減速比が設定されていない場合は計算しない
                         If sngTotalInertia <> 0 Then
                             ' 慣性計算を行う
-                            sngTotal += CType(CType(recOther_InertiaTmp.recOtherInertia(intCnt).strInertiaRslt, Decimal), Decimal) / (CType(sngTotalInertia, Decimal) ^ 2)
+                            sngTotal += CType(recOther_InertiaTmp.recOtherInertia(intCnt).strInertiaRslt, Decimal) / (sngTotalInertia ^ 2)
                         End If
                     End If
                 End If

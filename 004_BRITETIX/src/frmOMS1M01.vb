@@ -185,7 +185,7 @@ Public Class frmOMS1M01
                     .strDispName = CType(arrBtn(intCnt), REC_BTN).strDispName
 
                     If (.strImageName.Trim.Equals(String.Empty)) = False Then
-                        intPos = .strImageName.LastIndexOf(CStr("_"))
+                        intPos = .strImageName.LastIndexOf("_")
                         strBtn = .strImageName.Substring(intPos + 1, 1)
                         ' The character after the last underscore in an image name is a single
                         ' digit giving the button's position in the TabIndex-sorted m_btnCtrl, so

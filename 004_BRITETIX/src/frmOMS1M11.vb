@@ -1396,14 +1396,14 @@ Public Class frmOMS1M11
             If abErrChk Then
                 ' The upper limit is checked only in strict mode; the live display shows a result
                 ' of any size.
-                If (CDec(fltLoadValue)) > 99999.999 Then
+                If fltLoadValue > 99999.999 Then
                     'エラー　限度値オーバーの時
                     Return False
                 End If
             End If
             ' The unrounded value is kept in G_dblLoadValue and the rounded one in G_LoadValue.
             ' The zero tests in btnNext_Click use the rounded one.
-            G_dblLoadValue = CDec(fltLoadValue)
+            G_dblLoadValue = fltLoadValue
             G_LoadValue = objCalc.CalcRound(fltLoadValue, 3)
 
             Return True
@@ -1527,13 +1527,13 @@ Public Class frmOMS1M11
 
             ' 限度値チェック
             If abErrChk Then
-                If (CDec(fltLoadInertia)) > 999999999.999 Then
+                If fltLoadInertia > 999999999.999 Then
                     'エラー　限度値オーバーの時
                     Return False
                 End If
 
             End If
-            G_dblInertiaValue = CDec(fltLoadInertia)
+            G_dblInertiaValue = fltLoadInertia
             G_InertiaValue = objCalc.CalcRound(fltLoadInertia, 3)
             Return True
         Catch ex As Exception

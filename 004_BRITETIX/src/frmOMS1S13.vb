@@ -1610,7 +1610,7 @@ Public Class frmOMS1S13
 
             ' The limit fits the nine integer digits of the display format below. A larger value
             ' is rejected and its inputs are marked.
-            If CDec(m_decInertia) > 999999999.999 Then
+            If m_decInertia > 999999999.999 Then
                 '警告メッセージ '　計算された入力値は大きすぎます
                 Call Library.MsgBox("ERR_R0086", ProgramNm)
                 Call ErrInertiaColor()
