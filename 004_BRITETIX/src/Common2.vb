@@ -168,7 +168,7 @@ Module Common2
                 End If
                 intCnt += 1
 
-            Loop While intCnt <= 4
+            Loop While intCnt <= OTHER_INERTIA_NUM
 
             '且つ、総合計に計算結果のセット
             If sngTotal = 0 Then

@@ -446,7 +446,7 @@ Public Class frmOMS1S05
                     ' 5 × 3 + 1 = 16 blank fields: three for each of five entries, plus one for
                     ' the total. The filled branch writes recOtherInertia.Length × 3 + 1 fields,
                     ' so the counts agree only when that array has five entries.
-                    For i = 0 To 4
+                    For i = 0 To OTHER_INERTIA_NUM
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
@@ -467,7 +467,7 @@ Public Class frmOMS1S05
                     ' 5 × 11 = 55 blank fields. The filled branch writes 11 fields per entry of
                     ' alCy, set or not, so the two branches agree only when the list holds five
                     ' entries.
-                    For i = 0 To 4
+                    For i = 0 To INERTIA_NUM
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
@@ -512,7 +512,7 @@ Public Class frmOMS1S05
 
                 If alHC Is Nothing Then
                     ' 5 × 12 = 60 blank fields, twelve per hollow cylinder entry.
-                    For i = 0 To 4
+                    For i = 0 To INERTIA_NUM
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
@@ -560,7 +560,7 @@ Public Class frmOMS1S05
 
                 If alRe Is Nothing Then
                     ' 5 × 12 = 60 blank fields, twelve per prism entry.
-                    For i = 0 To 4
+                    For i = 0 To INERTIA_NUM
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
@@ -608,7 +608,7 @@ Public Class frmOMS1S05
 
                 If alLi Is Nothing Then
                     ' 5 × 4 = 20 blank fields, four per linear entry.
-                    For i = 0 To 4
+                    For i = 0 To INERTIA_NUM
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
                         .Append(String.Empty).Append(",")
