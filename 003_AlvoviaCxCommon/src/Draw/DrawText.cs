@@ -2207,7 +2207,7 @@ namespace Alvovia.CxCommon.Draw
                         PointF offset = new PointF(designScaleFactor, designScaleFactor);
 
                         PointF tesuto = PointF.Empty;
-                        PointF aaa = new PointF(1, 1);
+                        PointF embossOffset = new PointF(1, 1);
                         // When printing, the emboss offset is 15000 twips converted at the calc
                         // scale, with 1 pixel as the minimum. Otherwise the offset is always 1
                         // pixel.
@@ -2215,35 +2215,35 @@ namespace Alvovia.CxCommon.Draw
                         {
                             tesuto.X = 15000;
                             tesuto.Y = 15000;
-                            aaa.X = calc.TwipsToPixelX(tesuto.X);
-                            aaa.Y = calc.TwipsToPixelY(tesuto.Y);
+                            embossOffset.X = calc.TwipsToPixelX(tesuto.X);
+                            embossOffset.Y = calc.TwipsToPixelY(tesuto.Y);
                         }
-                        if (aaa.X < 1)
+                        if (embossOffset.X < 1)
                         {
-                            aaa.X = 1;
+                            embossOffset.X = 1;
                         }
 
-                        if (aaa.Y < 1)
+                        if (embossOffset.Y < 1)
                         {
-                            aaa.Y = 1;
+                            embossOffset.Y = 1;
                         }
                         // 設定されている角度によって、加減算方向を決定する
                         switch (beforeAngle)
                         {
                             case EmAngle.Angle90:
                                 offset.X = -offset.X;
-                                aaa.X = -aaa.X;
+                                embossOffset.X = -embossOffset.X;
 
                                 break;
                             case EmAngle.Angle180:
                                 offset.X = -offset.X;
-                                aaa.X = -aaa.X;
+                                embossOffset.X = -embossOffset.X;
                                 offset.Y = -offset.Y;
-                                aaa.Y = -aaa.Y;
+                                embossOffset.Y = -embossOffset.Y;
                                 break;
                             case EmAngle.Angle270:
                                 offset.Y = -offset.Y;
-                                aaa.Y = -aaa.Y;
+                                embossOffset.Y = -embossOffset.Y;
                                 break;
                         }
 
@@ -2261,25 +2261,25 @@ namespace Alvovia.CxCommon.Draw
                                 float X, Y;
                                 if (this.cxText.Effects == EmTextEffects.Emboss)
                                 {
-                                    X = drawWord.x + (float)(aaa.X);
-                                    Y = drawWord.y + (float)(aaa.Y);
+                                    X = drawWord.x + (float)(embossOffset.X);
+                                    Y = drawWord.y + (float)(embossOffset.Y);
                                 }
                                 else
                                 {
-                                    X = drawWord.x - (float)(aaa.X);
-                                    Y = drawWord.y - (float)(aaa.Y);
+                                    X = drawWord.x - (float)(embossOffset.X);
+                                    Y = drawWord.y - (float)(embossOffset.Y);
                                 }
                                 this.SelectDrawString(drawWord, new SolidBrush(this.kageColor2), X, Y);
                     
                                 if (this.cxText.Effects == EmTextEffects.Emboss)
                                 {//反対に
-                                    X = drawWord.x - (float)(aaa.X);
-                                    Y = drawWord.y - (float)(aaa.Y);
+                                    X = drawWord.x - (float)(embossOffset.X);
+                                    Y = drawWord.y - (float)(embossOffset.Y);
                                 }
                                 else
                                 {
-                                    X = drawWord.x + (float)(aaa.X);
-                                    Y = drawWord.y + (float)(aaa.Y);
+                                    X = drawWord.x + (float)(embossOffset.X);
+                                    Y = drawWord.y + (float)(embossOffset.Y);
                                 } 
                                 if (searchFlg)
                                 {
