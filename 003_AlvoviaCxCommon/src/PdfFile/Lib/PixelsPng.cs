@@ -140,13 +140,13 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 base.bitsPerComponent = (uint) fileStream.ReadByte();
                 // Colour type: 0 gray, 2 RGB, 3 indexed, 4 gray+alpha, 6 RGB+alpha. The two bytes
                 // after it (compression and filter method) are skipped.
-                int num = fileStream.ReadByte();
+                int colorType = fileStream.ReadByte();
                 fileStream.ReadByte();
                 fileStream.ReadByte();
-                int num2 = fileStream.ReadByte();
+                int interlaceMethod = fileStream.ReadByte();
                 // Gray, with or without alpha, gives colorSpace 1. Everything else gives 2 until a
                 // PLTE chunk sets 0.
-                if ((num == 0) || (num == 4))
+                if ((colorType == 0) || (colorType == 4))
                 {
                     base.colorSpace = 1;
                 }
@@ -154,14 +154,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 {
                     base.colorSpace = 2;
                 }
-                if (((num == 4) || (num == 6)) && (subObjFlg && this.PngpngSeparat()))
+                if (((colorType == 4) || (colorType == 6)) && (subObjFlg && this.PngpngSeparat()))
                 {
                     return;
                 }
                 // Interlaced data cannot be passed straight to the Flate predictor. The image is
                 // re-saved through System.Drawing to a temporary PNG and read again, and that
                 // second pass does not come back here.
-                if (num2 != 0)
+                if (interlaceMethod != 0)
                 {
                     Bitmap bitmap = new Bitmap(this.imageFileName);
                     this.tempFileName = base.control.WorkFile.GetTemporaryFileName();
@@ -178,18 +178,18 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                     MemoryStream stream = null;
                     while (fileStream.Position < fileStream.Length)
                     {
-                        int num3 = this.ReadInt(fileStream);
-                        string str = this.ReadString(fileStream, 4);
+                        int chunkLength = this.ReadInt(fileStream);
+                        string chunkType = this.ReadString(fileStream, 4);
                         // A negative length, or one larger than the bytes left in the file, would
                         // make the skips and reads below go outside the file, so reading stops
                         // with an error.
-                        if ((num3 < 0) || (num3 > (fileStream.Length - fileStream.Position)))
+                        if ((chunkLength < 0) || (chunkLength > (fileStream.Length - fileStream.Position)))
                         {
                             throw new InvalidDataException("Invalid PNG chunk length.");
                         }
                         // On IEND the concatenated IDAT data becomes pixels. pixels stays null
                         // when readData was false or there was no IDAT.
-                        if ("IEND".Equals(str))
+                        if ("IEND".Equals(chunkType))
                         {
                             if (stream != null)
                             {
@@ -203,35 +203,35 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                             }
                             break;
                         }
-                        if ("gAMA".Equals(str))
+                        if ("gAMA".Equals(chunkType))
                         {
                             this.ReadInt(fileStream);
                         }
-                        else if ("PLTE".Equals(str) && (num == 3))
+                        else if ("PLTE".Equals(chunkType) && (colorType == 3))
                         {
-                            int num4;
+                            int paletteIndex;
                             // Three bytes per entry, so a 768-byte PLTE gives 256 entries. Any
                             // bytes left over are covered by the final Position skip.
-                            this.palette = new int[num3/3];
-                            for (num4 = 0; num4 < this.palette.Length; num4++)
+                            this.palette = new int[chunkLength/3];
+                            for (paletteIndex = 0; paletteIndex < this.palette.Length; paletteIndex++)
                             {
-                                int num5 = (fileStream.ReadByte() & 0xff) << 0x10;
-                                int num6 = (fileStream.ReadByte() & 0xff) << 8;
-                                int num7 = fileStream.ReadByte() & 0xff;
-                                this.palette[num4] = num5 + num6 + num7;
+                                int red = (fileStream.ReadByte() & 0xff) << 0x10;
+                                int green = (fileStream.ReadByte() & 0xff) << 8;
+                                int blue = fileStream.ReadByte() & 0xff;
+                                this.palette[paletteIndex] = red + green + blue;
                             }
                             base.colorSpace = 0;
                         }
-                        else if ("tRNS".Equals(str))
+                        else if ("tRNS".Equals(chunkType))
                         {
                             // A 16-bit colour key goes to the soft-mask path instead of /Mask.
                             if ((base.bitsPerComponent == 0x10) && this.PngpngSeparat())
                             {
                                 return;
                             }
-                            buffer = new byte[num3];
-                            fileStream.Read(buffer, 0, num3);
-                            if (num == 3)
+                            buffer = new byte[chunkLength];
+                            fileStream.Read(buffer, 0, chunkLength);
+                            if (colorType == 3)
                             {
                                 // Indexed images keep a /Mask only when every tRNS alpha is 0. Any
                                 // partial or full alpha value sends the image to the separator.
@@ -248,14 +248,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                                 this.trans = buffer;
                             }
                         }
-                        else if ("IDAT".Equals(str))
+                        else if ("IDAT".Equals(chunkType))
                         {
                             if (readData)
                             {
                                 // IDAT chunks are joined in file order. Together they form one
                                 // zlib stream.
-                                buffer = new byte[num3];
-                                fileStream.Read(buffer, 0, num3);
+                                buffer = new byte[chunkLength];
+                                fileStream.Read(buffer, 0, chunkLength);
                                 if (stream == null)
                                 {
                                     stream = new MemoryStream();
@@ -264,12 +264,12 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                             }
                             else
                             {
-                                fileStream.Position += num3;
+                                fileStream.Position += chunkLength;
                             }
                         }
                         else
                         {
-                            fileStream.Position += num3;
+                            fileStream.Position += chunkLength;
                         }
                         // Skips the chunk CRC.
                         this.ReadInt(fileStream);
