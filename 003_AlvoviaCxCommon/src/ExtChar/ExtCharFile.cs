@@ -305,7 +305,7 @@ namespace Alvovia.CxCommon.ExtChar
 				if (0 == code)
 				{
 					// Code 0 returns a fixed glyph without touching the file.
-					return new Glyph((uint)0x3, 3000, 3000, null);
+					return new Glyph(Glyph.FORMAT_BEZIER, Glyph.DEFAULT_FONT_SIZE, Glyph.DEFAULT_FONT_SIZE, null);
 				}
 
 				if (0 == codeTableList.Count)
