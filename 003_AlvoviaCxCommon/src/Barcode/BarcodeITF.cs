@@ -1,5 +1,7 @@
 using System;
 
+using Alvovia.CxCommon.Fed.Object;
+
 namespace Alvovia.CxCommon.Barcode
 {
 
@@ -77,7 +79,7 @@ namespace Alvovia.CxCommon.Barcode
 			}
 			// Thirty digits plus a possible check digit stay well inside the 200-slot bar buffers
 			// and the 34-char output buffer.
-			if (yazinnbuf.Length > 30)
+			if (yazinnbuf.Length > CxBarcode.BARCODEITF_MAXCHARS)
 			{
 				return - 1L; /* barcode length over error 
 																					(No.36) */
