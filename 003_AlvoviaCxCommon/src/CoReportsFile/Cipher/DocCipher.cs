@@ -150,10 +150,10 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 		}
 
 
-		protected uint cryptoIdentify448	= 0x63726570;
-		protected uint cryptoIdentify56	= 0x63726571;
-		protected uint cryptoIdentify448J	= 0x63726572;
-		protected uint cryptoIdentify56J	= 0x63726573;
+		protected uint cryptoIdentify448	= CRYPTO_IDENTIFY_448;
+		protected uint cryptoIdentify56	= CRYPTO_IDENTIFY_56;
+		protected uint cryptoIdentify448J	= CRYPTO_IDENTIFY_448J;
+		protected uint cryptoIdentify56J	= CRYPTO_IDENTIFY_56J;
 
 		protected string passwordCheck	= PASSWORD_CHECK;
 	
