@@ -308,7 +308,7 @@ namespace Alvovia.CxCommon.Barcode
 			// own outText when one was supplied.
 			info.outText = cptr2;
 
-			return (long)barNo;
+			return barNo;
 		}
 
 	}

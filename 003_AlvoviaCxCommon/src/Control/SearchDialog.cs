@@ -275,7 +275,7 @@ namespace Alvovia.CxCommon.Control
 				return true;
 			}
 			// 画面が同一ページか判定
-			SearchData data = (SearchData)wordSearch.SearchDataList[index];
+			SearchData data = wordSearch.SearchDataList[index];
 			if(viewCtl.ViewIndex != data.PageNo)
 			{
 				return true;
@@ -324,7 +324,7 @@ namespace Alvovia.CxCommon.Control
 				index = wordSearch.SearchDataList.Count - 1;
 				while(index >= 0)
 				{
-					data = (SearchData)wordSearch.SearchDataList[index];
+					data = wordSearch.SearchDataList[index];
 					if(tabControl == null || tabControl.SelectedIndex == data.ViewIndex)
 					{
 						if(viewCtl.ViewIndex >= data.PageNo)
@@ -343,14 +343,14 @@ namespace Alvovia.CxCommon.Control
 				return;
 			}
 
-			data = (SearchData)wordSearch.SearchDataList[--index];
+			data = wordSearch.SearchDataList[--index];
 			// After switching tabs the search runs again, and the hit is read at the same index,
 			// since the new list lines up with the old one.
 			if(viewSearchAll.Checked == true && tabControl.SelectedIndex != data.ViewIndex)
 			{
 				tabControl.SelectedIndex = data.ViewIndex;
 				StartSearch();
-				data = (SearchData)wordSearch.SearchDataList[index];
+				data = wordSearch.SearchDataList[index];
 				Form form = GetParentForm(tabControl);
 				viewCtl = (ViewControl)form.ActiveMdiChild.Controls[0];
 			}
@@ -405,7 +405,7 @@ namespace Alvovia.CxCommon.Control
 				index = 0;
 				for(int i = 0 ; i < wordSearch.SearchDataList.Count ; i ++)
 				{
-					data = (SearchData)wordSearch.SearchDataList[i];
+					data = wordSearch.SearchDataList[i];
 					if(tabControl == null || tabControl.SelectedIndex == data.ViewIndex)
 					{
 						if(viewCtl.ViewIndex <= data.PageNo)
@@ -424,12 +424,12 @@ namespace Alvovia.CxCommon.Control
 				NothingFindData();
 				return;
 			}
-			data = (SearchData)wordSearch.SearchDataList[++index];
+			data = wordSearch.SearchDataList[++index];
 			if(viewSearchAll.Checked == true && tabControl.SelectedIndex != data.ViewIndex)
 			{
 				tabControl.SelectedIndex = data.ViewIndex;
 				StartSearch();
-				data = (SearchData)wordSearch.SearchDataList[index];
+				data = wordSearch.SearchDataList[index];
 				Form form = GetParentForm(tabControl);
 				viewCtl = (ViewControl)form.ActiveMdiChild.Controls[0];
 			}
@@ -535,7 +535,7 @@ namespace Alvovia.CxCommon.Control
 				{
 					// Leaves the highlight on the current hit when a step runs past either end of
 					// the list.
-					viewCtl.SearchData = (SearchData)wordSearch.SearchDataList[index];
+					viewCtl.SearchData = wordSearch.SearchDataList[index];
 				}
 				viewCtl.Refresh();
 			}

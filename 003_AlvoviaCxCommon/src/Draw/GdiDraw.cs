@@ -723,7 +723,7 @@ namespace Alvovia.CxCommon.Draw
 
             if(index > -1)
             {
-                CxLayer layer = (CxLayer)page.LayerList[index];
+                CxLayer layer = page.LayerList[index];
                 // The base layer's back color fills the page only when that layer is opaque in the
                 // current mode, design or print.
                 if( (desing && !layer.TransparentAtDesign) || (!desing && !layer.TransparentAtPrint))
@@ -806,7 +806,7 @@ namespace Alvovia.CxCommon.Draw
             // visible layers keep extending the range downward.
             for(int i=page.LayerList.Count-1;i>=0;i--)
             {
-                CxLayer layer = (CxLayer)page.LayerList[i];
+                CxLayer layer = page.LayerList[i];
                 if(desing)
                 {
 

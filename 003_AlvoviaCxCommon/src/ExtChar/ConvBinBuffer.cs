@@ -129,7 +129,7 @@ namespace Alvovia.CxCommon.ExtChar
 			{
 				// Values are read in machine byte order, which is little-endian on Windows, with
 				// no bounds check before the call.
-				ret = BitConverter.ToInt64(binaryData, (int)position);
+				ret = BitConverter.ToInt64(binaryData, position);
 				position += SIZEOF_LONG;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -149,7 +149,7 @@ namespace Alvovia.CxCommon.ExtChar
 			int ret = 0;
 			try
 			{
-				ret = BitConverter.ToInt32(binaryData, (int)position);
+				ret = BitConverter.ToInt32(binaryData, position);
 				position += SIZEOF_INT;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -167,7 +167,7 @@ namespace Alvovia.CxCommon.ExtChar
 			short ret = 0;
 			try
 			{
-				ret = BitConverter.ToInt16(binaryData, (int)position);
+				ret = BitConverter.ToInt16(binaryData, position);
 				position += SIZEOF_SHORT;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -185,7 +185,7 @@ namespace Alvovia.CxCommon.ExtChar
 			ulong ret = 0;
 			try
 			{
-				ret = BitConverter.ToUInt64(binaryData, (int)position);
+				ret = BitConverter.ToUInt64(binaryData, position);
 				position += SIZEOF_LONG;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -203,7 +203,7 @@ namespace Alvovia.CxCommon.ExtChar
 			uint ret = 0;
 			try
 			{
-				ret = BitConverter.ToUInt32(binaryData, (int)position);
+				ret = BitConverter.ToUInt32(binaryData, position);
 				position += SIZEOF_INT;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -221,7 +221,7 @@ namespace Alvovia.CxCommon.ExtChar
 			ushort ret = 0;
 			try
 			{
-				ret = BitConverter.ToUInt16(binaryData, (int)position);
+				ret = BitConverter.ToUInt16(binaryData, position);
 				position += SIZEOF_SHORT;
 			}
 			catch(ArgumentOutOfRangeException)
@@ -238,7 +238,7 @@ namespace Alvovia.CxCommon.ExtChar
 		public byte[] ReadBytes(int length)
 		{
 			byte[] ret;
-			ret = this.GetBytes((int)position, length);
+			ret = this.GetBytes(position, length);
 			return ret;
 		}
 

@@ -394,7 +394,7 @@ namespace Alvovia.CxCommon.ExtChar
 				byte[]	glphData	= NumericReadBytes(dataLength);
 
 				// 返回字形
-				return new Glyph((uint)glyphCode,
+				return new Glyph(glyphCode,
 					(int)width,
 					(int)height,
 					(isCompressed) ? inflate(glphData) : glphData);

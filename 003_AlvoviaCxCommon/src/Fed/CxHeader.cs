@@ -155,7 +155,7 @@ namespace Alvovia.CxCommon.Fed
 		{
 			int get;
 
-			switch((EmPropertyId)propertyId)
+			switch(propertyId)
 			{
 			case EmPropertyId.FormSubTitle:			// 副題
 				ChangeData.ChangeSub(ref before,propertyId,ref subTitle,data);
@@ -226,7 +226,7 @@ namespace Alvovia.CxCommon.Fed
 		/// </summary>
 		public override bool GetProperty(EmPropertyId propertyId,ref object data)
 		{
-			switch((EmPropertyId)propertyId)
+			switch(propertyId)
 			{
 			case EmPropertyId.FormSubTitle:			// 副題
 				data = subTitle;

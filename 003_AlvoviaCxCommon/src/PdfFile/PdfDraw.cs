@@ -22,7 +22,7 @@ namespace Alvovia.CxCommon.PdfFile {
     private const double POINT_ONE = 20000d;
     private const int POLY_SPLINE_HOKAN = 20;
 
-    private int scale = (int)100;
+    private int scale = 100;
     private CxFedObject fedObject = null;
     private PdfStream stream = null;
     private CPage cPage = null;
@@ -879,7 +879,7 @@ namespace Alvovia.CxCommon.PdfFile {
                             (double)(obj.PointArray[1].X - obj.PointArray[0].X),
                             (double)(obj.PointArray[1].Y - obj.PointArray[0].Y)))
                         + 9000;
-                    stream.DrawCircle(lBaseStPos.X, lBaseStPos.Y, lRightEdPos.X, lRightEdPos.Y, (int)baseAngle);
+                    stream.DrawCircle(lBaseStPos.X, lBaseStPos.Y, lRightEdPos.X, lRightEdPos.Y, baseAngle);
                     break;
                 }
             }
@@ -957,7 +957,7 @@ namespace Alvovia.CxCommon.PdfFile {
                             (double)(obj.PointArray[1].X - obj.PointArray[0].X),
                             (double)(obj.PointArray[1].Y - obj.PointArray[0].Y)))
                         + 9000;
-                    stream.DrawCircle(lBaseStPos.X, lBaseStPos.Y, lRightEdPos.X, lRightEdPos.Y, (int)baseAngle);
+                    stream.DrawCircle(lBaseStPos.X, lBaseStPos.Y, lRightEdPos.X, lRightEdPos.Y, baseAngle);
                     break;
                 }
         }

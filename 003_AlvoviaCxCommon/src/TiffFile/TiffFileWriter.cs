@@ -1200,7 +1200,7 @@ namespace Alvovia.CxCommon.TiffFile
 
             // newBit最終インデックス
             // 1バイトに8画素を格納する
-            int newLastIndex = (int)(iWidth / 8);
+            int newLastIndex = iWidth / 8;
 
             // 2値化処理ループ
             for (int i = 0; i < iHeight; i += iRowBuffer)

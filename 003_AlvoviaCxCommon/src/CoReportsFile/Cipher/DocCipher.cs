@@ -445,7 +445,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 				//ファイル終了処理
 
 				// バッファに終了処理を加える
-				int nRem = (int)( (uint)BLOCK_BYTE - ( uiInSize % (uint)BLOCK_BYTE ) );
+				int nRem = (int)( BLOCK_BYTE - ( uiInSize % BLOCK_BYTE ) );
 				if( nRem == 0 )
 				{
 					nRem = (int)BLOCK_BYTE;

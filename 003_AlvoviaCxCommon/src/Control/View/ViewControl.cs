@@ -648,8 +648,8 @@ namespace Alvovia.CxCommon.Control.View
 				if (cxFedObj.PrinterList[0].PaperWidth != 0 && cxFedObj.PrinterList[0].PaperLength != 0)
 				{
 					cxFedObj.PageList[0].Orientation = cxFedObj.PrinterList[0].Orientation;
-					cxFedObj.PageList[0].PaperWidth = (long)conv.GetUnitToTwips(cxFedObj.PrinterList[0].PaperWidth, EmUnit.Mm10);
-					cxFedObj.PageList[0].PaperLength = (long)conv.GetUnitToTwips(cxFedObj.PrinterList[0].PaperLength, EmUnit.Mm10);
+					cxFedObj.PageList[0].PaperWidth = conv.GetUnitToTwips(cxFedObj.PrinterList[0].PaperWidth, EmUnit.Mm10);
+					cxFedObj.PageList[0].PaperLength = conv.GetUnitToTwips(cxFedObj.PrinterList[0].PaperLength, EmUnit.Mm10);
 				}
 			}
 			else
@@ -1523,7 +1523,7 @@ namespace Alvovia.CxCommon.Control.View
 				int one_shift_move = 10;
 
 				//キーデータをキーと修飾に漉す
-				Keys keyCode = (Keys)(keyData & Keys.KeyCode);
+				Keys keyCode = keyData & Keys.KeyCode;
 
 				if ((keyData & Keys.Shift) == Keys.Shift && keyCode == Keys.Right)
 				{

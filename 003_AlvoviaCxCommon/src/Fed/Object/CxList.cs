@@ -179,7 +179,7 @@ namespace Alvovia.CxCommon.Fed.Object
 			{
 				// With no source, cell (0,0) acts as the template, so it must exist before other
 				// cells are added that way.
-				listData = (CxDataField)orgData;
+				listData = orgData;
 			}
 			else
 			{

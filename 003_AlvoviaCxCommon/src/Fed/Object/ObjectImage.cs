@@ -720,25 +720,25 @@ public class CxImage :CxBox
 			data = fileName;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageIsField:
-			data = (int)isField;
+			data = isField;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageEmbed:
-			data = (bool)embed;
+			data = embed;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageType:
-			data = (EmImageType)imageType;
+			data = imageType;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageWidth:
-			data = (long)imageWidth;
+			data = imageWidth;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageImageHeight:
-			data = (long)imageHeight;
+			data = imageHeight;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageKeepRatio:
-			data = (bool)keepRatio;
+			data = keepRatio;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageDataSize:
-			data = (ulong)dataSize;
+			data = dataSize;
 			break;
 		case Alvovia.CxCommon.Change.EmPropertyId.ImageTempFile:
 			data = tempFile;

@@ -846,7 +846,7 @@ namespace Alvovia.CxCommon.Fed.Printer
 				// tenths of a millimetre. For example, 827 hundredths of an inch is 8.27 in, about
 				// 210 mm, which gives 2100.
 				paperWidth = 
-					(long)covPrinter.UnitConvert.GetUnitToUnit(EmUnit.Mm10 ,(long)paper.Width ,EmUnit.Inch100 ,true);
+					covPrinter.UnitConvert.GetUnitToUnit(EmUnit.Mm10 ,(long)paper.Width ,EmUnit.Inch100 ,true);
 
 				defaultPrinter.paperWidth = this.paperWidth;
 				defaultPrinter.endPaperWidth = true;
@@ -857,7 +857,7 @@ namespace Alvovia.CxCommon.Fed.Printer
 			if(!endPaperLength)
 			{
 				paperLength =
-					(long)covPrinter.UnitConvert.GetUnitToUnit(EmUnit.Mm10 ,(long)paper.Height ,EmUnit.Inch100 ,true);
+					covPrinter.UnitConvert.GetUnitToUnit(EmUnit.Mm10 ,(long)paper.Height ,EmUnit.Inch100 ,true);
 				
 				defaultPrinter.paperLength = this.paperLength;
 				defaultPrinter.endPaperLength = true;

@@ -91,8 +91,8 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 object[] arg = new object[8];
                 arg[0] = wmsk;
                 arg[1] = hmsk;
-                arg[2] = (int)96;
-                arg[3] = (int)96;
+                arg[2] = 96;
+                arg[3] = 96;
                 arg[4] = objPixelFormats;
                 arg[5] = obj;
                 arg[6] = imgalpha;

@@ -24,7 +24,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 			readSize += 4;
 			// The file is big-endian, so the little-endian Int32 from BinaryReader has its bytes
 			// swapped.
-			return BinaryCommon.SWAP_ENDIAN_LONG((int)reader.ReadInt32());
+			return BinaryCommon.SWAP_ENDIAN_LONG(reader.ReadInt32());
 		}
 
 		/// <summary>
@@ -34,7 +34,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Reader
 		public int NumericReadShort()
 		{
 			readSize += 2;
-			return BinaryCommon.SWAP_ENDIAN_SHORT((short)reader.ReadInt16());
+			return BinaryCommon.SWAP_ENDIAN_SHORT(reader.ReadInt16());
 		}
 
 

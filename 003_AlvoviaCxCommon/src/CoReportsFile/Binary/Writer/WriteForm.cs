@@ -173,7 +173,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             StringWrite( fedObject.Header.Kinsoku ) ;
 
             // EXTEND_PAPER
-            NumericWriteUint( ( int )BinaryCommon.GetBinaryPaperSize( ( EmPaperSize )cxPage.PaperNo ) ) ;
+            NumericWriteUint( BinaryCommon.GetBinaryPaperSize( ( EmPaperSize )cxPage.PaperNo ) ) ;
 
             // ZERO FILL
             NumericWriteUint( 2 );
@@ -1234,10 +1234,10 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             NumericWriteUint( CRLINE_OBJECT_VERSION_BIN ) ;
 
             // WIDTH
-            NumericWriteUint( ( int )cxPolygon.PointArray[ 1 ].X ) ;
+            NumericWriteUint( cxPolygon.PointArray[ 1 ].X ) ;
 
             // HEIGHT
-            NumericWriteUint( ( int )cxPolygon.PointArray[ 1 ].Y ) ;
+            NumericWriteUint( cxPolygon.PointArray[ 1 ].Y ) ;
 
             // START_ARROW_STYLE
             NumericWriteUint( ( int )cxPolygon.StartArrowStyle ) ;
@@ -1801,7 +1801,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             nObjectSize += GetNumericUintSize() ;
 
             // 入力データ
-            nObjectSize += ( int )cxBarcodeField.InputDataLength ;
+            nObjectSize += cxBarcodeField.InputDataLength ;
 
             // ダミーデータ
             if( this.documentOutput )
@@ -1878,7 +1878,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             NumericWriteUint( ( int )cxQRField.Mask ) ;
 
             // VERSION
-            NumericWriteUint( ( int )cxQRField.Version ) ;
+            NumericWriteUint( cxQRField.Version ) ;
 
             // INPUT_DATA
             NumericWriteUint( cxQRField.InputDataLength ) ;
@@ -1902,13 +1902,13 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             StringWrite( cxQRField.DummyData ) ;
 
             // DUMMY_LENGTH
-            NumericWriteUint( ( int )cxQRField.DummyLength ) ;
+            NumericWriteUint( cxQRField.DummyLength ) ;
 
             // ADJUST_TYPE
             NumericWriteUint( ( int )cxQRField.AdjustType ) ;
 
             // RESERVED
-            NumericWriteUint( ( int )cxQRField.Reserved ) ;
+            NumericWriteUint( cxQRField.Reserved ) ;
 
             // CELL_WIDTH
             NumericWriteUint( ( int )cxQRField.CellWidth ) ;
@@ -2731,10 +2731,10 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
                 CxDataField obj = ( CxDataField )listMergeObj[i] ;
                 // Column, row and merge extents are cast to short, so values outside the short
                 // range are truncated.
-                NumericWriteShort( ( short )obj.Column ) ;
-                NumericWriteShort( ( short )obj.Row ) ;
-                NumericWriteShort( ( short )obj.MergeColumn ) ;
-                NumericWriteShort( ( short )obj.MergeRow ) ;
+                NumericWriteShort( obj.Column ) ;
+                NumericWriteShort( obj.Row ) ;
+                NumericWriteShort( obj.MergeColumn ) ;
+                NumericWriteShort( obj.MergeRow ) ;
             }
         }
 

@@ -386,10 +386,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxPrinter.PaperSize = (Alvovia.CxCommon.Fed.Printer.EmPaperSize)readCom.ReadEnumValue( typeof(Alvovia.CxCommon.Fed.Printer.EmPaperSize), Convert.ToInt32( readValue), (int)Alvovia.CxCommon.Fed.Printer.EmPaperSize.User);			
 						break;
                     case "PaperLength":						// 用紙の長さ
-						cxPrinter.PaperLength = (long)Convert.ToInt64( readValue);
+						cxPrinter.PaperLength = Convert.ToInt64( readValue);
 						break;
 					case "PaperWidth" :						// 用紙の幅
-						cxPrinter.PaperWidth = (long)Convert.ToInt64( readValue);
+						cxPrinter.PaperWidth = Convert.ToInt64( readValue);
 						break;
 					case "PrintScale" :						// 倍率 (%)
 						cxPrinter.PrintScale = Convert.ToInt32( readValue);
@@ -466,7 +466,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         cxHeader.UpdateTime = readValue;
                         break;
                     case "UpdateRevision":					// 最終更新版数
-                        cxHeader.UpdateRevision = (long)Convert.ToInt64(readValue);
+                        cxHeader.UpdateRevision = Convert.ToInt64(readValue);
                         break;
                     case "FormVersion":						// フォームバージョン
                         cxHeader.EditorVersion = readValue;
@@ -627,10 +627,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxPage.PaperNo = Convert.ToInt32 (readValue);
 						break;
 					case "FormSizeX" :
-						cxPage.PaperWidth = (long)Convert.ToInt64 (readValue);
+						cxPage.PaperWidth = Convert.ToInt64 (readValue);
 						break;
 					case "FormSizeY" :
-						cxPage.PaperLength = (long)Convert.ToInt64 (readValue);
+						cxPage.PaperLength = Convert.ToInt64 (readValue);
 						break;
 					case "PaperSize" :						// 用紙ｻｲｽﾞ
 						cxPage.PaperNo = 256;
@@ -652,16 +652,16 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxPage.Orientation = (EmOrientation)readCom.ReadEnumValue( typeof(EmOrientation), Convert.ToInt32( readValue), (int)EmOrientation.Horizontal);
 						break;
 					case "MarginLeft" :						// 余白左
-						cxPage.LeftMargin = (long)Convert.ToInt64 (readValue);
+						cxPage.LeftMargin = Convert.ToInt64 (readValue);
 						break;
 					case "MarginTop" :						// 余白上
-						cxPage.TopMargin = (long)Convert.ToInt64 (readValue);
+						cxPage.TopMargin = Convert.ToInt64 (readValue);
 						break;
 					case "MarginRight" :					// 余白右
-						cxPage.RightMargin = (long)Convert.ToInt64 (readValue);
+						cxPage.RightMargin = Convert.ToInt64 (readValue);
 						break;
 					case "MarginBottom" :					// 余白下
-						cxPage.BottomMargin = (long)Convert.ToInt64 (readValue);
+						cxPage.BottomMargin = Convert.ToInt64 (readValue);
 						break;
 
 					default :
@@ -708,10 +708,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxLayer.TransparentAtPrint = Convert.ToBoolean (readValue);
 						break;
 					case "GridCPI" :
-						cxLayer.GridCpi = (long)Convert.ToInt64 (readValue);
+						cxLayer.GridCpi = Convert.ToInt64 (readValue);
 						break;
 					case "GridLPI" :
-						cxLayer.GridLpi = (long)Convert.ToInt64 (readValue);
+						cxLayer.GridLpi = Convert.ToInt64 (readValue);
 						break;
 					case "LayerMode" :
 						cxLayer.LayerMode = (EmLayerMode)readCom.ReadEnumValue( typeof(EmLayerMode), Convert.ToInt32( readValue), (int)EmLayerMode.Ap);
@@ -729,10 +729,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxLayer.GridAttach = (EmLayerGridAttach)readCom.ReadEnumValue( typeof(EmLayerGridAttach), Convert.ToInt32( readValue), (int)EmLayerGridAttach.Off);
 						break;
 					case "PrintDpiX" :
-						cxLayer.PrintDpiX = (long)Convert.ToInt64 (readValue);
+						cxLayer.PrintDpiX = Convert.ToInt64 (readValue);
 						break;
 					case "PrintDpiY" :
-						cxLayer.PrintDpiY = (long)Convert.ToInt64 (readValue);
+						cxLayer.PrintDpiY = Convert.ToInt64 (readValue);
 						break;
 
 					default :
@@ -860,10 +860,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						setObj.ArcType = (EmArcType)readCom.ReadEnumValue( typeof(EmArcType), Convert.ToInt32( readValue), (int)EmArcType.Arc);
 						break;
 					case "StartAngle" :								// 開始角度
-						setObj.StartAngle = (long)Convert.ToInt64( readValue);
+						setObj.StartAngle = Convert.ToInt64( readValue);
 						break;
 					case "EndAngle" :								// 終了角度
-						setObj.EndAngle = (long)Convert.ToInt64( readValue);
+						setObj.EndAngle = Convert.ToInt64( readValue);
 						break;
                     // Kind is the older name for ArcType and takes the same values.
                     case "Kind" :                   // 旧バージョンのキータグ(ArcTypeと同等値)
@@ -1054,7 +1054,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxBorder.LineStyle = (EmLineStyle)readCom.ReadEnumValue( typeof(EmLineStyle), Convert.ToInt32( readValue), (int)EmLineStyle.Solid);
 						break;
 					case "LineWidth" :								// 線幅
-						cxBorder.LineWidth = (long)Convert.ToInt64 (readValue);
+						cxBorder.LineWidth = Convert.ToInt64 (readValue);
 						break;
 					case "LineColor" :								// 枠色
 						cxBorder.LineColor = readCom.ConvStringToColor( readValue);
@@ -1110,11 +1110,11 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 					case "LineWidth" :								// 線幅
                         if( edge < 0 || edge > 3)
                         {
-                            setObj.LineWidth = (long)Convert.ToInt64 (readValue);
+                            setObj.LineWidth = Convert.ToInt64 (readValue);
                         }
                         else
                         {
-                            setObj.GetBorder( edge).LineWidth = (long)Convert.ToInt64 (readValue);
+                            setObj.GetBorder( edge).LineWidth = Convert.ToInt64 (readValue);
                         }
                         break;
 					case "LineColor" :								// 線色
@@ -1184,10 +1184,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 				switch ( tag)
 				{
 					case "RadiusX" :								// 半径Ｘ
-						setObj.HankeiX = (long)Convert.ToInt64 (readValue);
+						setObj.HankeiX = Convert.ToInt64 (readValue);
 						break;
 					case "RadiusY" :								// 半径Ｙ
-						setObj.HankeiY = (long)Convert.ToInt64 (readValue);
+						setObj.HankeiY = Convert.ToInt64 (readValue);
 						break;
 
 					default :
@@ -1287,7 +1287,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 					case "Expire" :
 						// The expiry value is kept in limit and is not set on the object.
 						// SetFieldInit resets it to 0.
-						limit = (long)Convert.ToInt64 (readValue);
+						limit = Convert.ToInt64 (readValue);
 						break;
 				}
 			}
@@ -1400,7 +1400,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         try
                         {
                             int type = Convert.ToInt32(readValue);
-                            if ((int)type == 1)
+                            if (type == 1)
                             {
                                 setObj.ImageAbjust = true;
                             }
@@ -1417,16 +1417,16 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         }
 
 					case "ImageDpi" :
-						setObj.ImageDpi = (long)Convert.ToInt64 (readValue);
+						setObj.ImageDpi = Convert.ToInt64 (readValue);
 						break;
 					case "DocumentFlag" :
 						setObj.DocumentFlag = Convert.ToBoolean (readValue);
 						break;
 					case "BitmapWidth" :
-						setObj.ImageWidth = (long)Convert.ToInt64 (readValue);
+						setObj.ImageWidth = Convert.ToInt64 (readValue);
 						break;
 					case "BitmapHeight" :
-						setObj.ImageHeight = (long)Convert.ToInt64 (readValue);
+						setObj.ImageHeight = Convert.ToInt64 (readValue);
 						break;
 					// The size set here is replaced in SetImageTempFile when the image is
 					// embedded.
@@ -1574,28 +1574,28 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 				switch ( tag)
 				{
 					case "Columns" :
-						setObj.Columns = (Int16)Convert.ToInt16(readValue);
+						setObj.Columns = Convert.ToInt16(readValue);
 						// Changing the column count also resets the visible columns to the full
 						// count. Rows below follow the same rule.
 						setObj.VisibleColumns = setObj.Columns;
 						break;
 					case "Rows" :
-						setObj.Rows = (Int16)Convert.ToInt16(readValue);
+						setObj.Rows = Convert.ToInt16(readValue);
 						setObj.VisibleRows = setObj.Rows;
 						break;
 					case "StartColumn" :
 						// Merge coordinates are gathered in the shared MergeCell and not on the
 						// list. The caller takes them from MergeCell.
-						mergeCell.Column= (Int16)Convert.ToInt16(readValue);
+						mergeCell.Column= Convert.ToInt16(readValue);
 						break;
 					case "StartRow" :
-						mergeCell.Row = (Int16)Convert.ToInt16(readValue);
+						mergeCell.Row = Convert.ToInt16(readValue);
 						break;
 					case "EndColumn" :
-						mergeCell.MergeColumn = (Int16)Convert.ToInt16(readValue);
+						mergeCell.MergeColumn = Convert.ToInt16(readValue);
 						break;
 					case "EndRow" :
-						mergeCell.MergeRow = (Int16)Convert.ToInt16(readValue);
+						mergeCell.MergeRow = Convert.ToInt16(readValue);
 						break;
 
 					default :
@@ -1629,22 +1629,22 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						cxObj.Name = readValue;
 						break;
 					case "DrawSeq" :								// 描画順
-						cxObj.DrawSeq = (long)Convert.ToInt64 (readValue);
+						cxObj.DrawSeq = Convert.ToInt64 (readValue);
 						break;
 					case "Visible" :								// 表示フラグ
 						cxObj.Visible = Convert.ToBoolean (readValue);
 						break;
 					case "StartX" :									// start座標Ｘ
-						cxObj.StartX = (long)Convert.ToInt64 (readValue);
+						cxObj.StartX = Convert.ToInt64 (readValue);
 						break;
 					case "StartY" :									// start座標Ｙ
-						cxObj.StartY = (long)Convert.ToInt64 (readValue);
+						cxObj.StartY = Convert.ToInt64 (readValue);
 						break;
 					case "Width" :									// 要素の横幅
-						cxObj.Width = (long)Convert.ToInt64 (readValue);
+						cxObj.Width = Convert.ToInt64 (readValue);
 						break;
 					case "Height" :									// 要素の高さ
-						cxObj.Height = (long)Convert.ToInt64 (readValue);
+						cxObj.Height = Convert.ToInt64 (readValue);
 						break;
 					case "Direction" :								// 向き
 						cxObj.Direction = (EmDirection)readCom.ReadEnumValue(typeof(EmDirection), Convert.ToInt32( readValue), (int)EmDirection.LeftToRight);
@@ -2002,7 +2002,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 				switch ( tag)
 				{
 					case "RoundSize" :
-						setObj.RoundSize = (long)Convert.ToInt64 (readValue);
+						setObj.RoundSize = Convert.ToInt64 (readValue);
 						// A positive RoundSize forces RoundType to 15. A RoundType tag read after
 						// it overrides that, so the order of the two tags decides the result.
 						if (setObj.RoundSize > 0) {
@@ -2010,7 +2010,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						}
 						break;
 					case "RoundType" :
-						setObj.RoundType = (long)Convert.ToInt64 (readValue);
+						setObj.RoundType = Convert.ToInt64 (readValue);
 						break;
 
 					default :
@@ -2124,55 +2124,55 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
 						// to the full-width settings or the half-width settings.
 						if( fontZenkaku)
 						{
-							setObj.ZenFontNo = (long)Convert.ToInt64 (readValue);
+							setObj.ZenFontNo = Convert.ToInt64 (readValue);
 						}
 						else
 						{
-							setObj.HanFontNo = (long)Convert.ToInt64 (readValue);
+							setObj.HanFontNo = Convert.ToInt64 (readValue);
 						}
 						break;
 					case "FontWidth" :								// フォント横倍率　全角
 						if( fontZenkaku)
 						{
-							setObj.ZenFontHorz = (long)Convert.ToInt64 (readValue);
+							setObj.ZenFontHorz = Convert.ToInt64 (readValue);
 						}
 						else
 						{
-							setObj.HanFontHorz = (long)Convert.ToInt64 (readValue);
+							setObj.HanFontHorz = Convert.ToInt64 (readValue);
 						}
 						break;
 					case "FontHeight" :								// フォント縦倍率　全角
 						if( fontZenkaku)
 						{
-							setObj.ZenFontVert = (long)Convert.ToInt64 (readValue);
+							setObj.ZenFontVert = Convert.ToInt64 (readValue);
 						}
 						else
 						{
-							setObj.HanFontVert = (long)Convert.ToInt64 (readValue);
+							setObj.HanFontVert = Convert.ToInt64 (readValue);
 						}
 						break;
 					case "CharacterPitch" :							// フォントピッチ　全角
                     case "FontPitch":                               //　Ver1.3対応（キータグの変更）
 						if( fontZenkaku)
 						{
-							setObj.ZenFontPitch = (long)Convert.ToInt64 (readValue);
+							setObj.ZenFontPitch = Convert.ToInt64 (readValue);
 						}
 						else
 						{
-							setObj.HanFontPitch = (long)Convert.ToInt64 (readValue);
+							setObj.HanFontPitch = Convert.ToInt64 (readValue);
 						}
 						break;
 					case "MarginLeft" :								// 余白左
-						setObj.OffsetLeft = (long)Convert.ToInt64 (readValue);
+						setObj.OffsetLeft = Convert.ToInt64 (readValue);
 						break;
 					case "MarginTop" :								// 余白上
-						setObj.OffsetTop = (long)Convert.ToInt64 (readValue);
+						setObj.OffsetTop = Convert.ToInt64 (readValue);
 						break;
 					case "MarginRight" :							// 余白右
-						setObj.OffsetRight = (long)Convert.ToInt64 (readValue);
+						setObj.OffsetRight = Convert.ToInt64 (readValue);
 						break;
 					case "MarginBottom" :							// 余白下
-						setObj.OffsetBottom = (long)Convert.ToInt64 (readValue);
+						setObj.OffsetBottom = Convert.ToInt64 (readValue);
 						break;
 					case "ShrinkToFit" :							// 縮小して長さに収める
 						setObj.ShrinkToFit = Convert.ToBoolean (readValue);

@@ -1188,12 +1188,12 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         if (System.Convert.ToBoolean(readValue))
                         {
                             id = EmPropertyId.GraphicTransparent;
-                            data = (int)100;
+                            data = 100;
                         }
                         else
                         {
                             id = EmPropertyId.GraphicTransparent;
-                            data = (int)0;
+                            data = 0;
                         }
                         break;
                     case "FillPattern":

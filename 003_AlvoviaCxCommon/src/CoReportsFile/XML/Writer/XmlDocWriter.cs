@@ -810,7 +810,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 				PropChange prop = (PropChange)printersList[i];
 				for(int j = 0; j < prop.ChangeList.Count; j++)
 				{
-					ChangeData change = (ChangeData)prop.ChangeList[j];
+					ChangeData change = prop.ChangeList[j];
                     errNo = this.updateProp.WritePrinterPropChange(ref this.writer, change);
 				}
 			}
@@ -845,7 +845,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 					PropChange prop = (PropChange)formsList[i];
 					for(int j = 0; j < prop.ChangeList.Count; j++)
 					{
-						ChangeData change = (ChangeData)prop.ChangeList[j];
+						ChangeData change = prop.ChangeList[j];
                         errNo = this.updateProp.WriteFormPropChange(ref this.writer, change);
 					}
 				}
@@ -855,7 +855,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 					PropChange prop = (PropChange)pagesList[i];
 					for(int j = 0; j < prop.ChangeList.Count; j++)
 					{
-						ChangeData change = (ChangeData)prop.ChangeList[j];
+						ChangeData change = prop.ChangeList[j];
                         errNo = this.updateProp.WritePagePropChange(ref this.writer, change);
 					}
 				}
@@ -919,7 +919,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 				    firstElement = this.FirstElement("UpdateLayer", "Name", layer.Name, firstElement, true);
 				    for(int j = 0; j < prop.ChangeList.Count; j++)
 				    {
-					    ChangeData change = (ChangeData)prop.ChangeList[j];
+					    ChangeData change = prop.ChangeList[j];
                         errNo = this.updateProp.WriteLayerPropChange(ref this.writer, change);
                     }
 				}
