@@ -60,8 +60,7 @@ namespace Alvovia.CxCommon.Draw
                     // name must not be null. The first match wins if names repeat.
                     if (name.Equals(cxO.Name))
                     {
-                        CxObject tmpObj = cxO;
-                        return tmpObj;
+                        return cxO;
                     }
                 }
                 return null;

@@ -188,9 +188,7 @@ namespace Alvovia.CxCommon.Fed {
         public virtual CxBaseClass Clone() {
 
             // The base class always returns null; only subclasses return a real copy.
-            CxBaseClass dst = null;
-
-            return dst;
+            return null;
         }
 
 
