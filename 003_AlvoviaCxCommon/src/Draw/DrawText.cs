@@ -2585,11 +2585,11 @@ namespace Alvovia.CxCommon.Draw
                     for (short nApFx = 0; nApFx < cpfx2; nApFx++)
                     {
                         buf.ReadUShort();
-                        int aa = buf.ReadShort();
+                        int px = buf.ReadShort();
                         buf.ReadUShort();
-                        int bb = buf.ReadShort();
+                        int py = buf.ReadShort();
 
-                        Point pos = new Point(aa, -bb);
+                        Point pos = new Point(px, -py);
                         // ライン描画
                         if (wType == 1)
                         {
