@@ -91,7 +91,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
         /// re-read from the colour file with subObjFlg false, so the split cannot happen a second
         /// time.
         /// </summary>
-        private bool PngpngSeparat()
+        private bool SeparateAlpha()
         {
             if (PngSeparator.IsUsing())
             {
@@ -154,7 +154,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 {
                     base.colorSpace = 2;
                 }
-                if (((colorType == 4) || (colorType == 6)) && (subObjFlg && this.PngpngSeparat()))
+                if (((colorType == 4) || (colorType == 6)) && (subObjFlg && this.SeparateAlpha()))
                 {
                     return;
                 }
@@ -225,7 +225,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                         else if ("tRNS".Equals(chunkType))
                         {
                             // A 16-bit colour key goes to the soft-mask path instead of /Mask.
-                            if ((base.bitsPerComponent == 0x10) && this.PngpngSeparat())
+                            if ((base.bitsPerComponent == 0x10) && this.SeparateAlpha())
                             {
                                 return;
                             }
@@ -237,7 +237,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                                 // partial or full alpha value sends the image to the separator.
                                 for (int j = 0; j < buffer.Length; j++)
                                 {
-                                    if ((buffer[j] != 0) && this.PngpngSeparat())
+                                    if ((buffer[j] != 0) && this.SeparateAlpha())
                                     {
                                         return;
                                     }
