@@ -2430,7 +2430,7 @@ namespace Alvovia.CxCommon.Draw
             return false;
         }
 
-        // step5に置いて、座標やフォント値を再計算する時点からグラフィックパスを作成して渡すように変更
+        // 座標やフォント値を再計算する時点からグラフィックパスを作成して渡すように変更
         private bool DrawExtString(DrawWord drawWord, Brush brush, float x, float y, EmAngle angle, EmDirection direction)
         {
             Matrix origianl = this.g.Transform.Clone();
