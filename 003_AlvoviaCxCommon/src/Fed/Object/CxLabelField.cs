@@ -32,9 +32,6 @@ namespace Alvovia.CxCommon.Fed.Object
 		//------------------------------------------------------------------------------
 		public override void Copy(CxBaseClass obj)
 		{
-			// A source that is not a CxLabelField yields null here and is passed on to the base class.
-			CxLabelField obj2 = obj as CxLabelField;
-
 			base.Copy(obj);
 		}
 		//------------------------------------------------------------------------------

@@ -195,7 +195,6 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			}
 			Op("q");
 			GraphicsData saved = new GraphicsData(gd);
-			saved.FixedPitch = gd.FixedPitch;
 			stack.Push(new object[] { saved, ctm.Clone() });
 		}
 

@@ -118,15 +118,8 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 
 			if ( fileName.Length > 0 )
 			{
-				try
-				{
-					// Any load failure is passed on to the caller.
-					image = new Bitmap( fileName );
-				}
-				catch
-				{
-					throw;
-				}
+				// Any load failure is passed on to the caller.
+				image = new Bitmap( fileName );
 			}
 			else
 			{
