@@ -19,13 +19,13 @@ namespace Alvovia.Tests
 
     public class CnViewTests
     {
-        /// <summary>The folder the program ships its report forms in (004_BRITETIX/src/data).</summary>
+        /// <summary>The folder the program ships its report forms in (src/BRITETIX/data).</summary>
         private static string FormFolder()
         {
             DirectoryInfo dir = new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory);
-            while (!Directory.Exists(Path.Combine(dir.FullName, "004_BRITETIX")))
+            while (!Directory.Exists(Path.Combine(dir.FullName, "src", "BRITETIX")))
                 dir = dir.Parent;
-            return Path.Combine(dir.FullName, "004_BRITETIX", "src", "data");
+            return Path.Combine(dir.FullName, "src", "BRITETIX", "data");
         }
 
         /// <summary>
