@@ -1532,14 +1532,11 @@ namespace Alvovia.CnDraw
             if (m_event_printing != null)
             {
                 PrintingEventArgs printingEvent = new PrintingEventArgs(cance, this.pritCount, this);
-                // A cancel in the new arguments is added to the shared flag before and after
-                // handlers run. It is read again on the next PrintPage call.
+                // A cancel in the new arguments is added to the shared flag before handlers run; a
+                // handler that sets Cancel cancels through PrintingEventArgs.Cancel. The flag is read
+                // again on the next PrintPage call.
                 this.printingEventArgs.Cancel = this.printingEventArgs.Cancel || printingEvent.Cancel;
                 m_event_printing(this, printingEvent);
-                if (printingEvent.Cancel)
-                {
-                    this.printingEventArgs.Cancel = true;
-                }
             }
         }
         #endregion
