@@ -13,7 +13,6 @@ using Alvovia.CnDraw.Log;
 using Alvovia.CnDraw.Log.Appender;
 using Alvovia.CnDraw.Object;
 using Alvovia.CxCommon.CoReportsFile;
-using Alvovia.CxCommon.CoReportsFile.Binary.Writer;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -198,14 +197,6 @@ namespace Alvovia.Tests
         [Fact]
         public void GroupIsListedOnceAndFoundByItsMembersNames()
         {
-            CxFedObject fed = new CxFedObject(dir);
-            CxPage page = new CxPage();
-            page.PaperWidth = 11906000;
-            page.PaperLength = 16838000;
-            fed.PageList.Add(page);
-            CxLayer layer = new CxLayer();
-            layer.Name = "ステップベース";
-            page.LayerList.Add(layer);
             CxGroup group = new CxGroup();
             group.Name = "Group";
             foreach (string name in new[] { "Member1", "Member2" })
@@ -214,11 +205,7 @@ namespace Alvovia.Tests
                 label.Name = name;
                 group.ObjectList.Add(label);
             }
-            layer.ObjectList.Add(group);
-            using (BinaryWriter writer = new BinaryWriter(File.Create(Path.Combine(dir, "Grouped.cfx"))))
-            {
-                new WriteForm(writer, false).FedObjectWrite(fed);
-            }
+            File.WriteAllBytes(Path.Combine(dir, "Grouped.cfx"), FormFileTests.Write(FormFileTests.NewForm(dir, group)));
 
             using (CnDraw draw = new CnDraw())
             {
@@ -226,7 +213,7 @@ namespace Alvovia.Tests
                 draw.WorkPath = dir;
                 CnForm form = CnForm.Open(draw, "Grouped.cfx");
                 Assert.Equal(1, form.CnObjects.Count);
-                Assert.Same(form.CnObjects["Group"], form.CnLayers["ステップベース"].CnObjects["Member2"]);
+                Assert.Same(form.CnObjects["Group"], form.CnLayers["L"].CnObjects["Member2"]);
                 form.Close();
             }
         }

@@ -30,7 +30,7 @@ namespace Alvovia.Tests
             Directory.Delete(dir, true);
         }
 
-        private static byte[] Write(CxFedObject fed)
+        internal static byte[] Write(CxFedObject fed)
         {
             using (MemoryStream stream = new MemoryStream())
             using (BinaryWriter writer = new BinaryWriter(stream))
@@ -49,7 +49,7 @@ namespace Alvovia.Tests
         }
 
         /// <summary>A form of one page and one layer; the objects go on the layer.</summary>
-        private CxFedObject NewForm(params CxObject[] objects)
+        internal static CxFedObject NewForm(string dir, params CxObject[] objects)
         {
             CxFedObject fed = new CxFedObject(dir);
             fed.Header.Name = "帳票";
@@ -135,7 +135,7 @@ namespace Alvovia.Tests
             CxGroup group = Named(new CxGroup(), "Group");
             group.ObjectList.Add(Named(new CxLabel(), "InGroup"));
 
-            CxFedObject form = NewForm(label, field, data, list, line, box, circle, arc, polygon, image, barcode, qr, group);
+            CxFedObject form = NewForm(dir, label, field, data, list, line, box, circle, arc, polygon, image, barcode, qr, group);
             form.FontList.Add(new CxFont { Name = "IPAGothic", FontNo = 2, PitchAndFamily = 49 });
             form.PageList[0].LayerList[0].BackColor = Color.Blue;
 
@@ -146,7 +146,7 @@ namespace Alvovia.Tests
         [Fact]
         public void FormWithAnotherIdentifierOrABadRecordSizeIsRefused()
         {
-            byte[] written = Write(NewForm(Named(new CxLabel(), "Label")));
+            byte[] written = Write(NewForm(dir, Named(new CxLabel(), "Label")));
             byte[] otherIdentifier = (byte[])written.Clone();
             otherIdentifier[5]++;
             // The form information record follows the identifier (4 + 2 x 14 bytes); a size of 1
