@@ -218,6 +218,17 @@ Partial Public Class BaseForm
     End Sub
 
     ''' <summary>
+    ''' 閉じられた後の処理
+    ''' </summary>
+    ''' <param name="e"></param>
+    ''' <remarks></remarks>
+    Protected Overrides Sub OnFormClosed(ByVal e As System.Windows.Forms.FormClosedEventArgs)
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf ActHandleError
+        RemoveHandler System.Threading.Thread.GetDomain.UnhandledException, AddressOf ActHandleError
+        MyBase.OnFormClosed(e)
+    End Sub
+
+    ''' <summary>
     ''' 閉じられた時のイベント（オリジナル）
     ''' </summary>
     ''' <param name="sender"></param>
@@ -340,7 +351,10 @@ Partial Public Class BaseForm
         Else
             ' On a second request the form is activated on its own thread through Invoke instead
             ' of opening a new one.
-            CDefCom.p_frmOMS1S04.Invoke(New ActivateDelegate(AddressOf ActivateForm))
+            Dim frmVersion As Form = CDefCom.p_frmOMS1S04
+            If frmVersion IsNot Nothing AndAlso frmVersion.IsHandleCreated Then
+                frmVersion.Invoke(New ActivateDelegate(AddressOf ActivateForm))
+            End If
         End If
 
     End Sub
