@@ -743,8 +743,10 @@ Public Class CCalc
   ''' <remarks></remarks>
   Public Function CalcOMS1S01MoveRotatDentatuIdxSelf(ByVal adecNum_12 As Decimal) As Decimal
     Try
-      ' Same as CalcOMS1S01MoveRotatDentatuIdx with dblNum(1) as the unit value. Unlike the other
-      ' Self rotation variants, it has no zero check on dblNum(1).
+      ' Same as CalcOMS1S01MoveRotatDentatuIdx with dblNum(1) as the unit value. Like the other
+      ' Self rotation variants, a zero dblNum(1) returns 0 instead of dividing.
+      If G_OMS1S01_Param.dblNum(1) = 0 Then Return CDec(0)
+
       Return CDec((G_OMS1S01_Param.dblNum(0) / 360) / G_OMS1S01_Param.dblNum(1) * 60 * adecNum_12)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
@@ -923,7 +925,7 @@ Public Class CCalc
         sbFormet.Append("############")
         ''//-----------------------------------
         ''// 小数点表示について 
-        Return CDec(CDec(Math.Truncate(decVal * (10 ^ intPos)) / (10 ^ intPos)).ToString())
+        Return CDec(CDec(Math.Truncate(decVal * CDec(10 ^ intPos)) / CDec(10 ^ intPos)).ToString())
         ''//-----------------------------------
         ''// 位置が`0`以外の場合 
       Else
@@ -932,7 +934,7 @@ Public Class CCalc
         sbFormet.Append("############.").Append(strNumber)
         ''//-----------------------------------
         ''// 小数点表示について  
-        Return CDec(CDec(Math.Truncate(decVal * (10 ^ intPos)) / (10 ^ intPos)).ToString(sbFormet.ToString()))
+        Return CDec(CDec(Math.Truncate(decVal * CDec(10 ^ intPos)) / CDec(10 ^ intPos)).ToString(sbFormet.ToString()))
       End If
 
     Catch ex As Exception
