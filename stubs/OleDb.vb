@@ -154,6 +154,11 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
+        ''' <summary>列番号の値が NULL かどうか</summary>
+        Public Function IsDBNull(ByVal ordinal As Integer) As Boolean
+            Return _reader.IsDBNull(ordinal)
+        End Function
+
         ''' <summary>列番号で文字列を取る</summary>
         Public Function GetString(ByVal ordinal As Integer) As String
             Return _reader.GetString(ordinal)

@@ -107,7 +107,9 @@ Public Class CDisplayInfo
             While reader.Read
                 ' If the stored name is already an absolute path, Path.Combine returns it
                 ' unchanged and ImageFilePath is ignored.
-                GetMainImage = System.IO.Path.Combine(SharedValues.ImageFilePath, reader.GetString(0))
+                If reader.IsDBNull(0) = False Then
+                    GetMainImage = System.IO.Path.Combine(SharedValues.ImageFilePath, reader.GetString(0))
+                End If
                 Exit While
             End While
 
