@@ -164,6 +164,13 @@ Namespace Global.System.Data.OleDb
             Return _reader.GetString(ordinal)
         End Function
 
+        ''' <summary>閉じたかどうか</summary>
+        Public ReadOnly Property IsClosed As Boolean
+            Get
+                Return _reader.IsClosed
+            End Get
+        End Property
+
         ''' <summary>リーダーを閉じる</summary>
         Public Sub Close()
             _reader.Close()

@@ -6,10 +6,10 @@ Module Common2
     ''' </summary>
     Function ConvertTorqueData(ByVal strHinban As String, ByVal sngRpm As Single, ByVal intType As Integer) As Single
 
+        Dim myReader As System.Data.OleDb.OleDbDataReader = Nothing
         Try
 
             Dim myCmd As System.Data.OleDb.OleDbCommand
-            Dim myReader As System.Data.OleDb.OleDbDataReader
             Dim sSQL As String
             Dim sngMin As Single
             Dim sngRpmam As Double
@@ -88,6 +88,9 @@ Module Common2
             Return sngRtn
 
         Catch ex As Exception
+            If myReader IsNot Nothing AndAlso Not myReader.IsClosed Then
+                myReader.Close()
+            End If
             '途中、エラーの場合は 0.0 を返える。
             Return 0.0!
         End Try
@@ -180,10 +183,10 @@ Module Common2
                 If CType(sngTotal, Double) > 999999999.999 Then
                     Call Library.MsgBox("ERR_R0086", strPgName)
                     recOther_InertiaTmp.strInertiaTotalRslt = String.Empty
+                Else
+                    cacale = New CCalc()
+                    recOther_InertiaTmp.strInertiaTotalRslt = cacale.CalcRound(sngTotal, 3).ToString()
                 End If
-
-                cacale = New CCalc()
-                recOther_InertiaTmp.strInertiaTotalRslt = cacale.CalcRound(sngTotal, 3).ToString()
             End If
 
             '小径ギア情報の書き換えを行う
