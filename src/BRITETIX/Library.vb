@@ -817,9 +817,9 @@ Module Library
 
             '------------------------------ 結果の取得 ------------------------------
             objReader = objCommand.ExecuteReader()
-            objReader.Read()
-
-            strRet = objReader("表示名").ToString()
+            If objReader.Read() Then
+                strRet = objReader("表示名").ToString()
+            End If
             '------------------------------------------------------------------------
 
         Catch ex As Exception
@@ -1067,7 +1067,7 @@ Module Library
             strSQL &= "  And Ｔ_モーター.シリーズ = M_ケーブル.シリーズ"
             strSQL &= "  And Ｔ_モーター.電圧 = M_ケーブル.電圧"
             strSQL &= "  And Ｔ_モーター.電磁ブレーキ = M_ケーブル.電磁ブレーキ"
-            strSQL &= "  And Ｔ_モーター.取付角 = M_ケーブル.取付角"
+            strSQL &= "  And (M_ケーブル.取付角 = '0' Or (M_ケーブル.取付角 <> '0' AND Ｔ_モーター.取付角 = M_ケーブル.取付角))"
             strSQL &= "  And M_シリーズ.ケーブル有無 = '1' "
 
             strSQL &= "UNION "
