@@ -79,7 +79,13 @@ Public Class Report
             _FormNo = FormNo.All
 
             _CnJob = Me.CreateCnJob()
-            _ReportFormList = Me.CreateForms()
+            Try
+                _ReportFormList = Me.CreateForms()
+            Catch
+                Me.CloseForms()
+                _CnJob.Abort()
+                Throw
+            End Try
 
             Try
                 _CnJob.Start(_CnDraw)
@@ -380,7 +386,9 @@ Public Class Report
                 End Try
             Loop
             _FormHash.Clear()
-            _ReportFormList.Clear()
+            If _ReportFormList IsNot Nothing Then
+                _ReportFormList.Clear()
+            End If
         Next
     End Sub
 
@@ -457,6 +465,7 @@ Public Class Report
         Adp1.MissingMappingAction = System.Data.MissingMappingAction.Passthrough
 
         'データセット作成
+        _Table.Clear()
         Adp1.Fill(_Table)
 
         ' Zero rows returns False, and the caller creates no report.
