@@ -140,11 +140,11 @@ Public Class ReportForm3
                     Case 7
                         ConvLayer("計算式ステップアーム").VisibleAtPrint = False
                         ConvLayer("計算式サーボアーム").VisibleAtPrint = True
-                        ConvLayer("計算式ステップアーム").MoveTop()
+                        ConvLayer("計算式サーボアーム").MoveTop()
                     Case 8
                         ConvLayer("計算式ステップ台車").VisibleAtPrint = False
                         ConvLayer("計算式サーボ台車").VisibleAtPrint = True
-                        ConvLayer("計算式ステップ台車").MoveTop()
+                        ConvLayer("計算式サーボ台車").MoveTop()
                 End Select
 
                 '結果－計算結果－Kの原因－入力項目（サーボ）を表示
