@@ -489,8 +489,8 @@ Public Class ctlComboBox
 
                     Case "ケーブルの長さ"
                         '未選択なら処理を行わない
-                        If _Series.Equals(CDefCom.p_strAll) Then Exit Sub
-                        If _Gear.Equals(CDefCom.p_strAll) Then Exit Sub
+                        If String.Equals(_Series, CDefCom.p_strAll) Then Exit Sub
+                        If String.Equals(_Gear, CDefCom.p_strAll) Then Exit Sub
                         If String.IsNullOrEmpty(_Voltage) Then Exit Sub
                         If String.IsNullOrEmpty(_DriverType) Then Exit Sub
                         If String.IsNullOrEmpty(_Series) Then Exit Sub
