@@ -382,9 +382,17 @@ Imports System.Windows.Forms
             '先頭の0を削除するために一度、小数に変換してから文字に戻す
             MyBase.Text = CDec(Val(MyBase.Text.Replace(",", "")))
 
-            ' Keeps the leftmost MaxLength characters. With MaxLength 12, 1234567890123 becomes
-            ' 123456789012.
+            ' Keeps the leftmost MaxLength characters when only decimal places are lost. An
+            ' integer part longer than MaxLength, such as 1234567890123 with MaxLength 12, fails.
             If MyBase.Text.Length > Me.MaxLength Then
+                If MyBase.Text.Split("."c)(0).Length > Me.MaxLength Then
+                    If _ErrorCode <> "" Then
+                        _ErrorDescription = _ErrorCode
+                    Else
+                        _ErrorDescription = "ERR3071"
+                    End If
+                    Exit Sub
+                End If
                 MyBase.Text = MyBase.Text.Substring(0, Me.MaxLength)
             End If
 
