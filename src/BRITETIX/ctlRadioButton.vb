@@ -52,7 +52,7 @@ Imports System.ComponentModel
 
     <Browsable(True) _
     , Category("OMS") _
-    , DefaultValue(GetType(Color), "Color.Silver") _
+    , DefaultValue(GetType(Color), "Silver") _
     , Description("入力した値が不正の場合に表示するエラーメッセージを設定します。") _
     > _
     Public Property NotFocusedBackColor() As System.Drawing.Color
