@@ -340,7 +340,7 @@ Imports System.Windows.Forms
             End If
         Else
             ' Casing is applied first so the counted text matches what the box will insert.
-            Select Case CharacterCasing
+            Select Case MyBase.CharacterCasing
                 Case System.Windows.Forms.CharacterCasing.Lower
                     setCharCode = Char.ToLower(charCode)
                 Case System.Windows.Forms.CharacterCasing.Upper
