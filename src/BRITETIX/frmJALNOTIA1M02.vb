@@ -717,7 +717,9 @@ Public Class frmJALNOTIA1M02
             ' ログ出力
             Call OutErrorLog(MethodBase.GetCurrentMethod().Name, ex)
         Finally
-
+            If objForm IsNot Nothing Then
+                objForm.Dispose()
+            End If
         End Try
     End Sub
 
@@ -1425,7 +1427,9 @@ RETURN_POINT:
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' The line is drawn on every paint from a fixed point to the right edge, so it follows the
         ' box width.
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 127, 107, PictureBox1.Width, 44)
+        Using objPen As New Pen(Color.Black, 1)
+            e.Graphics.DrawLine(objPen, 127, 107, PictureBox1.Width, 44)
+        End Using
     End Sub
 
     ''' <summary>
