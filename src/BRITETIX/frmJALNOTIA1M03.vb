@@ -1543,7 +1543,9 @@ Public Class frmJALNOTIA1M03
     ''' <remarks></remarks>
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' Drawn on every paint in fixed pixel coordinates, over whatever image SetImage loaded.
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, PictureBox1.Height, 102, 155)
+        Using pen As New Pen(Color.Black, 1)
+            e.Graphics.DrawLine(pen, 0, PictureBox1.Height, 102, 155)
+        End Using
     End Sub
 #End Region
 
