@@ -814,7 +814,9 @@ Public Class frmJALNOTIA1M06
             System.Windows.Forms.MessageBox.Show(ex.Message, "JALNOTIA", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
-
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
         End Try
 
     End Sub
@@ -925,7 +927,7 @@ Public Class frmJALNOTIA1M06
             objCalcData = CCalcData.GetInstance
             intTAB = objCalcData.WorkInertiaTab
 
-            If intTAB = -1 Then
+            If intTAB = -1 OrElse rdoWork0.Checked Then
                 lblNum07.Text = String.Empty
                 lblNum06.Text = String.Empty
             Else
