@@ -1524,7 +1524,7 @@ Partial Class frmOMS1S03
         'TextKosuu3
         '
         Me.TextKosuu3.BackColor = System.Drawing.SystemColors.Window
-        Me.TextKosuu3.DecKeta = 2
+        Me.TextKosuu3.DecKeta = 0
         Me.TextKosuu3.ErrorCode = "ERR_R0009"
         Me.TextKosuu3.Font = New System.Drawing.Font("ＭＳ ゴシック", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.TextKosuu3.Location = New System.Drawing.Point(380, 161)

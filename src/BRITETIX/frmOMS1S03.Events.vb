@@ -657,8 +657,8 @@ Partial Public Class frmOMS1S03
 
 
                 Select Case CType(sender, ctlNumberBox).Name
-                    ' Counts must be whole numbers: 3 passes, while 2.5 is rejected with the box's
-                    ' ErrorCode message and focus is kept.
+                    ' Counts must be whole numbers. The count boxes round to whole numbers before
+                    ' this runs (DecKeta 0), so 2.5 arrives here as 3 and passes.
                     Case "TextKosuu0", "TextKosuu1", "TextKosuu2", "TextKosuu3"
                         Dim clsCalc As CCalc = Nothing
                         clsCalc = New CCalc
