@@ -468,6 +468,9 @@ Public Class frmOMS1M00
             ' Rethrown so the Shown handler shows the message and ends the process.
             Throw excMsg
         Finally
+            If ctlCmdObj IsNot Nothing Then
+                ctlCmdObj.Close()
+            End If
 
         End Try
 
