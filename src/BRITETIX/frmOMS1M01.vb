@@ -701,7 +701,7 @@ Public Class frmOMS1M01
                     ' ending in 0 are selected ones; for example, "OMS1M01_30.jpg" is btnOMS1M05
                     ' selected. btnOMS1S14 and btnOMS1M07 have no entry, so their images are left
                     ' unchanged.
-                    _SelectedButton.Image = New Bitmap(SharedValues.ImageFilePath & "OMS1M01_" & picname & ".jpg")
+                    Call ReplaceBtnImage(_SelectedButton, SharedValues.ImageFilePath & "OMS1M01_" & picname & ".jpg")
                 End If
             End If
 
@@ -732,7 +732,7 @@ Public Class frmOMS1M01
             End If
 
             If (picname <> "") Then
-                CType(sender, Button).Image = New Bitmap(SharedValues.ImageFilePath & "OMS1M01_" & picname & ".jpg")
+                Call ReplaceBtnImage(CType(sender, Button), SharedValues.ImageFilePath & "OMS1M01_" & picname & ".jpg")
             End If
             CType(sender, Button).BackColor = Color.White
 
@@ -795,7 +795,7 @@ Public Class frmOMS1M01
 
                     If blnFlg = True Then
                         If (strImageName.Trim.Equals(String.Empty)) = False AndAlso File.Exists(strImageName) Then
-                            Me.m_btnCtrl(.intBtnIdx).Image = Image.FromFile(strImageName)
+                            Call ReplaceBtnImage(Me.m_btnCtrl(.intBtnIdx), strImageName)
                         End If
 
                         If .intImageIdx = 1 Then
@@ -813,6 +813,14 @@ Public Class frmOMS1M01
         Finally
         End Try
 
+    End Sub
+
+    Private Sub ReplaceBtnImage(ByVal btn As Button, ByVal strPath As String)
+        Dim imgOld As Image = btn.Image
+        Using imgFile As Image = Image.FromFile(strPath)
+            btn.Image = New Bitmap(imgFile)
+        End Using
+        If imgOld IsNot Nothing Then imgOld.Dispose()
     End Sub
 
     ''' <summary>
@@ -1396,11 +1404,14 @@ Public Class frmOMS1M01
         Try
 
             If _ClosedFlg = False Then
-                _frmOMS1S14.Invoke(New ActivateDelegate(AddressOf ActivateForm))
+                If _frmOMS1S14 IsNot Nothing AndAlso _frmOMS1S14.IsHandleCreated Then
+                    _frmOMS1S14.Invoke(New ActivateDelegate(AddressOf ActivateForm))
+                End If
             Else
                 ' The first request starts a separate thread whose ShowDialog runs its own message
                 ' loop, so the inertia window stays open alongside the menu. Later requests made
                 ' while it is open use Invoke to run Activate on the thread that owns the form.
+                _frmOMS1S14 = Nothing
                 threadOMS1S14 = New Thread(New ThreadStart(AddressOf ShowLoadForm))
                 threadOMS1S14.Start()
                 _ClosedFlg = False
