@@ -360,7 +360,7 @@ Public Class frmOMS1M04
 
             txtChk = textNum(intCnt)
 
-            If txtChk IsNot Nothing Then
+            If txtChk IsNot Nothing AndAlso intCnt <> LC_TblCNT Then
                 AddHandler txtChk.Validating, AddressOf textNum_Validating
             End If
         Next
@@ -1391,7 +1391,7 @@ Public Class frmOMS1M04
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' This draws a leader line from the picture's bottom-left corner to (100, 68) in picture
         ' coordinates.
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, PictureBox1.Height, 100, 68)
+        e.Graphics.DrawLine(Pens.Black, 0, PictureBox1.Height, 100, 68)
     End Sub
 
 #End Region
