@@ -772,6 +772,9 @@ Public Class frmOMS1M05
             MessageBox.Show(ex.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
             OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
+            If Not frm Is Nothing Then
+                frm.Dispose()
+            End If
 
         End Try
 
@@ -1514,7 +1517,9 @@ Public Class frmOMS1M05
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
 
         ' Drawn on every paint, from (116, 70) to the picture's top-right corner.
-        e.Graphics.DrawLine(New System.Drawing.Pen(Color.Black, 1), 116, 70, PictureBox1.Width, 0)
+        Using pen As New System.Drawing.Pen(Color.Black, 1)
+            e.Graphics.DrawLine(pen, 116, 70, PictureBox1.Width, 0)
+        End Using
 
     End Sub
 
