@@ -468,7 +468,7 @@ Partial Class frmOMS1M07
         Me.textNum06.MaxValue = New Decimal(New Integer() {1410065407, 2, 0, 131072})
         Me.textNum06.Name = "textNum06"
         Me.textNum06.Size = New System.Drawing.Size(144, 23)
-        Me.textNum06.StatusMessageCode = "ERR_R0096"
+        Me.textNum06.StatusMessageCode = "STS_R0096"
         Me.textNum06.TabIndex = 1
         Me.textNum06.Text = "0"
         Me.textNum06.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
