@@ -1122,7 +1122,7 @@ Public Class frmOMS1M07
                     rdoWorkPattern0.Checked = True
 
                     'panel picture
-                    PictureBox1.Image = Image.FromFile(m_strImgPath(0))
+                    Call SetPanelImage(m_strImgPath(0))
 
 
                     lblTitle05.Visible = True
@@ -1151,7 +1151,7 @@ Public Class frmOMS1M07
                     If rdoWorkPattern0.Checked = True Then
                         'Do not show Actual Units
                         'Panel Image
-                        PictureBox1.Image = Image.FromFile(m_strImgPath(0))
+                        Call SetPanelImage(m_strImgPath(0))
 
                         lblTitle05.Visible = True
                         textNum02.Visible = True
@@ -1173,7 +1173,7 @@ Public Class frmOMS1M07
                     Else
 
                         'panel picture
-                        PictureBox1.Image = Image.FromFile(m_strImgPath(1))
+                        Call SetPanelImage(m_strImgPath(1))
 
                         lblTitle05.Visible = False
                         textNum02.Visible = False
@@ -1200,7 +1200,7 @@ Public Class frmOMS1M07
                     rdoWorkPattern0.Checked = True
 
                     'panel picture
-                    PictureBox1.Image = Image.FromFile(m_strImgPath(0))
+                    Call SetPanelImage(m_strImgPath(0))
 
                     lblTitle05.Visible = True
                     textNum02.Visible = True
@@ -1228,6 +1228,15 @@ Public Class frmOMS1M07
             Throw ex
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Loads the panel picture from the given file and releases the picture it replaces.
+    ''' </summary>
+    Private Sub SetPanelImage(ByVal strPath As String)
+        Dim imgOld As Image = PictureBox1.Image
+        PictureBox1.Image = Image.FromFile(strPath)
+        If imgOld IsNot Nothing Then imgOld.Dispose()
     End Sub
 
 #End Region
