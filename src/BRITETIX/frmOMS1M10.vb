@@ -475,6 +475,8 @@ Public Class frmOMS1M10
         Catch Exp As Exception
             MessageBox.Show(Exp.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
             OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, Exp)
+        Finally
+            If clsSubForm IsNot Nothing Then clsSubForm.Dispose()
         End Try
     End Sub
     '減速比
@@ -521,6 +523,7 @@ Public Class frmOMS1M10
 
             clsSubForm = New frmOMS1S11
             clsSubForm.ShowDialog()
+            clsSubForm.Dispose()
 
             'その他
             Call DispOtherInertia()
