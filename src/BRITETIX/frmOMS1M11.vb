@@ -577,6 +577,9 @@ Public Class frmOMS1M11
             Call System.Windows.Forms.MessageBox.Show(ex.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Call OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
+            If objFrm IsNot Nothing Then
+                Call objFrm.Dispose()
+            End If
         End Try
     End Sub
 
@@ -645,6 +648,7 @@ Public Class frmOMS1M11
 
             objFrm = New frmOMS1S11
             Call objFrm.ShowDialog()
+            Call objFrm.Dispose()
 
             ' The display is refreshed however the dialog was closed.
             Call DispOtherInertia()
@@ -1767,7 +1771,9 @@ Public Class frmOMS1M11
         ' Label4 sits at x 45 on the form and the picture at x 15, so the line starts at x 30 on
         ' the picture's bottom edge (y 365). It runs straight up to (30,170), continuing the
         ' one-pixel Label4 line below the picture.
-        e.Graphics.DrawLine(New System.Drawing.Pen(Color.Black, 1), Me.Label4.Left - PictureBox1.Left, PictureBox1.Height, 30, 170)
+        Using objPen As New System.Drawing.Pen(Color.Black, 1)
+            e.Graphics.DrawLine(objPen, Me.Label4.Left - PictureBox1.Left, PictureBox1.Height, 30, 170)
+        End Using
     End Sub
 
 #End Region
