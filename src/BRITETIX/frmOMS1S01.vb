@@ -1069,8 +1069,8 @@ Public Class frmOMS1S01
                 End If
             Else
                 ' The self-starting pattern uses no acceleration time. It needs a positive travel
-                ' amount and a positive travel time, and returns False otherwise.
-                If G_OMS1S01_Param.dblNum(0) <= 0 OrElse G_OMS1S01_Param.dblNum(1) <= 0 Then
+                ' time, and in amount-spec mode a positive travel amount, and returns False otherwise.
+                If (G_Option(4) = 0 AndAlso G_OMS1S01_Param.dblNum(0) <= 0) OrElse G_OMS1S01_Param.dblNum(1) <= 0 Then
                     Return bolRet
                 End If
 
@@ -1183,7 +1183,7 @@ Public Class frmOMS1S01
                     ' does not repeat.
                     rdoWorkPattern0.Checked = True
 
-                    PictureBox1.Image = System.Drawing.Image.FromFile(m_strImgPath(0))
+                    SetPictureImage(m_strImgPath(0))
                     lblTitle05.Visible = True
                     textNum02.Visible = True
                     Label4.Visible = True
@@ -1206,7 +1206,7 @@ Public Class frmOMS1S01
 
                     If rdoWorkPattern0.Checked Then
 
-                        PictureBox1.Image = System.Drawing.Image.FromFile(m_strImgPath(0))
+                        SetPictureImage(m_strImgPath(0))
                         lblTitle05.Visible = True
                         textNum02.Visible = True
                         Label4.Visible = True
@@ -1225,7 +1225,7 @@ Public Class frmOMS1S01
                         Label2.Location = New Point(41, 328)
 
                     Else
-                        PictureBox1.Image = System.Drawing.Image.FromFile(m_strImgPath(1))
+                        SetPictureImage(m_strImgPath(1))
                         lblTitle05.Visible = False
                         textNum02.Visible = False
                         Label4.Visible = False
@@ -1247,7 +1247,7 @@ Public Class frmOMS1S01
                     grpWorkPattern.Enabled = False
                     rdoWorkPattern0.Checked = True
 
-                    PictureBox1.Image = System.Drawing.Image.FromFile(m_strImgPath(0))
+                    SetPictureImage(m_strImgPath(0))
                     lblTitle05.Visible = True
                     textNum02.Visible = True
                     Label4.Visible = True
@@ -1270,6 +1270,12 @@ Public Class frmOMS1S01
             Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
             Throw ex
         End Try
+    End Sub
+
+    Private Sub SetPictureImage(ByVal strPath As String)
+        Dim imgOld As System.Drawing.Image = PictureBox1.Image
+        PictureBox1.Image = System.Drawing.Image.FromFile(strPath)
+        If imgOld IsNot Nothing Then imgOld.Dispose()
     End Sub
 
 #End Region
