@@ -619,8 +619,13 @@ Public Class frmOMS1S02
                                 G_OMS1S02_Param.decAccelRate = Nothing
                             End If
 
-                            G_OMS1S02_Param.decMaxSpeed = CDec(lsvMotor.SelectedItems(0).SubItems(5).Text)
-                            G_OMS1S02_Param.strMountAngle = lsvMotor.SelectedItems(0).SubItems(6).Text
+                            If G_Option(2) = 1 Then
+                                G_OMS1S02_Param.decMaxSpeed = CDec(lsvMotor.SelectedItems(0).SubItems(5).Text)
+                                G_OMS1S02_Param.strMountAngle = lsvMotor.SelectedItems(0).SubItems(6).Text
+                            Else
+                                G_OMS1S02_Param.decMaxSpeed = CDec(lsvMotor.SelectedItems(0).SubItems(6).Text)
+                                G_OMS1S02_Param.strMountAngle = lsvMotor.SelectedItems(0).SubItems(7).Text
+                            End If
                             G_OMS1S02_Param.intCable = MotorListData(lup).intCableUmu
                             G_OMS1S02_Param.decCableLen = MotorListData(lup).decCableLen
 
@@ -902,7 +907,9 @@ Public Class frmOMS1S02
                     'TASK-024:20090513 ADD
                     If drRow("概要イメージ") IsNot DBNull.Value Then
                         If File.Exists(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ")))) Then
+                            Dim imgOld As Image = picMotor.Image
                             picMotor.Image = Image.FromFile(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ"))))
+                            If imgOld IsNot Nothing Then imgOld.Dispose()
                             picMotor.Visible = True
                         Else
                             picMotor.Image = Nothing
@@ -1009,6 +1016,8 @@ Public Class frmOMS1S02
 
         If lsvMotor.SelectedItems.Count <> 0 Then
             btnNext.Enabled = True
+        Else
+            btnNext.Enabled = False
         End If
     End Sub
 
@@ -1053,7 +1062,9 @@ Public Class frmOMS1S02
             If cboMotor00.SelectedIndex = 0 Then
                 lblMotor.Text = String.Empty
                 picMotor.Visible = False
+                Dim imgPrev As Image = picMotor.Image
                 picMotor.Image = Nothing
+                If imgPrev IsNot Nothing Then imgPrev.Dispose()
 
                 For lup = 0 To MotorListData.Length - 1
                     If MotorListData(lup).strHinban.Equals(lsvMotor.SelectedItems(0).SubItems(0).Text) Then
