@@ -910,6 +910,9 @@ Public Class frmOMS1S11
             OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
             Exit Sub
         Finally
+            If frmS03 IsNot Nothing Then
+                frmS03.Dispose()
+            End If
         End Try
 
     End Sub
