@@ -1346,6 +1346,15 @@ Module Library
     End Sub
 
     ''' <summary>
+    ''' Loads an image file into an in-memory copy, so that the file is closed on return.
+    ''' </summary>
+    Public Function LoadImageCopy(ByVal strPath As String) As Image
+        Using img As Image = Image.FromFile(strPath)
+            Return New Bitmap(img)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' エラーログの出力
     ''' </summary>
     ''' <param name="ProgramId">プログラムID</param>

@@ -272,12 +272,11 @@ Public Class frmOMS1S13
                     If IO.File.Exists(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName) Then
                         Select Case CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strNum
                             Case "001"
-                                ' Image.FromFile keeps the file open until the image is disposed.
-                                PictureBox1.Image = Image.FromFile(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
+                                PictureBox1.Image = LoadImageCopy(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
                             Case "002"
-                                PictureBox2.Image = Image.FromFile(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
+                                PictureBox2.Image = LoadImageCopy(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
                             Case "003"
-                                PictureBox3.Image = Image.FromFile(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
+                                PictureBox3.Image = LoadImageCopy(CType(recDispImageInfo(iCnt), CDefCom.REC_IMG).strImageName)
                         End Select
                     End If
                 End If
@@ -1231,9 +1230,9 @@ Public Class frmOMS1S13
                         End If
                     End If
 
-                    ' C is enabled only in density mode. GetInertiaValue reads C both for the
+                    ' C is disabled only for X-axis with mass mode. GetInertiaValue reads C both for the
                     ' density-mode mass and for the Y-axis inertia.
-                    If opMode2(0).Checked Then
+                    If opMode2(0).Checked AndAlso optXY2(0).Checked Then
                         TextC.Enabled = False
                     Else
                         TextC.Enabled = True
