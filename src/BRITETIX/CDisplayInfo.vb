@@ -144,9 +144,7 @@ Public Class CDisplayInfo
         Dim cmd As OleDb.OleDbCommand = Nothing
         Dim reader As OleDb.OleDbDataReader = Nothing
         Try
-            ' Callers must pass an id and position that exist. The return of Read is not checked,
-            ' so with no matching row the column read below throws, unlike GetMainImage, which
-            ' returns an empty string.
+            ' With no matching row the empty string set here is returned, as in GetMainImage.
             GetTtl = String.Empty
             sb = New System.Text.StringBuilder
             With sb
@@ -162,10 +160,11 @@ Public Class CDisplayInfo
             cmd.Parameters.AddWithValue("?", If(strKeyId, String.Empty))
             cmd.Parameters.AddWithValue("?", If(strKeyNum, String.Empty))
             reader = cmd.ExecuteReader
-            reader.Read()
-            ' A null display name becomes an empty string, because DBNull.ToString returns
-            ' String.Empty.
-            GetTtl = reader("表示名").ToString()
+            If reader.Read() Then
+                ' A null display name becomes an empty string, because DBNull.ToString returns
+                ' String.Empty.
+                GetTtl = reader("表示名").ToString()
+            End If
         Catch ex As Exception
             Throw ex
         Finally
