@@ -771,7 +771,9 @@ Public Class frmJALNOTIA1M03
             MessageBox.Show(ex.Message, "JALNOTIA", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
-
+            If objFrmChild IsNot Nothing Then
+                objFrmChild.Dispose()
+            End If
         End Try
     End Sub
 #End Region

@@ -721,6 +721,9 @@ Public Class frmOMS1M04
                                     MessageBoxButtons.OK, MessageBoxIcon.Error)
             Library.OutErrorLog(Reflection.MethodBase.GetCurrentMethod().Name, ex)
         Finally
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
         End Try
     End Sub
 
