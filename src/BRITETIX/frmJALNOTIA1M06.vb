@@ -1655,7 +1655,9 @@ Public Class frmJALNOTIA1M06
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' Leader line in PictureBox1 coordinates, from (180,92) to the right edge at y 169. It is
         ' redrawn on every paint.
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), 180, 92, PictureBox1.Width, 169)
+        Using objPen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
+            e.Graphics.DrawLine(objPen, 180, 92, PictureBox1.Width, 169)
+        End Using
     End Sub
 
     Private Sub InitLoadColor()
