@@ -274,16 +274,13 @@ Partial Public Class frmOMS1S03
                         ' repeats, the last existing file wins.
                         Select Case CType(arrImage(intIdx), CDefCom.REC_IMG).strNum
                             Case "001"
-                                ' Image.FromFile keeps the file open for as long as the image
-                                ' lives, so the configured picture files stay locked while this
-                                ' form shows them.
-                                PictureBox1.Image = Image.FromFile(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox1.Image = LoadImageCopy(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
                             Case "002"
-                                PictureBox2.Image = Image.FromFile(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox2.Image = LoadImageCopy(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
                             Case "003"
-                                PictureBox3.Image = Image.FromFile(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox3.Image = LoadImageCopy(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
                             Case "004"
-                                PictureBox4.Image = Image.FromFile(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox4.Image = LoadImageCopy(CType(arrImage(intIdx), CDefCom.REC_IMG).strImageName)
                         End Select
                     End If
                 End If

@@ -232,22 +232,21 @@ Partial Public Class frmOMS1S14
 
             For iCtrlIdx = 0 To al.Count - 1
                 ' Blank names, paths that do not exist and numbers other than 001 to 004 are
-                ' skipped without error. Image.FromFile keeps the file open until the image is
-                ' disposed.
+                ' skipped without error.
                 If CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName.Trim.Equals(System.String.Empty) = False Then
                     If System.IO.File.Exists(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName) = True Then
                         Select Case CType(al(iCtrlIdx), CDefCom.REC_IMG).strNum
                             Case "001"
                                 '見出し
-                                PictureBox1.Image = System.Drawing.Image.FromFile(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox1.Image = LoadImageCopy(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
                             Case "002"
                                 '機械情報
-                                PictureBox2.Image = System.Drawing.Image.FromFile(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox2.Image = LoadImageCopy(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
                             Case "003"
-                                PictureBox3.Image = System.Drawing.Image.FromFile(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox3.Image = LoadImageCopy(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
                             Case "004"
                                 'その他
-                                PictureBox4.Image = System.Drawing.Image.FromFile(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
+                                PictureBox4.Image = LoadImageCopy(CType(al(iCtrlIdx), CDefCom.REC_IMG).strImageName)
                         End Select
                     End If
                 End If
