@@ -817,9 +817,7 @@ Public Class frmOMS1M01
 
     Private Sub ReplaceBtnImage(ByVal btn As Button, ByVal strPath As String)
         Dim imgOld As Image = btn.Image
-        Using imgFile As Image = Image.FromFile(strPath)
-            btn.Image = New Bitmap(imgFile)
-        End Using
+        btn.Image = LoadImageCopy(strPath)
         If imgOld IsNot Nothing Then imgOld.Dispose()
     End Sub
 
