@@ -109,4 +109,75 @@ Public Class InertiaTests
                     End Sub)
     End Sub
 
+    <Fact>
+    Public Sub WorkSwitchedOffStaysOutOfTheIndexTable()
+        OnOwnThread(Sub()
+        ' A 6 kg work worked out on the cylinder tab, then switched off: showing the work figures again,
+        ' as editing another box or the transmission does, leaves its mass out.
+        CCalcData.GetInstance().WorkInertiaTab = 0
+        G_decWorkMass = 6D : G_decWorkMassDisp = 6D : G_decPieceWorkInertiaDisp = 75D
+        Using m06 As New frmJALNOTIA1M06()
+            Assert.Empty(ShownMessages(Sub()
+                                           m06.rdoWork0.Checked = True
+                                           CallPrivate(m06, "DispWorkInertia")
+                                       End Sub))
+            Assert.Equal(0.0, G_Num(6))
+            Assert.Equal("", m06.lblNum06.Text)
+        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OtherInertiaTotalOverTheLimitIsNotStored()
+        OnOwnThread(Sub()
+        ' Five entries of 500000000 add up to 2500000000, past the 999999999.999 a total may hold.
+        Dim rec As New CDefCom.REC_OTHER_INERTIA(CDefCom.OTHER_INERTIA_NUM)
+        For i = 0 To CDefCom.OTHER_INERTIA_NUM
+            rec.recOtherInertia(i).strInertiaRslt = "500000000"
+        Next
+        Dim ccd = CCalcData.GetInstance()
+        ccd.InitOtherInertiaInfo()
+        ccd.AddOtherInertiaInfo(rec)
+        Assert.Single(ShownMessages(Sub() Common2.ReCalcOtherMoment(False, "")))
+        Assert.Equal("", CType(ccd.OtherInertiaInfo(0), CDefCom.REC_OTHER_INERTIA).strInertiaTotalRslt)
+        ccd.InitOtherInertiaInfo()
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CountBoxesTakeWholeCountsOfUpToThreeDigits()
+        OnOwnThread(Sub()
+                        ' 1000 set or pasted into a count box (1 to 999) is out of range, not cut to 100; a
+                        ' count on the linear-motion tab is whole, as on the others.
+                        Using s03 As New frmOMS1S03()
+                            s03.TextKosuu0.Text = "1000"
+                            Assert.Equal("1000", s03.TextKosuu0.Text)
+                            Assert.NotEqual("", s03.TextKosuu0.ErrorDescription)
+                            For Each box In {s03.TextKosuu0, s03.TextKosuu3}
+                                box.Text = "2.5"
+                                Assert.Equal("3", box.Text)
+                            Next
+                        End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WorkBlockAboutYAxisTakesCWithMassTyped()
+        OnOwnThread(Sub()
+                        ' A block about the Y axis, J = m · (B² + C²) / 12, reads C also when the mass is typed.
+                        Using s13 As New frmOMS1S13()
+                            Assert.Empty(ShownMessages(Sub()
+                                                           s13.Show()
+                                                           Application.DoEvents()
+                                                           s13.TabControl1.SelectedIndex = 2
+                                                           s13.radMode20.Checked = True
+                                                           s13.radXY21.Checked = True
+                                                       End Sub))
+                            Assert.True(s13.TextC.Enabled)
+                            s13.radXY20.Checked = True
+                            Assert.False(s13.TextC.Enabled)
+                        End Using
+                    End Sub)
+    End Sub
+
 End Class

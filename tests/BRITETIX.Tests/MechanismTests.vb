@@ -104,45 +104,99 @@ Public Class MechanismTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens the motor list from a manual input as the user does, searches AC200 speed-control BLB motors with no
+    ''' gear and no brake, hands the list to the action, and goes back; the result screen that the action's Next
+    ''' opens is left by Back.
+    ''' </summary>
+    Private Shared Sub OnBlbMotorList(ByVal act As Action(Of frmOMS1S02))
+        StartAndMenu()
+        G_Structure = 6
+        Dim listed = False
+        Using m07 As New frmOMS1M07(), t As New Timer With {.Interval = 100}
+            ' On the motor list, once no message is over it.
+            AddHandler t.Tick, Sub()
+                                   Dim top = Application.OpenForms(Application.OpenForms.Count - 1)
+                                   If TypeOf top Is frmOMS1S05 Then CType(top, frmOMS1S05).btnBack.PerformClick()
+                                   Dim s02 = TryCast(top, frmOMS1S02)
+                                   If s02 Is Nothing Then Exit Sub
+                                   If listed Then
+                                       t.Stop()
+                                       s02.btnBack.PerformClick()
+                                       Exit Sub
+                                   End If
+                                   listed = True
+                                   s02.cboMotor01.Text = "単相 AC200-240V"
+                                   s02.cboMotor04.Text = "速度制御タイプ"
+                                   s02.cboMotor00.Text = "BLBシリーズ"
+                                   s02.cboMotor02.Text = "ギヤなし"
+                                   s02.cboMotor03.Text = "なし"
+                                   s02.btnSelect.PerformClick()
+                                   act(s02)
+                               End Sub
+            ' The list's tilt warning, which it gives for every manual input, is closed.
+            ShownMessages(Sub()
+                              m07.Show()
+                              m07.radBrand0.Checked = True
+                              Type(m07, "textNum05=0.25 textNum06=1 textNum07=10 textNum04=1000 textNum01=1 textNum02=0.2 textNum03=0.5")
+                              t.Start()
+                              m07.btnNext.PerformClick()
+                          End Sub)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ManualInputMarksTheMotorsThatSuit()
+        ' Brushless, 0.25 N·m and 1 × 10^-4 kg·m² at 1000 r/min, 0.2 s up and down in 1 s, 0.5 s still:
+        ' acceleration torque Ta = (J0 + 1e-4) × 1000 / 0.2 × 2π/60, rated / peak torque at 1000 r/min.
+        ' BLB4120N (J0 0.25e-4, 0.4 / 0.6 N·m): Ta = 0.06545; load 0.4 / 0.25 = 1.60, peak 0.6 / 0.31545
+        ' = 1.90, rms 0.2069 → 1.93, each under 2: ＮＧ. BLB4200N (J0 0.55e-4, 0.64 / 0.96): Ta = 0.08116;
+        ' 2.56, 0.96 / 0.33116 = 2.90, rms 0.2084 → 3.07: ＯＫ.
+        Dim rows As New List(Of String)
+        OnOwnThread(Sub() OnBlbMotorList(Sub(s02)
+                                             For Each item As ListViewItem In s02.lsvMotor.Items
+                                                 rows.Add(String.Join(" ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(5).Select(Function(s) s.Text)))
+                                             Next
+                                         End Sub))
+        Assert.Equal({"BLB4120N ＮＧ 1.60 1.90 1.93", "BLB4200N ＯＫ 2.56 2.90 3.07"}, rows)
+    End Sub
+
+    <Fact>
+    Public Sub MotorChosenFromTheListKeepsItsMaxSpeedAndMountAngle()
+        ' A row selected and let go leaves nothing to go on with; BLB4200N (flange 90, 4000 r/min) then chosen
+        ' goes on with its own speed and angle, not the allowable inertia and speed that stand before them.
+        Dim workPath = SharedValues.PrintWorkPath
+        Dim nextAfterLettingGo = True
+        Try
+            SharedValues.PrintWorkPath = IO.Path.GetTempPath()
+            OnOwnThread(Sub() OnBlbMotorList(Sub(s02)
+                                                 s02.lsvMotor.Items(0).Selected = True
+                                                 s02.lsvMotor.Items(0).Selected = False
+                                                 nextAfterLettingGo = s02.btnNext.Enabled
+                                                 s02.lsvMotor.Items(1).Selected = True
+                                                 s02.BeginInvoke(New MethodInvoker(AddressOf s02.btnNext.PerformClick))
+                                             End Sub))
+        Finally
+            SharedValues.PrintWorkPath = workPath
+        End Try
+        Assert.False(nextAfterLettingGo)
+        Assert.Equal("BLB4200N", G_OMS1S02_Param.strMotorName)
+        Assert.Equal(4000D, G_OMS1S02_Param.decMaxSpeed)
+        Assert.Equal("90", G_OMS1S02_Param.strMountAngle)
+    End Sub
+
+    <Fact>
+    Public Sub SelfStartingAtAGivenSpeedWorksOutTheAmount()
+        ' A ball screw of lead 10 mm, driven self-starting at 120 r/min for 0.5 s, the amount not yet
+        ' worked out as on first entry: 120 / 60 × 0.5 × 10 mm = 10 mm.
         OnOwnThread(Sub()
                         StartAndMenu()
-                        G_Structure = 6
-
-                        ' Brushless, 0.25 N·m and 1 × 10^-4 kg·m² at 1000 r/min, 0.2 s up and down in 1 s, 0.5 s still:
-                        ' acceleration torque Ta = (J0 + 1e-4) × 1000 / 0.2 × 2π/60, rated / peak torque at 1000 r/min.
-                        ' BLB4120N (J0 0.25e-4, 0.4 / 0.6 N·m): Ta = 0.06545; load 0.4 / 0.25 = 1.60, peak 0.6 / 0.31545
-                        ' = 1.90, rms 0.2069 → 1.93, each under 2: ＮＧ. BLB4200N (J0 0.55e-4, 0.64 / 0.96): Ta = 0.08116;
-                        ' 2.56, 0.96 / 0.33116 = 2.90, rms 0.2084 → 3.07: ＯＫ.
-                        Dim rows As New List(Of String)
-                        Using m07 As New frmOMS1M07(), t As New Timer With {.Interval = 100}
-                            ' On the motor list, once no message is over it: AC200, speed control, BLB, no gear, no brake; search; back.
-                            AddHandler t.Tick, Sub()
-                                                   Dim s02 = Application.OpenForms.OfType(Of frmOMS1S02)().FirstOrDefault()
-                                                   If s02 Is Nothing OrElse Application.OpenForms(Application.OpenForms.Count - 1) IsNot s02 Then Exit Sub
-                                                   t.Stop()
-                                                   s02.cboMotor01.Text = "単相 AC200-240V"
-                                                   s02.cboMotor04.Text = "速度制御タイプ"
-                                                   s02.cboMotor00.Text = "BLBシリーズ"
-                                                   s02.cboMotor02.Text = "ギヤなし"
-                                                   s02.cboMotor03.Text = "なし"
-                                                   s02.btnSelect.PerformClick()
-                                                   For Each item As ListViewItem In s02.lsvMotor.Items
-                                                       rows.Add(String.Join(" ", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(5).Select(Function(s) s.Text)))
-                                                   Next
-                                                   s02.btnBack.PerformClick()
-                                               End Sub
-                            ' The list's tilt warning, which it gives for every manual input, is closed.
-                            ShownMessages(Sub()
-                                              m07.Show()
-                                              m07.radBrand0.Checked = True
-                                              Type(m07, "textNum05=0.25 textNum06=1 textNum07=10 textNum04=1000 textNum01=1 textNum02=0.2 textNum03=0.5")
-                                              t.Start()
-                                              m07.btnNext.PerformClick()
-                                          End Sub)
+                        G_Structure = 0 : G_dblUnit = 0.01 : G_Option(2) = 1 : G_Option(4) = 1 : G_Option(7) = 1
+                        G_OMS1S01_Param.dblNum(1) = 0.5 : G_OMS1S01_Param.dblNum(4) = 120
+                        Using s01 As New frmOMS1S01()
+                            Assert.True(CBool(CallPrivate(s01, "GetRpmValue", 0!)))
                         End Using
-                        Assert.Equal({"BLB4120N ＮＧ 1.60 1.90 1.93", "BLB4200N ＯＫ 2.56 2.90 3.07"}, rows)
+                        Assert.Equal(10D, G_AmtMov)
                     End Sub)
     End Sub
 
