@@ -771,7 +771,9 @@ Public Class frmJALNOTIA1M03
             MessageBox.Show(ex.Message, "JALNOTIA", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
-
+            If objFrmChild IsNot Nothing Then
+                objFrmChild.Dispose()
+            End If
         End Try
     End Sub
 #End Region
@@ -1543,7 +1545,9 @@ Public Class frmJALNOTIA1M03
     ''' <remarks></remarks>
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' Drawn on every paint in fixed pixel coordinates, over whatever image SetImage loaded.
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), 0, PictureBox1.Height, 102, 155)
+        Using pen As New Pen(Color.Black, 1)
+            e.Graphics.DrawLine(pen, 0, PictureBox1.Height, 102, 155)
+        End Using
     End Sub
 #End Region
 

@@ -814,7 +814,9 @@ Public Class frmJALNOTIA1M06
             System.Windows.Forms.MessageBox.Show(ex.Message, "JALNOTIA", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
-
+            If frm IsNot Nothing Then
+                frm.Dispose()
+            End If
         End Try
 
     End Sub
@@ -925,7 +927,7 @@ Public Class frmJALNOTIA1M06
             objCalcData = CCalcData.GetInstance
             intTAB = objCalcData.WorkInertiaTab
 
-            If intTAB = -1 Then
+            If intTAB = -1 OrElse rdoWork0.Checked Then
                 lblNum07.Text = String.Empty
                 lblNum06.Text = String.Empty
             Else
@@ -1653,7 +1655,9 @@ Public Class frmJALNOTIA1M06
     Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' Leader line in PictureBox1 coordinates, from (180,92) to the right edge at y 169. It is
         ' redrawn on every paint.
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), 180, 92, PictureBox1.Width, 169)
+        Using objPen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
+            e.Graphics.DrawLine(objPen, 180, 92, PictureBox1.Width, 169)
+        End Using
     End Sub
 
     Private Sub InitLoadColor()
