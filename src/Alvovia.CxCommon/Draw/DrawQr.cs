@@ -601,7 +601,7 @@ namespace Alvovia.CxCommon.Draw
             {
                 //描画ボックスの開始点座標と大きさをピクセルに変換
                 //ズーム対応
-                double calcScale = (double)calc.Scale * drawQr.Width / qrDraw.calcWidth;
+                double calcScale = calc.Scale * drawQr.Width / qrDraw.calcWidth;
                 x1 = (long)(x1 * calcScale + (x1 < 0 ? -0.5 : 0.5));
                 y1 = (long)(y1 * calcScale + (y1 < 0 ? -0.5 : 0.5));
                 x2 = (long)(x2 * calcScale + (x2 < 0 ? -0.5 : 0.5));

@@ -2261,25 +2261,25 @@ namespace Alvovia.CxCommon.Draw
                                 float X, Y;
                                 if (this.cxText.Effects == EmTextEffects.Emboss)
                                 {
-                                    X = drawWord.x + (float)(embossOffset.X);
-                                    Y = drawWord.y + (float)(embossOffset.Y);
+                                    X = drawWord.x + embossOffset.X;
+                                    Y = drawWord.y + embossOffset.Y;
                                 }
                                 else
                                 {
-                                    X = drawWord.x - (float)(embossOffset.X);
-                                    Y = drawWord.y - (float)(embossOffset.Y);
+                                    X = drawWord.x - embossOffset.X;
+                                    Y = drawWord.y - embossOffset.Y;
                                 }
                                 this.SelectDrawString(drawWord, new SolidBrush(this.kageColor2), X, Y);
                     
                                 if (this.cxText.Effects == EmTextEffects.Emboss)
                                 {//反対に
-                                    X = drawWord.x - (float)(embossOffset.X);
-                                    Y = drawWord.y - (float)(embossOffset.Y);
+                                    X = drawWord.x - embossOffset.X;
+                                    Y = drawWord.y - embossOffset.Y;
                                 }
                                 else
                                 {
-                                    X = drawWord.x + (float)(embossOffset.X);
-                                    Y = drawWord.y + (float)(embossOffset.Y);
+                                    X = drawWord.x + embossOffset.X;
+                                    Y = drawWord.y + embossOffset.Y;
                                 } 
                                 if (searchFlg)
                                 {

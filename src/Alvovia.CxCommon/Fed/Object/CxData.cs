@@ -160,7 +160,7 @@ namespace Alvovia.CxCommon.Fed.Object
 		{
 			// Requires this cell to sit in a list, because list.Columns and list.Rows are read
 			// unguarded.
-			CxList list = parentList as CxList;
+			CxList list = parentList;
 			// An end outside the grid becomes -1. With 5 columns, a merge column of 5 or more is
 			// dropped.
 			if (mergeColumn < 0 || mergeColumn > (list.Columns - 1))
@@ -236,7 +236,7 @@ namespace Alvovia.CxCommon.Fed.Object
 			{
 				return true;
 			}
-			CxData cell = mergeObj as CxData;
+			CxData cell = mergeObj;
 			if (cell == null)
 			{
 				return true;

@@ -433,12 +433,12 @@ namespace Alvovia.CxCommon.Fed.Object {
 
                 lengthOnLine = lineLength - length;
                 if(arrowPos == LINE_START_ARROW) {
-                    poOnLine.X =(int)((double)lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
-                    poOnLine.Y = (int)((double)lengthOnLine * - diffy/lineLength + pointArray[1].Y);
+                    poOnLine.X =(int)(lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
+                    poOnLine.Y = (int)(lengthOnLine * - diffy/lineLength + pointArray[1].Y);
                 }
                 if(arrowPos == LINE_END_ARROW) {
-                    poOnLine.X =(int)((double)lengthOnLine * diffx/ lineLength + y1Temp) ;
-                    poOnLine.Y = (int)((double)lengthOnLine * diffy/lineLength + x1Temp);
+                    poOnLine.X =(int)(lengthOnLine * diffx/ lineLength + y1Temp) ;
+                    poOnLine.Y = (int)(lengthOnLine * diffy/lineLength + x1Temp);
                 }
                 //その他の座標を求める
                 double moment = 0;
@@ -507,12 +507,12 @@ namespace Alvovia.CxCommon.Fed.Object {
                 }
                 lengthOnLine = lineLength - length;
                 if(arrowPos == LINE_START_ARROW) {
-                    poNo3.X =(int)((double)lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
-                    poNo3.Y = (int)((double)lengthOnLine * - diffy/lineLength + pointArray[1].Y);
+                    poNo3.X =(int)(lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
+                    poNo3.Y = (int)(lengthOnLine * - diffy/lineLength + pointArray[1].Y);
                 }
                 if(arrowPos == LINE_END_ARROW) {
-                    poNo3.X =(int)((double)lengthOnLine * diffx/ lineLength + y1Temp) ;
-                    poNo3.Y = (int)((double)lengthOnLine * diffy/lineLength + x1Temp);
+                    poNo3.X =(int)(lengthOnLine * diffx/ lineLength + y1Temp) ;
+                    poNo3.Y = (int)(lengthOnLine * diffy/lineLength + x1Temp);
                 }
                 switch (arrowStyle) {
                     case EmArrowType.OpenArrow:
@@ -606,12 +606,12 @@ namespace Alvovia.CxCommon.Fed.Object {
 
                 lengthOnLine = lineLength - length;
                 if(arrowPos == LINE_START_ARROW) {
-                    poOnLine.X =(int)((double)lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
-                    poOnLine.Y = (int)((double)lengthOnLine * - diffy/lineLength + pointArray[1].Y);
+                    poOnLine.X =(int)(lengthOnLine * - diffx/ lineLength + pointArray[1].X) ;
+                    poOnLine.Y = (int)(lengthOnLine * - diffy/lineLength + pointArray[1].Y);
                 }
                 if(arrowPos == LINE_END_ARROW) {
-                    poOnLine.X =(int)((double)lengthOnLine * diffx/ lineLength + y1Temp) ;
-                    poOnLine.Y = (int)((double)lengthOnLine * diffy/lineLength + x1Temp);
+                    poOnLine.X =(int)(lengthOnLine * diffx/ lineLength + y1Temp) ;
+                    poOnLine.Y = (int)(lengthOnLine * diffy/lineLength + x1Temp);
                 }
                 //その他の座標を求める
                 double moment = 0;
@@ -676,12 +676,12 @@ namespace Alvovia.CxCommon.Fed.Object {
                 }
                 lengthOnLine = lineLength - length;
                 if(arrowPos == LINE_START_ARROW) {
-                    poNo3.X =(float)((int)((double)lengthOnLine * - diffx/ lineLength + pointArray[1].X)) ;
-                    poNo3.Y = (float)((int)((double)lengthOnLine * - diffy/lineLength + pointArray[1].Y));
+                    poNo3.X =(float)((int)(lengthOnLine * - diffx/ lineLength + pointArray[1].X)) ;
+                    poNo3.Y = (float)((int)(lengthOnLine * - diffy/lineLength + pointArray[1].Y));
                 }
                 if(arrowPos == LINE_END_ARROW) {
-                    poNo3.X =(float)((int)((double)lengthOnLine * diffx/ lineLength + y1Temp)) ;
-                    poNo3.Y = (float)((int)((double)lengthOnLine * diffy/lineLength + x1Temp));
+                    poNo3.X =(float)((int)(lengthOnLine * diffx/ lineLength + y1Temp)) ;
+                    poNo3.Y = (float)((int)(lengthOnLine * diffy/lineLength + x1Temp));
                 }
                 switch (arrowStyle) {
                     case EmArrowType.OpenArrow:
