@@ -614,8 +614,7 @@ namespace Alvovia.CxCommon.Fed.Object
 			TextFormat wFormat = new TextFormat();
 			wFormat.Format = newFormat;
 			// A negative result from TextFormat.CheckFormat means the format is rejected.
-			bool wRetCode = (wFormat.CheckFormat() < 0) ? false : true;
-			return wRetCode;
+			return (wFormat.CheckFormat() < 0) ? false : true;
 		}
 	}
 }

@@ -611,8 +611,7 @@ namespace Alvovia.CxCommon.Fed.Object
 			Rectangle wRect = wData.GetRectangle();
 			// The visible rectangle runs from the list origin to the far corner of cell
 			// (visibleColumns-1, visibleRows-1).
-			Rectangle retRect = new Rectangle((int)StartX, (int)StartY, (int)(wRect.Right - StartX), (int)(wRect.Bottom - StartY));
-			return retRect;
+			return new Rectangle((int)StartX, (int)StartY, (int)(wRect.Right - StartX), (int)(wRect.Bottom - StartY));
 		}
 		/// <summary>
 		/// マージセルをセットする

@@ -267,8 +267,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 		{
 			// Searches the shared resource only and does not add to this page's list. A found font
 			// is written here only if GetFont was also called.
-			PdfFont pdfFont = control.PdfResource.FindFont(fontName, style);
-			return pdfFont;
+			return control.PdfResource.FindFont(fontName, style);
 		}
 		#endregion
 

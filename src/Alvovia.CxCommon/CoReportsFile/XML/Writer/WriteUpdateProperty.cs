@@ -1887,8 +1887,7 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
         private long WriteGroupPropChange(ref XmlTextWriter writer, ChangeData change)
         {
             // A group has no properties of its own and is written like a box.
-            long rc = this.WriteBoxPropChange(ref writer, change);
-            return rc;
+            return this.WriteBoxPropChange(ref writer, change);
         }
 
         #endregion グループ変更イベントのプロパティ値XML書込みメソッド
