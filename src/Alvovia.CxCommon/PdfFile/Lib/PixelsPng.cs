@@ -146,7 +146,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 int interlaceMethod = fileStream.ReadByte();
                 // Gray, with or without alpha, gives colorSpace 1. Everything else gives 2 until a
                 // PLTE chunk sets 0.
-                if ((colorType == 0) || (colorType == 4))
+                if ((colorType == COLORTYPE_GRAYSCALE) || (colorType == COLORTYPE_ALPHA))
                 {
                     base.colorSpace = 1;
                 }
@@ -154,14 +154,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 {
                     base.colorSpace = 2;
                 }
-                if (((colorType == 4) || (colorType == 6)) && (subObjFlg && this.SeparateAlpha()))
+                if (((colorType == COLORTYPE_ALPHA) || (colorType == COLORTYPE_COLOR_AND_ALPHA)) && (subObjFlg && this.SeparateAlpha()))
                 {
                     return;
                 }
                 // Interlaced data cannot be passed straight to the Flate predictor. The image is
                 // re-saved through System.Drawing to a temporary PNG and read again, and that
                 // second pass does not come back here.
-                if (interlaceMethod != 0)
+                if (interlaceMethod != INTERRACE_NONE)
                 {
                     Bitmap bitmap = new Bitmap(this.imageFileName);
                     this.tempFileName = base.control.WorkFile.GetTemporaryFileName();
@@ -207,7 +207,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                         {
                             this.ReadInt(fileStream);
                         }
-                        else if ("PLTE".Equals(chunkType) && (colorType == 3))
+                        else if ("PLTE".Equals(chunkType) && (colorType == COLORTYPE_INDEXED))
                         {
                             int paletteIndex;
                             // Three bytes per entry, so a 768-byte PLTE gives 256 entries. Any
@@ -231,7 +231,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                             }
                             buffer = new byte[chunkLength];
                             fileStream.Read(buffer, 0, chunkLength);
-                            if (colorType == 3)
+                            if (colorType == COLORTYPE_INDEXED)
                             {
                                 // Indexed images keep a /Mask only when every tRNS alpha is 0. Any
                                 // partial or full alpha value sends the image to the separator.
