@@ -228,7 +228,7 @@ namespace Alvovia.CxCommon.ExtChar
 						long currentPos = reader.BaseStream.Position;
 						// 定位到该表
 						reader.BaseStream.Seek( pointer, System.IO.SeekOrigin.Begin);
-						string classTag	= new string(CharsRead(4));
+						string classTag	= new string(CharsRead(TAG_SIZE));
 						if (CODE_TBL_TAG.Equals(classTag))
 						{
 							CodeTableData text = new CodeTableData();
@@ -330,7 +330,7 @@ namespace Alvovia.CxCommon.ExtChar
 				// value throws, and the catch below turns that into null.
 				reader.BaseStream.Seek(table.pointer[style], System.IO.SeekOrigin.Begin);
 				// 确认字体显示方式
-				string strTag = new string(CharsRead(4));
+				string strTag = new string(CharsRead(TAG_SIZE));
 				// The tag check rejects a pointer that does not land on the expected style table
 				// before any entry is read.
 				if (!STYLE_TBL_TAG[style].Equals(strTag))
