@@ -369,7 +369,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Cipher
 				byte[] idenBuf = System.BitConverter.GetBytes( cryptoIdentify448 );
 				if( isExport )
 				{
-					bitMax = 7;
+					bitMax = EXPORET_REGULATION_KEY_LENGTH;
 					idenBuf = System.BitConverter.GetBytes( cryptoIdentify56 );
 				}
 
