@@ -2083,9 +2083,9 @@ namespace Alvovia.CxCommon.Control.View
                 if (drawSize.Width < control_Width)
                 {
                     drawSize.Width = (control_Width - drawSize.Width) / 2;
-                    if (drawSize.Width < 4)
+                    if (drawSize.Width < VIEW_FRAME_MARGIN)
                     {
-                        drawSize.Width = 4;
+                        drawSize.Width = VIEW_FRAME_MARGIN;
                     }
                 }
                 else
@@ -2098,9 +2098,9 @@ namespace Alvovia.CxCommon.Control.View
                 if (drawSize.Height < control_Height)
                 {
                     drawSize.Height = (control_Height - drawSize.Height) / 2;
-                    if (drawSize.Height < 4)
+                    if (drawSize.Height < VIEW_FRAME_MARGIN)
                     {
-                        drawSize.Height = 4;
+                        drawSize.Height = VIEW_FRAME_MARGIN;
                     }
                 }
                 else
