@@ -264,24 +264,24 @@ namespace Alvovia.CxCommon.Fed.Object
 		//------------------------------------------------------------------------------
 		public override void Copy(CxBaseClass obj)
 		{
-			CxBar obj2 = (CxBar)obj;
+			CxBar bar = (CxBar)obj;
 
-			isField = obj2.isField;
+			isField = bar.isField;
 			// Only the stated length is copied, so the source array must hold at least that many
 			// bytes.
-			inputDataLength = obj2.InputDataLength;
+			inputDataLength = bar.InputDataLength;
 			// With a length of zero the inputData of this instance becomes empty, or null like the source.
 			if (inputDataLength>0)
 			{
 				inputData = new byte[inputDataLength];
-				Array.Copy(obj2.inputData,0,inputData,0,inputData.Length);
+				Array.Copy(bar.inputData,0,inputData,0,inputData.Length);
 			}
 			else
-				inputData = (obj2.inputData == null) ? null : new byte[0];
-			inputDataType = obj2.inputDataType;
-			adjustType = obj2.adjustType;
-			barcodeColor = obj2.barcodeColor;
-			dummyData = obj2.dummyData;
+				inputData = (bar.inputData == null) ? null : new byte[0];
+			inputDataType = bar.inputDataType;
+			adjustType = bar.adjustType;
+			barcodeColor = bar.barcodeColor;
+			dummyData = bar.dummyData;
 			// The base part is copied last, after the barcode fields.
 			base.Copy(obj);
 		}

@@ -80,7 +80,7 @@ namespace Alvovia.CxCommon.Fed.Object
 			
 			// The cast makes any other source type throw InvalidCastException before anything is
 			// copied.
-			CxLabel obj2 = (CxLabel)obj;
+			CxLabel label = (CxLabel)obj;
 
 			base.Copy(obj);
 		}

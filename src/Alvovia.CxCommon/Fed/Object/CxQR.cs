@@ -543,44 +543,44 @@ namespace Alvovia.CxCommon.Fed.Object
 		//------------------------------------------------------------------------------
 		public override void Copy(CxBaseClass obj)
 		{
-			CxQR obj2 = (CxQR)obj;
+			CxQR qr = (CxQR)obj;
 
-			divide = obj2.divide;
-			model = obj2.model;
-			eccLevel = obj2.eccLevel;
-			mask = obj2.mask;
-			version = obj2.version;
-			reserved = obj2.reserved;
-			fixedCell = obj2.fixedCell;
-			cellWidth = obj2.cellWidth;
-			cellHeight = obj2.cellHeight;
-			correctWidth = obj2.correctWidth;
-			correctHeight = obj2.correctHeight;
-			dummyCalcSize = obj2.dummyCalcSize;
-			qrPath = obj2.qrPath;
-			parentQR = obj2.parentQR;
-			dataDivide = obj2.dataDivide;
+			divide = qr.divide;
+			model = qr.model;
+			eccLevel = qr.eccLevel;
+			mask = qr.mask;
+			version = qr.version;
+			reserved = qr.reserved;
+			fixedCell = qr.fixedCell;
+			cellWidth = qr.cellWidth;
+			cellHeight = qr.cellHeight;
+			correctWidth = qr.correctWidth;
+			correctHeight = qr.correctHeight;
+			dummyCalcSize = qr.dummyCalcSize;
+			qrPath = qr.qrPath;
+			parentQR = qr.parentQR;
+			dataDivide = qr.dataDivide;
 			// The data-set flag and split settings are copied, so a clone keeps its place among
 			// divided parts.
-			setDataFlg = obj2.setDataFlg;
-			divideCount = obj2.divideCount;
-			divideSeq = obj2.divideSeq;
+			setDataFlg = qr.setDataFlg;
+			divideCount = qr.divideCount;
+			divideSeq = qr.divideSeq;
 			// Names are copied into this instance's own list, so later changes to one list do not
 			// show in the other.
 			childList.Clear();
-			for(int i=0; i<obj2.childList.Count; i++)
-				childList.Add(obj2.childList[i]);
-			fixedDataLength = obj2.fixedDataLength;
+			for(int i=0; i<qr.childList.Count; i++)
+				childList.Add(qr.childList[i]);
+			fixedDataLength = qr.fixedDataLength;
 			// With a length of zero the old fixedData of this instance is kept; otherwise the
 			// whole source array is copied, not just fixedDataLength bytes.
 			if (fixedDataLength>0)
 			{
-				fixedData = new byte[obj2.fixedData.Length];
-				Array.Copy(obj2.fixedData,0,fixedData,0,fixedData.Length);
+				fixedData = new byte[qr.fixedData.Length];
+				Array.Copy(qr.fixedData,0,fixedData,0,fixedData.Length);
 			}
-			dummyInput = obj2.dummyInput;
-			dummyDataType = obj2.dummyDataType;
-			dummyLength = obj2.dummyLength;
+			dummyInput = qr.dummyInput;
+			dummyDataType = qr.dummyDataType;
+			dummyLength = qr.dummyLength;
 			// The base part, including barcode data, is copied after the QR fields.
 			base.Copy(obj);
 		}
