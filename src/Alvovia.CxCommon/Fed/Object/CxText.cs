@@ -1096,10 +1096,10 @@ namespace Alvovia.CxCommon.Fed.Object
 		{
 			// Adds the two angles in degrees and reduces by quarter turns: 270 + 180 = 450, 450 /
 			// 90 = 5, 5 % 4 = 1, giving Angle90.
-			long num1 = (ConvEmAngleToNumber(angle1) + ConvEmAngleToNumber(angle2)) / 90;
-			long num2 = num1 % 4;
+			long quarterTurns = (ConvEmAngleToNumber(angle1) + ConvEmAngleToNumber(angle2)) / 90;
+			long turn = quarterTurns % 4;
 
-			switch(num2)
+			switch(turn)
 			{
 				case 1:
 					return EmAngle.Angle90;
