@@ -63,14 +63,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
         {
             byte[] buffer = new byte[4];
             int index = reder.Read(buffer, 0, 4);
-            byte[] buffer2 = new byte[4];
+            byte[] reversed = new byte[4];
             for (int i = 0; i < 4; i++)
             {
-                // index starts at the number of bytes read, so buffer[0] ends up at buffer2[3]
+                // index starts at the number of bytes read, so buffer[0] ends up at reversed[3]
                 // when four bytes were read.
-                buffer2[--index] = buffer[i];
+                reversed[--index] = buffer[i];
             }
-            return BitConverter.ToInt32(buffer2, 0);
+            return BitConverter.ToInt32(reversed, 0);
         }
 
         private string ReadString(FileStream reder, int byteCount)
@@ -344,16 +344,16 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                     // unless the depth is 16, so gray 0x00 0x80 at depth 8 gives "128 128".
                     for (int i = 0; (i + 1) < this.trans.Length; i += 2)
                     {
-                        int num2 = this.trans[i + 1] & 0xff;
+                        int sample = this.trans[i + 1] & 0xff;
                         if (base.bitsPerComponent == 0x10)
                         {
-                            num2 += (this.trans[i] & 0xff) << 8;
+                            sample += (this.trans[i] & 0xff) << 8;
                         }
                         if (str.Length > 0)
                         {
                             str = str + " ";
                         }
-                        str = str + string.Format("{0} {0}", num2);
+                        str = str + string.Format("{0} {0}", sample);
                     }
                 }
                 writer.Write(str + "] ");
