@@ -1229,21 +1229,21 @@ namespace Alvovia.CxCommon.Control.Edit
                         // The drag has already moved the polygon on screen. This measures the
                         // total shift from the first point's X at mouse down, moves the shape back
                         // by that amount, and then re-applies it as SlidePointX through
-                        // ChangeProperty. Example: start 1000, now 1300 gives num 300, an Offset
+                        // ChangeProperty. Example: start 1000, now 1300 gives shiftX 300, an Offset
                         // of -300, and a slide of 300.
                         if (polyObj.PointArray[0].X - (int)this.startXList[i] != 0)
                         {
-                            int num = polyObj.PointArray[0].X - (int)this.startXList[i];
-                            ht.Add(EmPropertyId.SlidePointX, num);
-                            polyObj.Offset(new Point(num * -1, 0));
+                            int shiftX = polyObj.PointArray[0].X - (int)this.startXList[i];
+                            ht.Add(EmPropertyId.SlidePointX, shiftX);
+                            polyObj.Offset(new Point(shiftX * -1, 0));
                         }
                         // The same restore-then-reapply step for the vertical shift, recorded as
                         // SlidePointY.
                         if (polyObj.PointArray[0].Y - (int)this.startYList[i] != 0)
                         {
-                            int num = polyObj.PointArray[0].Y - (int)this.startYList[i];
-                            ht.Add(EmPropertyId.SlidePointY, num);
-                            polyObj.Offset(new Point(0, num * -1));
+                            int shiftY = polyObj.PointArray[0].Y - (int)this.startYList[i];
+                            ht.Add(EmPropertyId.SlidePointY, shiftY);
+                            polyObj.Offset(new Point(0, shiftY * -1));
                         }
                     }
                     else
@@ -1280,13 +1280,13 @@ namespace Alvovia.CxCommon.Control.Edit
                 if (this.trackerHandle == EmTrackerHandle.RoundCorner)
                 {
                     CxRoundBox cxRoundBox = (CxRoundBox)this.selectTool[0];
-                    // The corner was resized live. The new size is kept in num, the old size is
-                    // restored, and ChangeProperty then sets num again.
+                    // The corner was resized live. The new size is kept in newSize, the old size
+                    // is restored, and ChangeProperty then sets newSize again.
                     if (this.undoRoundSize != cxRoundBox.RoundSize)
                     {
-                        long num = cxRoundBox.RoundSize;
+                        long newSize = cxRoundBox.RoundSize;
                         cxRoundBox.RoundSize = this.undoRoundSize;
-                        this.ChangeProperty(cxRoundBox, EmPropertyId.RoundBoxRoundSize, num);
+                        this.ChangeProperty(cxRoundBox, EmPropertyId.RoundBoxRoundSize, newSize);
                     }
                     // -1 means no corner size is recorded for the next gesture.
                     this.undoRoundSize = -1;
@@ -1321,7 +1321,7 @@ namespace Alvovia.CxCommon.Control.Edit
                 }
                 else
                 {
-                    int num = 0;
+                    int sizeCount = 0;
                     for (int i = 0; i < this.selectTool.Count; i++)
                     {
                         CxObject cxObject = this.selectTool[i];
@@ -1333,10 +1333,10 @@ namespace Alvovia.CxCommon.Control.Edit
                             Rectangle rectangle = this.rectList[i];
                             if (!rectangle.Equals(cxObject.GetRectangle()))
                             {
-                                Rectangle rectangle2 = cxObject.GetRectangle();
+                                Rectangle newRect = cxObject.GetRectangle();
                                 cxObject.SetRectangle(rectangle);
-                                this.ChangeProperty(cxObject, EmPropertyId.ObjectRectAngle, rectangle2);
-                                num++;
+                                this.ChangeProperty(cxObject, EmPropertyId.ObjectRectAngle, newRect);
+                                sizeCount++;
                             }
                         }
                     }
