@@ -1404,18 +1404,18 @@ namespace Alvovia.CxCommon.Draw
             // 下線
             if (this.cxText.UnderLine != EmDecorateLine.None)
             {
-                DrawLine temp2 = this.drawUnderLine[lineNo];
-                temp2.startPos.X = stX;
-                temp2.endPos.X = edX;
-                this.drawUnderLine[lineNo] = temp2;
+                DrawLine underLine = this.drawUnderLine[lineNo];
+                underLine.startPos.X = stX;
+                underLine.endPos.X = edX;
+                this.drawUnderLine[lineNo] = underLine;
             }
             // 取消線
             if (this.cxText.DeleteLine != EmDecorateLine.None)
             {
-                DrawLine temp3 = this.drawDeleteLine[lineNo];
-                temp3.startPos.X = stX;
-                temp3.endPos.X = edX;
-                this.drawDeleteLine[lineNo] = temp3;
+                DrawLine deleteLine = this.drawDeleteLine[lineNo];
+                deleteLine.startPos.X = stX;
+                deleteLine.endPos.X = edX;
+                this.drawDeleteLine[lineNo] = deleteLine;
             }
 
         }
@@ -1425,20 +1425,20 @@ namespace Alvovia.CxCommon.Draw
             // 下線
             if (this.cxText.UnderLine != EmDecorateLine.None)
             {
-                DrawLine temp2 = this.drawUnderLine[lineNo];
+                DrawLine underLine = this.drawUnderLine[lineNo];
                 // The underline sits at the bottom of the row; the strike-through sits at half its
                 // height.
-                temp2.startPos.Y = y + hight;
-                temp2.endPos.Y = temp2.startPos.Y;
-                this.drawUnderLine[lineNo] = temp2;
+                underLine.startPos.Y = y + hight;
+                underLine.endPos.Y = underLine.startPos.Y;
+                this.drawUnderLine[lineNo] = underLine;
             }
             // 取消線
             if (this.cxText.DeleteLine != EmDecorateLine.None)
             {
-                DrawLine temp3 = this.drawDeleteLine[lineNo];
-                temp3.startPos.Y = y + (hight / 2);
-                temp3.endPos.Y = temp3.startPos.Y;
-                this.drawDeleteLine[lineNo] = temp3;
+                DrawLine deleteLine = this.drawDeleteLine[lineNo];
+                deleteLine.startPos.Y = y + (hight / 2);
+                deleteLine.endPos.Y = deleteLine.startPos.Y;
+                this.drawDeleteLine[lineNo] = deleteLine;
             }
 
         }
@@ -2206,17 +2206,17 @@ namespace Alvovia.CxCommon.Draw
 
                         PointF offset = new PointF(designScaleFactor, designScaleFactor);
 
-                        PointF tesuto = PointF.Empty;
+                        PointF embossTwips = PointF.Empty;
                         PointF embossOffset = new PointF(1, 1);
                         // When printing, the emboss offset is 15000 twips converted at the calc
                         // scale, with 1 pixel as the minimum. Otherwise the offset is always 1
                         // pixel.
                         if (this.printing)
                         {
-                            tesuto.X = 15000;
-                            tesuto.Y = 15000;
-                            embossOffset.X = calc.TwipsToPixelX(tesuto.X);
-                            embossOffset.Y = calc.TwipsToPixelY(tesuto.Y);
+                            embossTwips.X = 15000;
+                            embossTwips.Y = 15000;
+                            embossOffset.X = calc.TwipsToPixelX(embossTwips.X);
+                            embossOffset.Y = calc.TwipsToPixelY(embossTwips.Y);
                         }
                         if (embossOffset.X < 1)
                         {
@@ -2769,12 +2769,13 @@ namespace Alvovia.CxCommon.Draw
             double rad = PI * origDiffAngle / 180;
             double sin = Math.Sin(rad);
             double cos = Math.Cos(rad);
-            double temp1 = extCharAdjust.X + adjust.X;
-            double temp2 = extCharAdjust.Y + adjust.Y;
-            // This is a standard 2D rotation of the offset vector (temp1, temp2) by origDiffAngle,
-            // rounded to whole units. At 90 degrees, x becomes temp2 and y becomes -temp1.
-            float gw0x = (float)Math.Round(temp2 * sin + temp1 * cos);
-            float gw0y = (float)Math.Round(temp2 * cos - temp1 * sin);
+            double offsetX = extCharAdjust.X + adjust.X;
+            double offsetY = extCharAdjust.Y + adjust.Y;
+            // This is a standard 2D rotation of the offset vector (offsetX, offsetY) by
+            // origDiffAngle, rounded to whole units. At 90 degrees, x becomes offsetY and y
+            // becomes -offsetX.
+            float gw0x = (float)Math.Round(offsetY * sin + offsetX * cos);
+            float gw0y = (float)Math.Round(offsetY * cos - offsetX * sin);
             // 外字登録が元図を使って作っているので、表示が小さくなる
             // 現象の補正処理
             gw0x *= (float)DrawBase.objectScale;
