@@ -1065,13 +1065,13 @@ namespace Alvovia.CxCommon.Fed.Printer
 					case EmPropertyId.PrinterDefaultSource:
 						// The paper source passes if any source the printer offers has the same
 						// RawKind.
-						bool flag = false;
+						bool sourceFound = false;
 						foreach(PaperSource source in printer.PaperSources)
 						{
 							if(source.RawKind == defaultSource)
-								flag=true;
+								sourceFound=true;
 						}
-						if(flag == false)
+						if(sourceFound == false)
 							throwError.ThrowKey("Alvovia.CxCommon.Error.PrinterPaperSource");
 						break;
 
