@@ -827,8 +827,8 @@ namespace Alvovia.CxCommon.Control.View
 		/// <returns>true:設定あり false:設定なし</returns>
 		public bool CheckKeyAssign(Keys keyData)
 		{
-			int num = keyAssignList.IndexOf(keyData);
-			if (num != -1)
+			int index = keyAssignList.IndexOf(keyData);
+			if (index != -1)
 			{
 				return false;
 			}
