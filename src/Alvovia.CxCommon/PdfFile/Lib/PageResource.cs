@@ -242,13 +242,13 @@ namespace Alvovia.CxCommon.PdfFile.Lib
 			writer.Write(" << ");
 			foreach (PdfFont font in fontMap)
 			{
-				long num = font.GetObjectNo();
+				long objectNo = font.GetObjectNo();
 				writer.WriteEOL();
 
 				writer.Write("/");
 				writer.Write(font.GetResName());
 				writer.WriteSpace();
-				writer.Write(num);
+				writer.Write(objectNo);
 				writer.Write(" 0 R");
 			}
 
