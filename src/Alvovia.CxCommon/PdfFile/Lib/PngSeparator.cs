@@ -77,14 +77,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                     return false;
                 }
 
-                Type gray256transparent = module.GetType("System.Windows.Media.Imaging.BitmapPalettes");
-                MethodInfo getGray256Transparent = gray256transparent.GetMethod("get_Gray256Transparent");
+                Type bitmapPalettesType = module.GetType("System.Windows.Media.Imaging.BitmapPalettes");
+                MethodInfo getGray256Transparent = bitmapPalettesType.GetMethod("get_Gray256Transparent");
                 
-                object obj = getGray256Transparent.Invoke(gray256transparent, new object[] { });
+                object palette = getGray256Transparent.Invoke(bitmapPalettesType, new object[] { });
 
-                Type ot = module.GetType("System.Windows.Media.PixelFormats");
-                MethodInfo get_obj = ot.GetMethod("get_Gray8");
-                object objPixelFormats = get_obj.Invoke(ot, new object[] { });
+                Type pixelFormatsType = module.GetType("System.Windows.Media.PixelFormats");
+                MethodInfo getGray8 = pixelFormatsType.GetMethod("get_Gray8");
+                object objPixelFormats = getGray8.Invoke(pixelFormatsType, new object[] { });
 
                 Type br =  module.GetType("System.Windows.Media.Imaging.BitmapSource");
 
@@ -94,7 +94,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 arg[2] = 96;
                 arg[3] = 96;
                 arg[4] = objPixelFormats;
-                arg[5] = obj;
+                arg[5] = palette;
                 arg[6] = imgalpha;
                 arg[7] = jmsk;
 
