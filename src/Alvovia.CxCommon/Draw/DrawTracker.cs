@@ -11,7 +11,7 @@ namespace Alvovia.CxCommon.Draw
     internal class DrawTracker : DrawBase
     {
         private Brush brush = new SolidBrush(Color.Black);
-        private Brush brush2 = new SolidBrush(Color.White);
+        private Brush whiteBrush = new SolidBrush(Color.White);
         private System.Drawing.Point offset = System.Drawing.Point.Empty;
         private System.Drawing.Pen pen;
         public static int TRACKER_SIZE_TWIPS = 0x186a0;
@@ -150,7 +150,7 @@ namespace Alvovia.CxCommon.Draw
                 baseRect.Width = TRACKER_SIZE_TWIPS;
                 baseRect.Height = TRACKER_SIZE_TWIPS;
                 baseRect.Offset(this.offset);
-                this.FillRectangle(this.brush2, baseRect);
+                this.FillRectangle(this.whiteBrush, baseRect);
                 this.DrawRectangle(this.pen, baseRect);
             }
         }
