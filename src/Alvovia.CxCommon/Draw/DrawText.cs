@@ -2069,18 +2069,18 @@ namespace Alvovia.CxCommon.Draw
                             // At 180 and 270 degrees the stored position marks the far edge of the
                             // character, so the string is aligned Far rather than moved by its
                             // width.
-                            this.stringFormat.Alignment = StringAlignment.Far;	//Phase4では右詰更新時に180°の場合は座標に文字幅分の位置を持っていないため
+                            this.stringFormat.Alignment = StringAlignment.Far;	//右詰更新時に180°の場合は座標に文字幅分の位置を持っていないため
                             angle = 180;
                             break;
                         case EmAngle.Angle270:
                             angle = 90;
-                            this.stringFormat.LineAlignment = StringAlignment.Far;	//Phase4では右詰更新時に270°の場合は座標に文字幅分の位置を持っていないため
+                            this.stringFormat.LineAlignment = StringAlignment.Far;	//右詰更新時に270°の場合は座標に文字幅分の位置を持っていないため
                             break;
                         default:
                             angle = 0;
                             break;
                     }
-                    #region Phase4座標計算処理
+                    #region 座標計算処理
                     // This is the gap between the line height's ascent and the baseline, minus 12%
                     // of the line height, converted to pixels. For example, maxHight 300 and
                     // maxAscent 240 give 300 - 240 - 36 = 24 twips before conversion.

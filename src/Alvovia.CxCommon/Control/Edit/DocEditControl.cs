@@ -779,7 +779,7 @@ namespace Alvovia.CxCommon.Control.Edit
         {
             if (this.selectTool.Count > 0)
             {
-                #region ADD MARK200608631: 選択を解除する度に、下からWindowsMsgを書くために、そのコードを修正
+                #region 選択を解除する度に、下からWindowsMsgを書くために、そのコードを修正
 
 
                 // Objects are released one by one, last first, before the final ReleaseAll.
@@ -949,7 +949,7 @@ namespace Alvovia.CxCommon.Control.Edit
         /// <returns>指定の位置にあるオブジェクト</returns>
         private CxObject ObjectAt(Point point)
         {
-            #region ADD MARK200608631: 選択対象が空っぽの場合、ObjecAt操作がぬけ
+            #region 選択対象が空っぽの場合、ObjecAt操作がぬけ
 
 
             // Without edit objects on this page, no hit test is done and null is returned.
@@ -1756,7 +1756,7 @@ namespace Alvovia.CxCommon.Control.Edit
                                     newRect.Y = data.GetRectangle().Y;
                                 }
 
-                                #region MOD MARK200608611: 画像をサイズ変更する場合, 比率保持属性の場合、
+                                #region 画像をサイズ変更する場合, 比率保持属性の場合、
                                 //           残りの値が小、大を入力しない場合は、場所を変更しない。
                                 if (data.ObjectType == EmObjectType.Image)
                                 {
@@ -2500,7 +2500,7 @@ namespace Alvovia.CxCommon.Control.Edit
                     case SHIFT_RIGHT:
                         // Polygons are excluded from keyboard resizing.
                         List<CxObject> copylist = new List<CxObject>();
-                        #region MOD MARK200608631:
+                        #region
 
                         foreach (CxObject cxObject in this.selectTool)
                         {
@@ -2579,7 +2579,7 @@ namespace Alvovia.CxCommon.Control.Edit
                     case Keys.Down:
                         foreach (CxObject cxObject in this.selectTool)
                         {
-                            #region ADD MARK200608611: アニメーションのためのコード
+                            #region アニメーションのためのコード
                             Rectangle rect = cxObject.GetRectangle();
                             #endregion
                             if (cxObject is CxPolygon)

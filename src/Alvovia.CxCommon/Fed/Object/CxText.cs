@@ -60,7 +60,7 @@ namespace Alvovia.CxCommon.Fed.Object
 		// 袋文字の袋の色
 		private Color outlineFillColor;
 
-		// 影のオフセット( 20030428 の 2] によるオフセットの設定　影のＸ座標とＹ座標を使用する )
+		// 影のオフセット( 影のＸ座標とＹ座標を使用する )
 		private bool shadowOffset;
 		private long shadowOffsetX;
 		private long shadowOffsetY;
@@ -828,7 +828,6 @@ namespace Alvovia.CxCommon.Fed.Object
 			italic			= org.italic;
 			effects			= org.effects;
 			shadowColor = org.shadowColor;
-			// 20030428 の 3] によるコピー忘れ
 			shadowOffset = org.shadowOffset;
 			shadowOffsetX = org.shadowOffsetX;
 			shadowOffsetY = org.shadowOffsetY;
