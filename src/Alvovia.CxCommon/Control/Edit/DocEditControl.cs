@@ -779,7 +779,7 @@ namespace Alvovia.CxCommon.Control.Edit
         {
             if (this.selectTool.Count > 0)
             {
-                #region ADD MARK200608631: 選択を解除する度に、下からWindowsMsgを書くために、そのコードを修正
+                #region 選択を解除する度に、下からWindowsMsgを書くために、そのコードを修正
 
 
                 // Objects are released one by one, last first, before the final ReleaseAll.
@@ -949,7 +949,7 @@ namespace Alvovia.CxCommon.Control.Edit
         /// <returns>指定の位置にあるオブジェクト</returns>
         private CxObject ObjectAt(Point point)
         {
-            #region ADD MARK200608631: 選択対象が空っぽの場合、ObjecAt操作がぬけ
+            #region 選択対象が空っぽの場合、ObjecAt操作がぬけ
 
 
             // Without edit objects on this page, no hit test is done and null is returned.
@@ -1229,21 +1229,21 @@ namespace Alvovia.CxCommon.Control.Edit
                         // The drag has already moved the polygon on screen. This measures the
                         // total shift from the first point's X at mouse down, moves the shape back
                         // by that amount, and then re-applies it as SlidePointX through
-                        // ChangeProperty. Example: start 1000, now 1300 gives num 300, an Offset
+                        // ChangeProperty. Example: start 1000, now 1300 gives shiftX 300, an Offset
                         // of -300, and a slide of 300.
                         if (polyObj.PointArray[0].X - (int)this.startXList[i] != 0)
                         {
-                            int num = polyObj.PointArray[0].X - (int)this.startXList[i];
-                            ht.Add(EmPropertyId.SlidePointX, num);
-                            polyObj.Offset(new Point(num * -1, 0));
+                            int shiftX = polyObj.PointArray[0].X - (int)this.startXList[i];
+                            ht.Add(EmPropertyId.SlidePointX, shiftX);
+                            polyObj.Offset(new Point(shiftX * -1, 0));
                         }
                         // The same restore-then-reapply step for the vertical shift, recorded as
                         // SlidePointY.
                         if (polyObj.PointArray[0].Y - (int)this.startYList[i] != 0)
                         {
-                            int num = polyObj.PointArray[0].Y - (int)this.startYList[i];
-                            ht.Add(EmPropertyId.SlidePointY, num);
-                            polyObj.Offset(new Point(0, num * -1));
+                            int shiftY = polyObj.PointArray[0].Y - (int)this.startYList[i];
+                            ht.Add(EmPropertyId.SlidePointY, shiftY);
+                            polyObj.Offset(new Point(0, shiftY * -1));
                         }
                     }
                     else
@@ -1280,13 +1280,13 @@ namespace Alvovia.CxCommon.Control.Edit
                 if (this.trackerHandle == EmTrackerHandle.RoundCorner)
                 {
                     CxRoundBox cxRoundBox = (CxRoundBox)this.selectTool[0];
-                    // The corner was resized live. The new size is kept in num, the old size is
-                    // restored, and ChangeProperty then sets num again.
+                    // The corner was resized live. The new size is kept in newSize, the old size
+                    // is restored, and ChangeProperty then sets newSize again.
                     if (this.undoRoundSize != cxRoundBox.RoundSize)
                     {
-                        long num = cxRoundBox.RoundSize;
+                        long newSize = cxRoundBox.RoundSize;
                         cxRoundBox.RoundSize = this.undoRoundSize;
-                        this.ChangeProperty(cxRoundBox, EmPropertyId.RoundBoxRoundSize, num);
+                        this.ChangeProperty(cxRoundBox, EmPropertyId.RoundBoxRoundSize, newSize);
                     }
                     // -1 means no corner size is recorded for the next gesture.
                     this.undoRoundSize = -1;
@@ -1321,7 +1321,7 @@ namespace Alvovia.CxCommon.Control.Edit
                 }
                 else
                 {
-                    int num = 0;
+                    int sizeCount = 0;
                     for (int i = 0; i < this.selectTool.Count; i++)
                     {
                         CxObject cxObject = this.selectTool[i];
@@ -1333,10 +1333,10 @@ namespace Alvovia.CxCommon.Control.Edit
                             Rectangle rectangle = this.rectList[i];
                             if (!rectangle.Equals(cxObject.GetRectangle()))
                             {
-                                Rectangle rectangle2 = cxObject.GetRectangle();
+                                Rectangle newRect = cxObject.GetRectangle();
                                 cxObject.SetRectangle(rectangle);
-                                this.ChangeProperty(cxObject, EmPropertyId.ObjectRectAngle, rectangle2);
-                                num++;
+                                this.ChangeProperty(cxObject, EmPropertyId.ObjectRectAngle, newRect);
+                                sizeCount++;
                             }
                         }
                     }
@@ -1756,7 +1756,7 @@ namespace Alvovia.CxCommon.Control.Edit
                                     newRect.Y = data.GetRectangle().Y;
                                 }
 
-                                #region MOD MARK200608611: 画像をサイズ変更する場合, 比率保持属性の場合、
+                                #region 画像をサイズ変更する場合, 比率保持属性の場合、
                                 //           残りの値が小、大を入力しない場合は、場所を変更しない。
                                 if (data.ObjectType == EmObjectType.Image)
                                 {
@@ -2500,7 +2500,7 @@ namespace Alvovia.CxCommon.Control.Edit
                     case SHIFT_RIGHT:
                         // Polygons are excluded from keyboard resizing.
                         List<CxObject> copylist = new List<CxObject>();
-                        #region MOD MARK200608631:
+                        #region
 
                         foreach (CxObject cxObject in this.selectTool)
                         {
@@ -2579,7 +2579,7 @@ namespace Alvovia.CxCommon.Control.Edit
                     case Keys.Down:
                         foreach (CxObject cxObject in this.selectTool)
                         {
-                            #region ADD MARK200608611: アニメーションのためのコード
+                            #region アニメーションのためのコード
                             Rectangle rect = cxObject.GetRectangle();
                             #endregion
                             if (cxObject is CxPolygon)

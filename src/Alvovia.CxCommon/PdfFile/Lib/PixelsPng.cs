@@ -63,14 +63,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
         {
             byte[] buffer = new byte[4];
             int index = reder.Read(buffer, 0, 4);
-            byte[] buffer2 = new byte[4];
+            byte[] reversed = new byte[4];
             for (int i = 0; i < 4; i++)
             {
-                // index starts at the number of bytes read, so buffer[0] ends up at buffer2[3]
+                // index starts at the number of bytes read, so buffer[0] ends up at reversed[3]
                 // when four bytes were read.
-                buffer2[--index] = buffer[i];
+                reversed[--index] = buffer[i];
             }
-            return BitConverter.ToInt32(buffer2, 0);
+            return BitConverter.ToInt32(reversed, 0);
         }
 
         private string ReadString(FileStream reder, int byteCount)
@@ -146,7 +146,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 int interlaceMethod = fileStream.ReadByte();
                 // Gray, with or without alpha, gives colorSpace 1. Everything else gives 2 until a
                 // PLTE chunk sets 0.
-                if ((colorType == 0) || (colorType == 4))
+                if ((colorType == COLORTYPE_GRAYSCALE) || (colorType == COLORTYPE_ALPHA))
                 {
                     base.colorSpace = 1;
                 }
@@ -154,14 +154,14 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                 {
                     base.colorSpace = 2;
                 }
-                if (((colorType == 4) || (colorType == 6)) && (subObjFlg && this.SeparateAlpha()))
+                if (((colorType == COLORTYPE_ALPHA) || (colorType == COLORTYPE_COLOR_AND_ALPHA)) && (subObjFlg && this.SeparateAlpha()))
                 {
                     return;
                 }
                 // Interlaced data cannot be passed straight to the Flate predictor. The image is
                 // re-saved through System.Drawing to a temporary PNG and read again, and that
                 // second pass does not come back here.
-                if (interlaceMethod != 0)
+                if (interlaceMethod != INTERRACE_NONE)
                 {
                     Bitmap bitmap = new Bitmap(this.imageFileName);
                     this.tempFileName = base.control.WorkFile.GetTemporaryFileName();
@@ -207,7 +207,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                         {
                             this.ReadInt(fileStream);
                         }
-                        else if ("PLTE".Equals(chunkType) && (colorType == 3))
+                        else if ("PLTE".Equals(chunkType) && (colorType == COLORTYPE_INDEXED))
                         {
                             int paletteIndex;
                             // Three bytes per entry, so a 768-byte PLTE gives 256 entries. Any
@@ -231,7 +231,7 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                             }
                             buffer = new byte[chunkLength];
                             fileStream.Read(buffer, 0, chunkLength);
-                            if (colorType == 3)
+                            if (colorType == COLORTYPE_INDEXED)
                             {
                                 // Indexed images keep a /Mask only when every tRNS alpha is 0. Any
                                 // partial or full alpha value sends the image to the separator.
@@ -344,16 +344,16 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                     // unless the depth is 16, so gray 0x00 0x80 at depth 8 gives "128 128".
                     for (int i = 0; (i + 1) < this.trans.Length; i += 2)
                     {
-                        int num2 = this.trans[i + 1] & 0xff;
+                        int sample = this.trans[i + 1] & 0xff;
                         if (base.bitsPerComponent == 0x10)
                         {
-                            num2 += (this.trans[i] & 0xff) << 8;
+                            sample += (this.trans[i] & 0xff) << 8;
                         }
                         if (str.Length > 0)
                         {
                             str = str + " ";
                         }
-                        str = str + string.Format("{0} {0}", num2);
+                        str = str + string.Format("{0} {0}", sample);
                     }
                 }
                 writer.Write(str + "] ");
