@@ -178,7 +178,7 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public ConAdjustType AdjustType
 		{
-			get { return EnumConv.BarAdjustToEnum((EmBarAdjustType)GetProperty((EmPropertyId)204)); }
+			get { return EnumConv.BarAdjustToEnum((EmBarAdjustType)GetProperty(EmPropertyId.BarAdjustType)); }
 			set
 			{
 				// Logging stays off while the side effect on StandardSize is written, and is
@@ -191,11 +191,11 @@ namespace Alvovia.CnDraw.Object
 					&& value != ConAdjustType.OutputDpi)
 				{
 					//基準サイズの正値をfalseにする
-					ChangeProperty((EmPropertyId)213, false);
+					ChangeProperty(EmPropertyId.BarcodeStdSize, false);
 				}
 
 				Logger.outLogFlg = true;
-				ChangeProperty((EmPropertyId)204, (int)EnumConv.EnumToBarAdjustType(value), value);
+				ChangeProperty(EmPropertyId.BarAdjustType, (int)EnumConv.EnumToBarAdjustType(value), value);
 			}
 		}
 
@@ -205,10 +205,10 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public long BarAdjust
 		{
-			get { return (long)GetProperty((EmPropertyId)210); }
+			get { return (long)GetProperty(EmPropertyId.BarcodeBarAdjust); }
 			set
 			{
-				ChangeProperty((EmPropertyId)210, value);
+				ChangeProperty(EmPropertyId.BarcodeBarAdjust, value);
 			}
 		}
 
@@ -217,7 +217,7 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public ConBarcodeType BarcodeType
 		{
-			get { return EnumConv.BarcodeTypeToEnum((EmBarcodeType)GetProperty((EmPropertyId)207)); }
+			get { return EnumConv.BarcodeTypeToEnum((EmBarcodeType)GetProperty(EmPropertyId.BarcodeBarcodeType)); }
 		}
 
 		//*****************************************************************
@@ -226,7 +226,7 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public long MinimumBarWidth
 		{
-			get { return (long)GetProperty((EmPropertyId)209); }
+			get { return (long)GetProperty(EmPropertyId.BarcodeBarWidth); }
 			set
 			{
 				// A width of zero or less is reported through the log call; the value is still
@@ -235,7 +235,7 @@ namespace Alvovia.CnDraw.Object
 				{
 					CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdMinimumBarWidth"));
 				}
-				ChangeProperty((EmPropertyId)209, value);
+				ChangeProperty(EmPropertyId.BarcodeBarWidth, value);
 			}
 		}
 
@@ -245,10 +245,10 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public bool CheckDigit
 		{
-			get { return (bool)GetProperty((EmPropertyId)208); }
+			get { return (bool)GetProperty(EmPropertyId.BarcodeCheckDigit); }
 			set
 			{
-				ChangeProperty((EmPropertyId)208, value);
+				ChangeProperty(EmPropertyId.BarcodeCheckDigit, value);
 			}
 		}
 
@@ -258,7 +258,7 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public ConDirection Direction
 		{
-			get { return EnumConv.DirectionToEnum((EmDirection)GetProperty((EmPropertyId)59)); }
+			get { return EnumConv.DirectionToEnum((EmDirection)GetProperty(EmPropertyId.ObjectDirection)); }
 			set
 			{
 				// The new position is worked out from the current width and height before the
@@ -268,9 +268,9 @@ namespace Alvovia.CnDraw.Object
 					cxObject.Width, cxObject.Height);
 				// Direction is written first, then the X and Y values of the recalculated
 				// position, so the object keeps its place after turning.
-				ChangeProperty((EmPropertyId)59, (int)EnumConv.EnumToDirection(value), value);
-				ChangeProperty((EmPropertyId)51, (long)point.X);
-				ChangeProperty((EmPropertyId)52, (long)point.Y);
+				ChangeProperty(EmPropertyId.ObjectDirection, (int)EnumConv.EnumToDirection(value), value);
+				ChangeProperty(EmPropertyId.ObjectStartX, (long)point.X);
+				ChangeProperty(EmPropertyId.ObjectStartY, (long)point.Y);
 			}
 		}
 
@@ -280,7 +280,7 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public bool StandardSize
 		{
-			get { return (bool)GetProperty((EmPropertyId)213); }
+			get { return (bool)GetProperty(EmPropertyId.BarcodeStdSize); }
 			set
 			{
 				Logger.outLogFlg = false;
@@ -295,12 +295,12 @@ namespace Alvovia.CnDraw.Object
 				// rule in the AdjustType setter.
 				if (value)
 				{
-					ChangeProperty((EmPropertyId)204,
+					ChangeProperty(EmPropertyId.BarAdjustType,
 						(int)EnumConv.EnumToBarAdjustType(ConAdjustType.OutputDpi));
 				}
 
 				Logger.outLogFlg = true;
-				ChangeProperty((EmPropertyId)213, value);
+				ChangeProperty(EmPropertyId.BarcodeStdSize, value);
 			}
 		}
 
@@ -309,10 +309,10 @@ namespace Alvovia.CnDraw.Object
 		//*****************************************************************
 		public Color ForeColor
 		{
-			get { return (Color)GetProperty((EmPropertyId)205); }
+			get { return (Color)GetProperty(EmPropertyId.BarBarcodeColor); }
 			set
 			{
-				ChangeProperty((EmPropertyId)205, value);
+				ChangeProperty(EmPropertyId.BarBarcodeColor, value);
 			}
 		}
 
@@ -323,14 +323,14 @@ namespace Alvovia.CnDraw.Object
 		{
 			get 
 			{ 
-				return (string)GetProperty((EmPropertyId)201); 
+				return (string)GetProperty(EmPropertyId.BarInputData); 
 			}
 			set 
 			{
 				NullCheck(value);
 
                 //中身がなんであれ取りあえず格納
-				ChangeProperty((EmPropertyId)201, value);
+				ChangeProperty(EmPropertyId.BarInputData, value);
 
                 //検査
 				long ret = ((CxBarcode)cxObject).ValidDataCheck();
