@@ -338,15 +338,15 @@ namespace Alvovia.CnDraw.Object
 				// bad length; any other result is treated as valid.
 				switch (ret)
 				{
-					case -5:
+					case CxBarcode.ERR_BARRANGE:
 						WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.BarcodeRange"));
 						break;
 
-					case -2:
+					case CxBarcode.ERR_BARCHAR:
 						WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.BarcodeChar"));
 						break;
 
-					case -1:
+					case CxBarcode.ERR_BARLENGTH:
 						WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.BarcodeLength"));
 						break;
 				}
