@@ -121,10 +121,10 @@ namespace Alvovia.CnDraw
 			string key = string.Empty;
 
 			//ここから、イメージ名の変更時のログキーの一意な値
-			if ((int)changeId == 169)
+			if (changeId == EmPropertyId.ListReleaseMergeCell)
 			{
-				// For property 169, the data must be a "column:row" string; without a colon, or
-				// with non-numeric parts, Substring or Convert throws.
+				// For ListReleaseMergeCell, the data must be a "column:row" string; without a colon,
+				// or with non-numeric parts, Substring or Convert throws.
 				string strKey = data as string;
 				int skey = strKey.IndexOf(":");
 
@@ -134,7 +134,8 @@ namespace Alvovia.CnDraw
 
 				CxData ss = (obj as CxList).GetCellData(k, i);
 				// The key joins the merge cell's column, row, merge column and merge row, for
-				// example "2:3:1:1", and is later compared with the data of a pending 168 entry.
+				// example "2:3:1:1", and is later compared with the data of a pending ListMergeCell
+				// entry.
 				key = ss.MergeObj.Column + ":" + ss.MergeObj.Row +
 					":" + ss.MergeObj.MergeColumn + ":" + ss.MergeObj.MergeRow;
 			}
@@ -158,21 +159,21 @@ namespace Alvovia.CnDraw
 					{
 						ChangeData wk = pc.ChangeList[i];
 
-						// Entries for property 168 are always appended and never merged, so
-						// several file additions can be queued.
-						if ((int)wk.ChangeId == 168)		//ファイル名データベースの追加時
+						// ListMergeCell entries are always appended and never replace an earlier one,
+						// so several merges can be queued.
+						if (wk.ChangeId == EmPropertyId.ListMergeCell)
 						{
 							objPC.ChangeList.Add(wk);
 						}
-						else if ((int)wk.ChangeId == 169)	//イメージ名データベース内容の追加時 
+						else if (wk.ChangeId == EmPropertyId.ListReleaseMergeCell)
 						{
 							bool addAdd = false;
 							foreach (ChangeData data2 in objPC.ChangeList)
 							{
-								// A 169 change that matches a pending 168 entry with the same key
-								// cancels it: the 168 entry is removed and the 169 change is not
+								// A release whose key matches a pending ListMergeCell entry cancels
+								// it: the merge entry is removed and the release is not
 								// recorded.
-								if ((int)data2.ChangeId == 168 && data2.Data.Equals(key))
+								if (data2.ChangeId == EmPropertyId.ListMergeCell && data2.Data.Equals(key))
 								{
 									objPC.ChangeList.Remove(data2);
 									addAdd = true;
