@@ -412,12 +412,12 @@ namespace Alvovia.CnDraw
 					//移動した時点でのデータ取得
 					switch (value.ChangeId)
 					{
-						// Only the left and top values of the content rectangle and display area
-						// are collected; width and height changes are left out.
-						case (EmPropertyId)44:	//内容矩形（左端)
-						case (EmPropertyId)45:	//内容矩形（上端）
-						case (EmPropertyId)61:	//表示領域（左端）
-						case (EmPropertyId)62:	//表示領域（上端）
+						// Only the moves of a layer or object to the front or to the back of the
+						// display order are collected.
+						case EmPropertyId.LayerPositionTop:
+						case EmPropertyId.LayerPositionBottom:
+						case EmPropertyId.ObjectPositionTop:
+						case EmPropertyId.ObjectPositionBottom:
 							if (retPropChange == null)
 							{
 								retPropChange = new PropChange();
