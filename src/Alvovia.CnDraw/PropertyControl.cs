@@ -524,7 +524,7 @@ namespace Alvovia.CnDraw
 
 			//単位変換（１００分の１ポイント）
 			return CnDraw.unitConvert.GetUnitToUnit(
-				(EmUnit)14, unitValue, emUnit);
+				EmUnit.Point100, unitValue, emUnit);
 		}
 	}
 }
