@@ -1010,9 +1010,9 @@ namespace Alvovia.CnView
 				bool showMain = false, showPage = false, showScale = false;
 				#endregion
 
-				if ( (this.showToolBars & 1) == 1 ) showMain = true;
-				if ( (this.showToolBars & 2) == 2 ) showPage = true;
-				if ( (this.showToolBars & 4) == 4 ) showScale = true;
+				if ( (this.showToolBars & (long)ConToolBars.MainBar) == (long)ConToolBars.MainBar ) showMain = true;
+				if ( (this.showToolBars & (long)ConToolBars.PageBar) == (long)ConToolBars.PageBar ) showPage = true;
+				if ( (this.showToolBars & (long)ConToolBars.ScaleBar) == (long)ConToolBars.ScaleBar ) showScale = true;
 				toolBarManager.ShowControl(this.plMain, showMain, showMain);
 				toolBarManager.ShowControl(this.plPage, showPage, showPage);
 				toolBarManager.ShowControl(this.plScale, showScale, showScale);
