@@ -1637,8 +1637,8 @@ namespace Alvovia.CnView
 		public ConError PrintOut()
 		{
 			if ( !docOpened ) return  ConError.ErrNotOpenDocument;
-			// Option 2 prints with no dialog and no Printing events.
-			return PrintOut("", viewCtl.DocumentIO.DocumentName, 2);
+			// ProgressDialog alone prints with no printer dialog and no Printing events.
+			return PrintOut("", viewCtl.DocumentIO.DocumentName, (long)ConPrintOut.ProgressDialog);
 		}
 		#endregion
 
@@ -1651,7 +1651,7 @@ namespace Alvovia.CnView
 		public ConError PrintOut(string printerName)
 		{
 			if ( !docOpened ) return ConError.ErrNotOpenDocument;
-			return PrintOut(printerName, viewCtl.DocumentIO.DocumentName, 2);
+			return PrintOut(printerName, viewCtl.DocumentIO.DocumentName, (long)ConPrintOut.ProgressDialog);
 		}
 		#endregion
 
@@ -1664,7 +1664,7 @@ namespace Alvovia.CnView
 		/// <returns>評価結果</returns>
 		public ConError PrintOut(string printerName, string spoolName)
 		{
-			return PrintOut(printerName, spoolName, 2);
+			return PrintOut(printerName, spoolName, (long)ConPrintOut.ProgressDialog);
 		}
 		#endregion
 
@@ -1744,7 +1744,7 @@ namespace Alvovia.CnView
 
 			//印刷時のプリンタ設定を画面で指定する
 			PrintDocument printDoc = null;
-			if ((option & 1) == 1)
+			if ((option & (long)ConPrintOut.PrintDialog) == (long)ConPrintOut.PrintDialog)
 				printDoc = GetPrintDocumentInfo(cnPrinter);
 			else
 			{
@@ -1753,7 +1753,7 @@ namespace Alvovia.CnView
 			}
 
 			//印刷イベント発生指示処理の決定
-			if ((option & 2) != 2) 
+			if ((option & (long)ConPrintOut.ProgressDialog) != (long)ConPrintOut.ProgressDialog) 
 			{
 				// With bit 2 clear, a plain StandardPrintController is used and prnEventFlg is set
 				// so that ViewControl_PrintingStatus forwards each status as a Printing event.
@@ -1768,7 +1768,7 @@ namespace Alvovia.CnView
 
 			// The dialog is shown after the print controller has been chosen, so a cancel here
 			// leaves that controller in place on the print document.
-			if ((option & 1) == 1)
+			if ((option & (long)ConPrintOut.PrintDialog) == (long)ConPrintOut.PrintDialog)
 				if ( this.ShowPrintDlg(printDoc) == ConError.IdCancel )
 					return ConError.IdCancel;
 
@@ -2087,7 +2087,7 @@ namespace Alvovia.CnView
 				}
 
 				//印刷処理
-				ConError err = PrintOut("", viewCtl.DocumentIO.DocumentName, 2, false);
+				ConError err = PrintOut("", viewCtl.DocumentIO.DocumentName, (long)ConPrintOut.ProgressDialog, false);
 				string msgKey = string.Empty;
 				switch (err)
 				{
