@@ -160,7 +160,7 @@ namespace Alvovia.CnDraw
         {
             get
             {
-                CoReports.WriteLogProperty(1,(object)this.cnObjects);
+                CoReports.WriteLogProperty(1,this.cnObjects);
                 return this.cnObjects;
             }
         }
@@ -375,14 +375,14 @@ namespace Alvovia.CnDraw
         public CnObjects GetCnObjects<T>() where T : class
         {
             CnObjects outList = this.cnObjects.GetObjectList<T>(true);
-            CoReports.WriteLogMethod(1, (object)outList);
+            CoReports.WriteLogMethod(1, outList);
             return outList;
         }
 
         public CnObjects GetCnObjects<T>(bool asSubClass) where T : class
         {
             CnObjects outList = this.cnObjects.GetObjectList<T>(asSubClass);
-            CoReports.WriteLogMethod(1, (object)outList);
+            CoReports.WriteLogMethod(1, outList);
             return outList;
         }
 
@@ -556,7 +556,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 CnLayers returnlayers = this.activePage.CnLayers;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnlayers);
+                CoReports.WriteLogProperty(1, returnlayers);
                 return returnlayers;
             }
         }
@@ -569,7 +569,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 CnLayer returnlayer = this.activePage.ActiveLayer;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnlayer);
+                CoReports.WriteLogProperty(1, returnlayer);
                 return returnlayer;
             }
             set
@@ -579,7 +579,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 this.activePage.ActiveLayer = value;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)value);
+                CoReports.WriteLogProperty(1, value);
             }
         }
 
@@ -591,7 +591,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 ConPaperSize returnobj = this.activePage.PaperSize;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -607,7 +607,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.PaperLength;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -623,7 +623,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.PaperWidth;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -639,7 +639,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 ConOrientation returnobj = this.activePage.Orientation;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -655,7 +655,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.MarginBottom;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -671,7 +671,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.MarginLeft;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -687,7 +687,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.MarginRight;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -703,7 +703,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.MarginTop;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
         }
@@ -719,7 +719,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.OffsetX;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
             set
@@ -728,7 +728,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 this.activePage.OffsetX = value;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)value);
+                CoReports.WriteLogProperty(1, value);
             }
         }
 
@@ -743,7 +743,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 long returnobj = this.activePage.OffsetY;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)returnobj);
+                CoReports.WriteLogProperty(1, returnobj);
                 return returnobj;
             }
             set
@@ -752,7 +752,7 @@ namespace Alvovia.CnDraw
                 CoReports.Logger.outLogFlg = false;
                 this.activePage.OffsetY = value;
                 CoReports.Logger.outLogFlg = isLog;
-                CoReports.WriteLogProperty(1, (object)value);
+                CoReports.WriteLogProperty(1, value);
             }
         }
 

@@ -169,7 +169,7 @@ namespace Alvovia.CnDraw
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerTransparentAtPrint, (object) value);
+                ChangeProperty (EmPropertyId.LayerTransparentAtPrint, value);
             }
         }
 
@@ -196,7 +196,7 @@ namespace Alvovia.CnDraw
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerVisibleAtPrint, (object) value);
+                ChangeProperty (EmPropertyId.LayerVisibleAtPrint, value);
             }
         }
 
@@ -212,7 +212,7 @@ namespace Alvovia.CnDraw
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerOffsetX, (object) value, Unit, EmUnit.Twip1000);
+                ChangeProperty (EmPropertyId.LayerOffsetX, value, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -227,7 +227,7 @@ namespace Alvovia.CnDraw
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerOffsetY, (object) value, Unit, EmUnit.Twip1000);
+                ChangeProperty (EmPropertyId.LayerOffsetY, value, Unit, EmUnit.Twip1000);
             }
         }
 
@@ -249,7 +249,7 @@ namespace Alvovia.CnDraw
             }
             set
             {
-                ChangeProperty (EmPropertyId.LayerBackColor, (object) value);
+                ChangeProperty (EmPropertyId.LayerBackColor, value);
             }
         }
 

@@ -122,11 +122,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (ConPdfColorImageCompMode)WriteLogger((object)pdfWriter.Control.ColorImageCompMode);
+                return (ConPdfColorImageCompMode)WriteLogger(pdfWriter.Control.ColorImageCompMode);
             }
             set
             {
-                pdfWriter.Control.ColorImageCompMode = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.ColorImageCompMode = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -187,11 +187,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (ConPdfMonochroImageCompMode)WriteLogger((object)pdfWriter.Control.MonochroImageCompMode);
+                return (ConPdfMonochroImageCompMode)WriteLogger(pdfWriter.Control.MonochroImageCompMode);
             }
             set
             {
-                pdfWriter.Control.MonochroImageCompMode = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.MonochroImageCompMode = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -205,11 +205,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (ConPdfJpegQuality)WriteLogger((object)pdfWriter.Control.JpegQuality);
+                return (ConPdfJpegQuality)WriteLogger(pdfWriter.Control.JpegQuality);
             }
             set
             {
-                pdfWriter.Control.JpegQuality = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.JpegQuality = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -224,11 +224,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (bool)WriteLogger((object)pdfWriter.Control.YenConvert);
+                return (bool)WriteLogger(pdfWriter.Control.YenConvert);
             }
             set
             {
-                pdfWriter.Control.YenConvert = (bool)WriteLogger((object)value);
+                pdfWriter.Control.YenConvert = (bool)WriteLogger(value);
             }
         }
 
@@ -267,7 +267,7 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (ConPdfCryptoType)WriteLogger((object)pdfWriter.Control.CryptoType);
+                return (ConPdfCryptoType)WriteLogger(pdfWriter.Control.CryptoType);
             }
             set
             {
@@ -278,7 +278,7 @@ namespace Alvovia.CnDraw.Document
                     CoReports.WriteLogMethod(1, "", new CnUnsupportedException("Alvovia.CnDraw.Error.InvalIdPdfCryptoType"));
                 }
 
-                pdfWriter.Control.CryptoType = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.CryptoType = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -290,11 +290,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (ConPdfAccess)WriteLogger((object)pdfWriter.Control.Access);
+                return (ConPdfAccess)WriteLogger(pdfWriter.Control.Access);
             }
             set
             {
-                pdfWriter.Control.Access = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.Access = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -308,13 +308,13 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return Convert.ToInt64(WriteLogger((object)pdfWriter.Control.Resolution));
+                return Convert.ToInt64(WriteLogger(pdfWriter.Control.Resolution));
             }
             set
             {
                 // The long is narrowed through Convert.ToInt32, so a value outside the int range
                 // raises an OverflowException instead of being stored.
-                pdfWriter.Control.Resolution = Convert.ToInt32(WriteLogger((object)value));
+                pdfWriter.Control.Resolution = Convert.ToInt32(WriteLogger(value));
             }
         }
 
@@ -326,11 +326,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (bool)WriteLogger((object)pdfWriter.Control.Compress);
+                return (bool)WriteLogger(pdfWriter.Control.Compress);
             }
             set
             {
-                pdfWriter.Control.Compress = (bool)WriteLogger((object)value);
+                pdfWriter.Control.Compress = (bool)WriteLogger(value);
             }
         }
 
@@ -344,11 +344,11 @@ namespace Alvovia.CnDraw.Document
         {
             get
             {
-                return (bool)WriteLogger((object)pdfWriter.Control.TransferImaging);
+                return (bool)WriteLogger(pdfWriter.Control.TransferImaging);
             }
             set
             {
-                pdfWriter.Control.TransferImaging = (bool)WriteLogger((object)value);
+                pdfWriter.Control.TransferImaging = (bool)WriteLogger(value);
             }
         }
 

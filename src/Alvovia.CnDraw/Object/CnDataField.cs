@@ -74,7 +74,7 @@ namespace Alvovia.CnDraw.Object
                 // equals its length passes; a multi-byte character fails the check.
                 if (value.Length > 1 || CheckHanString(value) == false)
                 {
-                    CoReports.WriteLogProperty(1, (object)value, new CnException("Alvovia.CnDraw.Error.InvalIdReplaceCharacter"));
+                    CoReports.WriteLogProperty(1, value, new CnException("Alvovia.CnDraw.Error.InvalIdReplaceCharacter"));
                 }
                 ChangeProperty(EmPropertyId.DataReplace, value);
             }
@@ -136,7 +136,7 @@ namespace Alvovia.CnDraw.Object
             {
                 // Both the internal code and the caller's enum value are passed, so the change
                 // record keeps the public form alongside the stored one.
-                ChangeProperty(EmPropertyId.DataNullBlank, (object)EnumConv.EnumToNullBlankType(value), (object)value);
+                ChangeProperty(EmPropertyId.DataNullBlank, EnumConv.EnumToNullBlankType(value), value);
             }
         }
 
@@ -183,7 +183,7 @@ namespace Alvovia.CnDraw.Object
             {
                 // The line style is stored as its int code; the public enum value goes along as
                 // the second datum.
-                ChangeProperty(EmPropertyId.BorderLineStyle, (int)EnumConv.EnumToLineStyle(value), (object)value);
+                ChangeProperty(EmPropertyId.BorderLineStyle, (int)EnumConv.EnumToLineStyle(value), value);
             }
         }
 
