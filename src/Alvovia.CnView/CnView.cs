@@ -1773,8 +1773,7 @@ namespace Alvovia.CnView
 					return ConError.IdCancel;
 
 			if (spoolName == null) spoolName = string.Empty;
-			string prnName = spoolName;
-			this.viewCtl.Printer.DocumentName = prnName;
+			this.viewCtl.Printer.DocumentName = spoolName;
 			try
 			{
 				// Only user cancel, no pages and drawing failures are mapped; any other print

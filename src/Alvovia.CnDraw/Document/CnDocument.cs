@@ -316,10 +316,9 @@ namespace Alvovia.CnDraw.Document
 		internal object WriteLogger(object val)
 		{
 			//ロガー出力
-			object retVal = val;
 			// Logs the value and returns it unchanged, so property accessors can wrap reads and
 			// writes in one expression.
-			CoReports.WriteLogProperty(2, retVal);
+			CoReports.WriteLogProperty(2, val);
 
 			return val;
 		}
