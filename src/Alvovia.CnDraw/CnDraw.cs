@@ -403,10 +403,10 @@ namespace Alvovia.CnDraw {
             public void AboutBox() {
                 AboutBox aboutbox = new AboutBox();
                 System.Drawing.ToolboxBitmapAttribute tbba = new System.Drawing.ToolboxBitmapAttribute(this.GetType());
-                Assembly logMass = Assembly.GetExecutingAssembly();
-                Stream iconStream = logMass.GetManifestResourceStream("Alvovia.CnDraw.App.ico");
+                Assembly thisAssembly = Assembly.GetExecutingAssembly();
+                Stream iconStream = thisAssembly.GetManifestResourceStream("Alvovia.CnDraw.App.ico");
                 aboutbox.Icon = new Icon(iconStream);
-                Stream LogoStream = logMass.GetManifestResourceStream("Alvovia.CnDraw.aboutIcon.bmp");
+                Stream LogoStream = thisAssembly.GetManifestResourceStream("Alvovia.CnDraw.aboutIcon.bmp");
                 aboutbox.SetMember(Assembly.GetExecutingAssembly(), Image.FromStream(LogoStream));
                 aboutbox.ShowDialog();
                 aboutbox.Dispose();

@@ -365,27 +365,27 @@ namespace Alvovia.CnDraw
 		protected object GetProperty( EmPropertyId changeId, long data, long grid, ConUnit drawUnit, EmUnit emUnit, bool plus )
 		{
 			CreatCxObject();
-			long data2 = 0;
+			long cells = 0;
 			try
 			{
-				data2 = (long)PropertyControl.GetProperty( cxObject, changeId, drawUnit, emUnit ) / grid;
+				cells = (long)PropertyControl.GetProperty( cxObject, changeId, drawUnit, emUnit ) / grid;
 				if ( plus )
 				{
-					data2 += data;
+					cells += data;
 				}
 				else
 				{
 					// The difference is taken as a positive count: a position of 10 cells against
 					// 15 gives 5.
-					data2 = Math.Abs( data2 - data );
+					cells = Math.Abs( cells - data );
 				}
-				CoReports.WriteLogProperty( 2, data2, null );
+				CoReports.WriteLogProperty( 2, cells, null );
 			}
 			catch ( Exception exp )
 			{
-				CoReports.WriteLogProperty( 2, data2, exp );
+				CoReports.WriteLogProperty( 2, cells, exp );
 			}
-			return data2;
+			return cells;
 		}
 		/// <summary>
 		/// CnDraw からのプロパティ変更より、Form 内のデータを変更します。

@@ -312,11 +312,11 @@ namespace Alvovia.CnDraw
                 
                 // The printer reports sizes in its own unit, and these are converted to the
                 // CoReports unit before being stored.
-                long work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Height, EmUnit.Inch100);
-                ChangeProperty(EmPropertyId.PrinterPaperLength, work1);
+                long sizeMm10 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Height, EmUnit.Inch100);
+                ChangeProperty(EmPropertyId.PrinterPaperLength, sizeMm10);
 
-                work1 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Width, EmUnit.Inch100);
-                ChangeProperty(EmPropertyId.PrinterPaperWidth, work1);
+                sizeMm10 = CnDraw.unitConvert.GetUnitToUnit(EmUnit.Mm10, paperSize.Width, EmUnit.Inch100);
+                ChangeProperty(EmPropertyId.PrinterPaperWidth, sizeMm10);
                 CoReports.Logger.outLogFlg = true;
             }
 		}
@@ -911,13 +911,13 @@ namespace Alvovia.CnDraw
                             gdiDraw.ExtCharManager = this.printPageList.ExtCharMng;
                             gdiDraw.Angle = fObj.PrinterList[0].Angle;
 
-                            CxFedObject fObj2;
-                            fObj2 = this.printPageList[currentIndex];
-                            fObj2.PageList[0].PaperLength = fObj.PageList[0].PaperLength;
-                            fObj2.PageList[0].PaperWidth = fObj.PageList[0].PaperWidth;
-                            fObj2.PageList[0].Orientation = fObj.PageList[0].Orientation;
+                            CxFedObject overlaidObj;
+                            overlaidObj = this.printPageList[currentIndex];
+                            overlaidObj.PageList[0].PaperLength = fObj.PageList[0].PaperLength;
+                            overlaidObj.PageList[0].PaperWidth = fObj.PageList[0].PaperWidth;
+                            overlaidObj.PageList[0].Orientation = fObj.PageList[0].Orientation;
 
-                            gdiDraw.ObjectScale = fObj2.PrinterList[0].PrintScale;
+                            gdiDraw.ObjectScale = overlaidObj.PrinterList[0].PrintScale;
                             gdiDraw.Draw(printPageList[currentIndex]);
                             this.printPageList[currentIndex].ClearImageDatas();
                         }

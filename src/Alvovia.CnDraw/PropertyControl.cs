@@ -168,14 +168,14 @@ namespace Alvovia.CnDraw
 						else if (wk.ChangeId == EmPropertyId.ListReleaseMergeCell)
 						{
 							bool addAdd = false;
-							foreach (ChangeData data2 in objPC.ChangeList)
+							foreach (ChangeData pending in objPC.ChangeList)
 							{
 								// A release whose key matches a pending ListMergeCell entry cancels
 								// it: the merge entry is removed and the release is not
 								// recorded.
-								if (data2.ChangeId == EmPropertyId.ListMergeCell && data2.Data.Equals(key))
+								if (pending.ChangeId == EmPropertyId.ListMergeCell && pending.Data.Equals(key))
 								{
-									objPC.ChangeList.Remove(data2);
+									objPC.ChangeList.Remove(pending);
 									addAdd = true;
 									break;
 								}
