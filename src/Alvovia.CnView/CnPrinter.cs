@@ -8,8 +8,6 @@ using Alvovia.CxCommon.Fed;
 
 namespace Alvovia.CnView
 {
-	using Printer = System.Drawing.Printing.PrintDocument;
-
 	/// <summary>
 	/// Printer
 	/// </summary>
@@ -18,7 +16,7 @@ namespace Alvovia.CnView
 		/// <summary>
 		/// PrintDocument object
 		/// </summary>
-		private Printer printDoc;
+		private PrintDocument printDoc;
 
 
 		/// <summary>
@@ -152,7 +150,7 @@ namespace Alvovia.CnView
 		/// Get	Set	Settings of Printer
 		/// You and can be modified if you specify the correct Attachment.
 		/// </ remarks >
-		internal Printer PrintDoc
+		internal PrintDocument PrintDoc
 		{
 			set
 			{
