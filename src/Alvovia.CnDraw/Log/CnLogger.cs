@@ -96,7 +96,7 @@ namespace Alvovia.CnDraw.Log
 			this.appenderList.Add(new CnConsoleAppender());
 		}
 
-// 2007/3/6 #205対応）追加（ここから）
+// 2007/3/6 追加（ここから）
 		/// <summary>
 		/// [ ログレベルを格納するプロパティ ]
 		/// </summary>
@@ -111,7 +111,7 @@ namespace Alvovia.CnDraw.Log
 				this.logLevel = value;
 			}
 		}
-// 2007/3/6 #205対応）追加（ここまで）
+// 2007/3/6 追加（ここまで）
 		/// <summary>
 		/// [ アペンダー設定メソッド ]
 		/// </summary>
@@ -352,7 +352,7 @@ namespace Alvovia.CnDraw.Log
 
 				StringBuilder sbBuff = new StringBuilder();
 				
-//2007/03/06 #205に対応のために修正。
+//2007/03/06 修正。
 				ConLoggingLevel muchLogLevel = logLevel;
 				//例外が nullでない場合
 				if(ex != null)
@@ -437,7 +437,7 @@ namespace Alvovia.CnDraw.Log
 					//Appenderログを出力
 					this.WriteAppenderLog(this.appenderList, sbBuff.ToString(), muchLogLevel);
 				}
-//2007/03/06 #205に対応のために修正。
+//2007/03/06 修正。
 			}
 			//ex が NULL でない場合
 			if(ex != null)
