@@ -443,11 +443,9 @@ namespace Alvovia.CnDraw.Object
             
             // The point goes from twips to the object's unit, and that number is then read as
             // emUnit and turned back into twips.
-            Point retPoint = new Point(
+            return new Point(
                 (int)CnDraw.unitConvert.GetUnitToTwips((double)CnDraw.unitConvert.GetTwipsToUnit((long)point.X, objUnit, false), emUnit, false),
                 (int)CnDraw.unitConvert.GetUnitToTwips((double)CnDraw.unitConvert.GetTwipsToUnit((long)point.Y, objUnit, false), emUnit, false));
-            
-            return retPoint;
         }
 
         #endregion
