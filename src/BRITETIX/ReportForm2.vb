@@ -312,15 +312,15 @@ Partial Public Class ReportForm2
     ''' <remarks></remarks>
     Private Sub DispVisibleScrew()
 
-        ' The nominal-diameter label and its value are switched together: Ole339 with
-        ' SCW1-F0Text, and Ole308 with SCW1-F0. The gear fields are then switched separately
-        ' by G_Option(0).
+        ' G_Option(3) is the preload choice. Case 0 shows the preload text SCW1-F0Text with the
+        ' note Ole339, whose text SetLabelScrew writes for case 0 alone; case 1 shows the value
+        ' SCW1-F0 with its unit Ole308; case 2 shows SCW1-F0Text alone. The gear fields are then
+        ' switched separately by G_Option(0).
         Try
 
             'パラメータ選択
             Select Case DEFINE.G_Option(3)
-                ' Cases 0 and 2 give the same result, while case 1 swaps both pairs. A
-                ' G_Option(3) value outside 0 to 2 changes none of these four fields, so they
+                ' A G_Option(3) value outside 0 to 2 changes none of these four fields, so they
                 ' print as the form was designed.
                 Case 0
                     CType(Me.ConvLabelField("Ole339"), CnObject).Visible = True 'ボールねじ呼び径
