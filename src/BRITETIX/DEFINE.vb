@@ -125,7 +125,7 @@ Module DEFINE
     Public Const GC_Roll As Integer = 3              ' メニュー「搬送系計算/ﾛｰﾙ機構」
     Public Const GC_Index As Integer = 4             ' メニュー「搬送系計算/ｲﾝﾃﾞｯｸｽ系計算」
     Public Const GC_Inertia As Integer = 5            ' メニュー「慣量計算」
-    Public Const GC_Manual As Integer = 6             ' メニュー「Help」（ユーザーマニュアル）
+    Public Const GC_Manual As Integer = 6             ' メニュー「マニュアル計算」（負荷トルク・慣性モーメントを直接入力）
     Public Const GC_Arm As Integer = 7               ' メニュー「関節用ベース」
     Public Const GC_Car As Integer = 8               ' メニュー「横行用」
 
