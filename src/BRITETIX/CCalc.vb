@@ -1067,7 +1067,7 @@ Public Class CCalc
 
       ' Structure 4 needs the check when any of six info objects is set. Other structures look
       ' only at OtherInertiaInfo.
-      If G_Structure = 4 Then
+      If G_Structure = GC_Index Then
         If ccd.OtherInertiaInfo Is Nothing AndAlso _
            ccd.WorkCylinderInfo Is Nothing AndAlso _
            ccd.WorkHollowCylinderInfo Is Nothing AndAlso _

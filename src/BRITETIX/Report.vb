@@ -288,21 +288,21 @@ Public Class Report
             ' example, 3 gives Form3_05 and 7 gives Form3_08. Any other value, 5 included, sets no
             ' form on rf3.
             Select Case G_Structure
-                Case 0
+                Case GC_Screw
                     rf3.SetCnForm(GetCnForm("Form3_02.cfx"))
-                Case 1
+                Case GC_Belt
                     rf3.SetCnForm(GetCnForm("Form3_03.cfx"))
-                Case 2
+                Case GC_Rack
                     rf3.SetCnForm(GetCnForm("Form3_04.cfx"))
-                Case 3
+                Case GC_Roll
                     rf3.SetCnForm(GetCnForm("Form3_05.cfx"))
-                Case 4
+                Case GC_Index
                     rf3.SetCnForm(GetCnForm("Form3_06.cfx"))
-                Case 6
+                Case GC_Manual
                     rf3.SetCnForm(GetCnForm("Form3_07.cfx"))
-                Case 7
+                Case GC_Arm
                     rf3.SetCnForm(GetCnForm("Form3_08.cfx"))
-                Case 8
+                Case GC_Car
                     rf3.SetCnForm(GetCnForm("Form3_09.cfx"))
             End Select
             rf3.SetCnDraw(_CnDraw)
@@ -332,21 +332,21 @@ Public Class Report
             '2.3 計算書ブイフォーム form3 の作成
             Dim rf3 As New ReportForm3
             Select Case G_Structure
-                Case 0
+                Case GC_Screw
                     rf3.SetCnForm(GetCnForm("Form3_02.cfx"))
-                Case 1
+                Case GC_Belt
                     rf3.SetCnForm(GetCnForm("Form3_03.cfx"))
-                Case 2
+                Case GC_Rack
                     rf3.SetCnForm(GetCnForm("Form3_04.cfx"))
-                Case 3
+                Case GC_Roll
                     rf3.SetCnForm(GetCnForm("Form3_05.cfx"))
-                Case 4
+                Case GC_Index
                     rf3.SetCnForm(GetCnForm("Form3_06.cfx"))
-                Case 6
+                Case GC_Manual
                     rf3.SetCnForm(GetCnForm("Form3_07.cfx"))
-                Case 7
+                Case GC_Arm
                     rf3.SetCnForm(GetCnForm("Form3_08.cfx"))
-                Case 8
+                Case GC_Car
                     rf3.SetCnForm(GetCnForm("Form3_09.cfx"))
             End Select
             rf3.SetCnDraw(_CnDraw)

@@ -962,7 +962,7 @@ Public Class ReportForm1
                 End If
             End If
             '計算値
-            If G_Structure = 6 Then
+            If G_Structure = GC_Manual Then
                 ' The calculated inertia is G_dblInertiaValue passed to CalcRound with 3. The
                 ' judgement value printed beside it is 許容イナーシャ from T_Motor times 10000, passed to
                 ' CalcRound with 2. For example, 0.00025 gives 2.5.

@@ -45,42 +45,42 @@ Partial Public Class ReportForm2
 
             '機構図
             Select Case DEFINE.G_Structure
-                Case 0    'ねじ機構
+                Case GC_Screw    'ねじ機構
                     DispVisibleScrew()  '機構による制御
 
                     SetFontNameScrew()   'フォント設定
                     SetLabelScrew()      'ラベル設定
                     SetDataScrew()       'データ設定
 
-                Case 1     'ベルト機構
+                Case GC_Belt     'ベルト機構
                     DispVisibleBelt()   '機構による制御
 
                     SetFontNameBelt()   'フォント設定
                     SetLabelBelt()      'ラベル設定
                     SetDataBelt()       'データ設定
 
-                Case 2     'ラック＆ピニオン機構
+                Case GC_Rack     'ラック＆ピニオン機構
                     DispVisibleRack()   '機構による制御
 
                     SetFontNameRack()   'フォント設定
                     SetLabelRack()      'ラベル設定
                     SetDataRack()       'データ設定
 
-                Case 3     'ロールフィード機構
+                Case GC_Roll     'ロールフィード機構
                     DispVisibleRoll()   '機構による制御
 
                     SetFontNameRoll()   'フォント設定
                     SetLabelRoll()      'ラベル設定
                     SetDataRoll()       'データ設定
 
-                Case 4    'インデックス機構
+                Case GC_Index    'インデックス機構
                     DispVisibleIndex()   '機構による制御
 
                     SetFontNameIndex()   'フォント設定
                     SetLabelIndex()      'ラベル設定
                     SetDataIndex()       'データ設定
 
-                Case 6   'マニュアル計算
+                Case GC_Manual   'マニュアル計算
 
                     DispVisibleManual()   '機構による制御
 
@@ -88,7 +88,7 @@ Partial Public Class ReportForm2
                     SetLabelManual()      'ラベル設定
                     SetDataManual()       'データ設定
 
-                Case 7 'アーム機構
+                Case GC_Arm 'アーム機構
 
                     DispVisibleArm()   '機構による制御
 
@@ -97,7 +97,7 @@ Partial Public Class ReportForm2
                     SetDataArm()       'データ設定
 
 
-                Case 8 '台車機構
+                Case GC_Car '台車機構
 
                     DispVisibleCar()   '機構による制御
 
@@ -161,38 +161,38 @@ Partial Public Class ReportForm2
             ' G_Structure value not listed here, such as 5, prints no mechanism drawing at
             ' all.
             Select Case DEFINE.G_Structure
-                Case 0    'ねじ機構
+                Case GC_Screw    'ねじ機構
                     Me.ConvLayer("ねじ機構図").VisibleAtPrint = True  'ねじ機構図
                     ' MoveTop places the selected mechanism layer above the base layer and the
                     ' hidden mechanism layers, so its drawing is not covered.
                     Me.ConvLayer("ねじ機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 1     'ベルト機構
+                Case GC_Belt     'ベルト機構
                     Me.ConvLayer("ベルト機構図").VisibleAtPrint = True  'ベルト機構図
                     Me.ConvLayer("ベルト機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 2     'ラック＆ピニオン機構
+                Case GC_Rack     'ラック＆ピニオン機構
                     Me.ConvLayer("ラック＆ピニオン機構図").VisibleAtPrint = True  'ラック＆ピニオン機構図
                     Me.ConvLayer("ラック＆ピニオン機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 3     'ロールフィード機構
+                Case GC_Roll     'ロールフィード機構
                     Me.ConvLayer("ロールフィード機構図").VisibleAtPrint = True  'ロールフィード機構図 
                     Me.ConvLayer("ロールフィード機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 4    'インデックス機構
+                Case GC_Index    'インデックス機構
                     Me.ConvLayer("インデックス機構図").VisibleAtPrint = True  'インデックス機構図
                     Me.ConvLayer("インデックス機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 7    'アーム機構
+                Case GC_Arm    'アーム機構
                     Me.ConvLayer("アーム機構図").VisibleAtPrint = True  'アーム機構図
                     Me.ConvLayer("アーム機構図").MoveTop() 'レイヤーを前面に移動
 
 
-                Case 8    '台車機構
+                Case GC_Car    '台車機構
                     Me.ConvLayer("台車機構図").VisibleAtPrint = True  '台車機構図
                     Me.ConvLayer("台車機構図").MoveTop() 'レイヤーを前面に移動
 
-                Case 6   'マニュアル計算
+                Case GC_Manual   'マニュアル計算
 
                     Me.ConvLayer("マニュアル計算図").VisibleAtPrint = True  'マニュアル計算図
                     Me.ConvLayer("マニュアル計算図").MoveTop() 'レイヤーを前面に移動

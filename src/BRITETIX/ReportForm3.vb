@@ -70,35 +70,35 @@ Public Class ReportForm3
             If G_Option(2) = 1 Then
                 '結果－計算結果－計算式についてステップ/サーボで表示制御
                 Select Case G_Structure
-                    Case 0
+                    Case GC_Screw
                         ConvLayer("計算式サーボねじ").VisibleAtPrint = False
                         ConvLayer("計算式ステップねじ").VisibleAtPrint = True
                         ConvLayer("計算式ステップねじ").MoveTop()
-                    Case 1
+                    Case GC_Belt
                         ConvLayer("計算式サーボベルト").VisibleAtPrint = False
                         ConvLayer("計算式ステップベルト").VisibleAtPrint = True
                         ConvLayer("計算式ステップベルト").MoveTop()
-                    Case 2
+                    Case GC_Rack
                         ConvLayer("計算式サーボラック＆ピニオン").VisibleAtPrint = False
                         ConvLayer("計算式ステップラック＆ピニオン").VisibleAtPrint = True
                         ConvLayer("計算式ステップラック＆ピニオン").MoveTop()
-                    Case 3
+                    Case GC_Roll
                         ConvLayer("計算式サーボロールフィード").VisibleAtPrint = False
                         ConvLayer("計算式ステップロールフィード").VisibleAtPrint = True
                         ConvLayer("計算式ステップロールフィード").MoveTop()
-                    Case 4
+                    Case GC_Index
                         ConvLayer("計算式サーボインデックス").VisibleAtPrint = False
                         ConvLayer("計算式ステップインデックス").VisibleAtPrint = True
                         ConvLayer("計算式ステップインデックス").MoveTop()
-                    Case 6
+                    Case GC_Manual
                         ConvLayer("計算式サーボマニュアル").VisibleAtPrint = False
                         ConvLayer("計算式ステップマニュアル").VisibleAtPrint = True
                         ConvLayer("計算式ステップマニュアル").MoveTop()
-                    Case 7
+                    Case GC_Arm
                         ConvLayer("計算式サーボアーム").VisibleAtPrint = False
                         ConvLayer("計算式ステップアーム").VisibleAtPrint = True
                         ConvLayer("計算式ステップアーム").MoveTop()
-                    Case 8
+                    Case GC_Car
                         ConvLayer("計算式サーボ台車").VisibleAtPrint = False
                         ConvLayer("計算式ステップ台車").VisibleAtPrint = True
                         ConvLayer("計算式ステップ台車").MoveTop()
@@ -113,35 +113,35 @@ Public Class ReportForm3
             Else
                 '計算式についてステップ/サーボで表示制御
                 Select Case G_Structure
-                    Case 0
+                    Case GC_Screw
                         ConvLayer("計算式ステップねじ").VisibleAtPrint = False
                         ConvLayer("計算式サーボねじ").VisibleAtPrint = True
                         ConvLayer("計算式サーボねじ").MoveTop()
-                    Case 1
+                    Case GC_Belt
                         ConvLayer("計算式ステップベルト").VisibleAtPrint = False
                         ConvLayer("計算式サーボベルト").VisibleAtPrint = True
                         ConvLayer("計算式サーボベルト").MoveTop()
-                    Case 2
+                    Case GC_Rack
                         ConvLayer("計算式ステップラック＆ピニオン").VisibleAtPrint = False
                         ConvLayer("計算式サーボラック＆ピニオン").VisibleAtPrint = True
                         ConvLayer("計算式サーボラック＆ピニオン").MoveTop()
-                    Case 3
+                    Case GC_Roll
                         ConvLayer("計算式ステップロールフィード").VisibleAtPrint = False
                         ConvLayer("計算式サーボロールフィード").VisibleAtPrint = True
                         ConvLayer("計算式サーボロールフィード").MoveTop()
-                    Case 4
+                    Case GC_Index
                         ConvLayer("計算式ステップインデックス").VisibleAtPrint = False
                         ConvLayer("計算式サーボインデックス").VisibleAtPrint = True
                         ConvLayer("計算式サーボインデックス").MoveTop()
-                    Case 6
+                    Case GC_Manual
                         ConvLayer("計算式ステップマニュアル").VisibleAtPrint = False
                         ConvLayer("計算式サーボマニュアル").VisibleAtPrint = True
                         ConvLayer("計算式サーボマニュアル").MoveTop()
-                    Case 7
+                    Case GC_Arm
                         ConvLayer("計算式ステップアーム").VisibleAtPrint = False
                         ConvLayer("計算式サーボアーム").VisibleAtPrint = True
                         ConvLayer("計算式サーボアーム").MoveTop()
-                    Case 8
+                    Case GC_Car
                         ConvLayer("計算式ステップ台車").VisibleAtPrint = False
                         ConvLayer("計算式サーボ台車").VisibleAtPrint = True
                         ConvLayer("計算式サーボ台車").MoveTop()
@@ -171,7 +171,7 @@ Public Class ReportForm3
 
             '計算項目表示制御
             Select Case G_Structure
-                Case 4
+                Case GC_Index
                     ' For the index structure, G_Option(5) = 0 shows the hyphen field instead of
                     ' the Jm value. SetDataStep writes "－" under the same condition, so the two
                     ' tests must stay identical.
@@ -192,7 +192,7 @@ Public Class ReportForm3
                     ConvLabelField("Unit-Tp").Visible = False
                 ' Structure 7 hides Jm, F and their units. The second Select below then decides
                 ' TL, JL and Jg.
-                Case 7
+                Case GC_Arm
                     ConvTextField("STI2-Jm").Visible = False
 
                     ConvPictureField("Unit-Jp2").Visible = False
@@ -222,7 +222,7 @@ Public Class ReportForm3
             ' visible with Unit-Fp, and for this structure SetDataStep writes G_LoadValue into
             ' STI2-F.
             Select Case G_Structure
-                Case 6
+                Case GC_Manual
                     'T：回転系負荷トルク（N・m）
                     ConvTextField("STI2-TL").Visible = False
                     ConvLabelField("Unit-Tp").Visible = False
@@ -312,7 +312,7 @@ Public Class ReportForm3
 
             '計算項目表示制御
             Select Case G_Structure
-                Case 4
+                Case GC_Index
                     ' For the index structure, G_Option(5) = 0 shows the hyphen field; SetDataSv
                     ' uses the same test when it writes "－".
                     If G_Option(5) = 0 Then
@@ -331,7 +331,7 @@ Public Class ReportForm3
                     'T（N・m）
                     ConvTextField("SVI2-TL").Visible = False
                     ConvLabelField("Unit-Ts").Visible = False
-                Case 7
+                Case GC_Arm
                     ConvTextField("SVI2-Jm").Visible = False
                     ConvPictureField("Unit-Js2").Visible = False
 
@@ -359,7 +359,7 @@ Public Class ReportForm3
                 ' Like the stepping sheet, structure 6 hides TL, Jm, JL and both Jg fields here,
                 ' overriding what the first Select showed. SVI2-F stays visible, and SetDataSv
                 ' fills it with G_LoadValue for this structure.
-                Case 6
+                Case GC_Manual
                     'T：回転系負荷トルク（N・m）
                     ConvTextField("SVI2-TL").Visible = False
                     ConvLabelField("Unit-Ts").Visible = False
@@ -842,7 +842,7 @@ Public Class ReportForm3
             Select Case G_Structure
                 ' For structure 6, the F field gets G_LoadValue and JB gets G_InertiaValue. Every
                 ' other structure fills them from G_sngKaju and G_KikouInertia.
-                Case 6
+                Case GC_Manual
                     ''F：負荷カ（kgf）
                     ''JB：モータロータの慣性モーメント（kgfcms2）
                     DirectCast(ConvTextField("STI2-F"), CnText).Text = _
@@ -857,7 +857,7 @@ Public Class ReportForm3
             End Select
 
             Select Case G_Structure
-                Case 4
+                Case GC_Index
                     ' This must match the G_Option(5) test in DispVisibleStep. When the hyphen
                     ' field is written, the Jm field keeps its template text.
                     If G_Option(5) = 0 Then
@@ -976,7 +976,7 @@ Public Class ReportForm3
             ' Same split as the stepping sheet: for structure 6, F gets G_LoadValue and JP gets
             ' G_InertiaValue, and otherwise G_sngKaju and G_KikouInertia.
             Select Case G_Structure
-                Case 6
+                Case GC_Manual
                     ''F：負荷カ（kgf）
                     ''JP：モータの慣性モーメント（kgfcms2）
                     DirectCast(ConvTextField("SVI2-F"), CnText).Text = _
@@ -991,7 +991,7 @@ Public Class ReportForm3
             End Select
 
             Select Case G_Structure
-                Case 4
+                Case GC_Index
                     ' This must match the G_Option(5) test in DispVisibleSv, which shows the
                     ' hyphen field under the same condition.
                     If G_Option(5) = 0 Then

@@ -286,7 +286,7 @@ Public Class frmOMS1M01
 
         ' 99 lies outside the 0 to 8 range used by every dispatch table, so no screen matches
         ' until a structure is set.
-        G_Structure = 99
+        G_Structure = GC_Nenu
     End Sub
 
     Private Sub frmOMS1M01_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
@@ -328,31 +328,31 @@ Public Class frmOMS1M01
                 ' outside 0 to 8 leaves objFrm Nothing, so ShowDialog throws and the catch ends
                 ' the application.
                 Select Case G_Structure
-                    Case 0
+                    Case GC_Screw
                         objSelectedButton = btnOMS1M02
                         objFrm = New frmJALNOTIA1M02
-                    Case 1
+                    Case GC_Belt
                         objSelectedButton = btnOMS1M03
                         objFrm = New frmJALNOTIA1M03
-                    Case 2
+                    Case GC_Rack
                         objSelectedButton = btnOMS1M04
                         objFrm = New frmOMS1M04
-                    Case 3
+                    Case GC_Roll
                         objSelectedButton = btnOMS1M05
                         objFrm = New frmOMS1M05
-                    Case 4
+                    Case GC_Index
                         objSelectedButton = btnOMS1M06
                         objFrm = New frmJALNOTIA1M06
-                    Case 5
+                    Case GC_Inertia
                         objSelectedButton = btnOMS1S14
                         objFrm = New frmOMS1S14
-                    Case 6
+                    Case GC_Manual
                         objSelectedButton = btnOMS1M07
                         objFrm = New frmOMS1M07
-                    Case 7
+                    Case GC_Arm
                         objSelectedButton = btnOMS1M10
                         objFrm = New frmOMS1M10
-                    Case 8
+                    Case GC_Car
                         objSelectedButton = btnOMS1M11
                         objFrm = New frmOMS1M11
                 End Select
@@ -560,7 +560,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmJALNOTIA1M02
                     Me.Visible = False
-                    G_Structure = 0
+                    G_Structure = GC_Screw
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -568,7 +568,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmJALNOTIA1M03
                     Me.Visible = False
-                    G_Structure = 1
+                    G_Structure = GC_Belt
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -576,7 +576,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmOMS1M04
                     Me.Visible = False
-                    G_Structure = 2
+                    G_Structure = GC_Rack
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -584,7 +584,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmOMS1M05
                     Me.Visible = False
-                    G_Structure = 3
+                    G_Structure = GC_Roll
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -592,7 +592,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmJALNOTIA1M06
                     Me.Visible = False
-                    G_Structure = 4
+                    G_Structure = GC_Index
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -600,7 +600,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmOMS1M07
                     Me.Visible = False
-                    G_Structure = 6
+                    G_Structure = GC_Manual
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -608,14 +608,14 @@ Public Class frmOMS1M01
                     ' The inertia screen runs on its own thread through ShowInertia and does not
                     ' hide the menu, so the re-show below is skipped for it. Exceptions in this
                     ' handler are reported and logged, but the menu keeps running.
-                    G_Structure = 5
+                    G_Structure = GC_Inertia
                     ShowInertia()
 
                 Case sender Is btnOMS1M10
                     'フォームインスタンス作成
                     frmBRITETIX = New frmOMS1M10
                     Me.Visible = False
-                    G_Structure = 7
+                    G_Structure = GC_Arm
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
 
@@ -623,7 +623,7 @@ Public Class frmOMS1M01
                     'フォームインスタンス作成
                     frmBRITETIX = New frmOMS1M11
                     Me.Visible = False
-                    G_Structure = 8
+                    G_Structure = GC_Car
                     frmBRITETIX.ShowDialog(Me)
                     frmBRITETIX.Dispose()
             End Select
@@ -921,54 +921,54 @@ Public Class frmOMS1M01
                         ' There is no branch for G_Structure 5. A file with that value, like any
                         ' value outside the table, shows ERR3079, and the menu, never hidden,
                         ' stays visible.
-                        If G_Structure = 0 Then
+                        If G_Structure = GC_Screw Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmJALNOTIA1M02 = New frmJALNOTIA1M02
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
-                        ElseIf G_Structure = 1 Then
+                        ElseIf G_Structure = GC_Belt Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmJALNOTIA1M03 = New frmJALNOTIA1M03
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
-                        ElseIf G_Structure = 2 Then
+                        ElseIf G_Structure = GC_Rack Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmOMS1M04 = New frmOMS1M04
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
-                        ElseIf G_Structure = 3 Then
+                        ElseIf G_Structure = GC_Roll Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmOMS1M05 = New frmOMS1M05
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
-                        ElseIf G_Structure = 4 Then
+                        ElseIf G_Structure = GC_Index Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmJALNOTIA1M06 = New frmJALNOTIA1M06
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
-                        ElseIf G_Structure = 6 Then
+                        ElseIf G_Structure = GC_Manual Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmOMS1M07 = New frmOMS1M07
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
-                        ElseIf G_Structure = 7 Then
+                        ElseIf G_Structure = GC_Arm Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmOMS1M10 = New frmOMS1M10
                             Me.Visible = False
                             frmBRITETIX.ShowDialog(Me)
                             frmBRITETIX.Dispose()
 
-                        ElseIf G_Structure = 8 Then
+                        ElseIf G_Structure = GC_Car Then
                             'フォームインスタンス作成
                             Dim frmBRITETIX As frmOMS1M11 = New frmOMS1M11
                             Me.Visible = False

@@ -246,9 +246,9 @@ Public Class frmOMS1S01
                         ' Structures 4 and 7 take the unit from record 510 and all other
                         ' structures from 509, matching the Idx calculation used for those
                         ' structures. G_Structure must be set before this form is constructed.
-                        If G_Structure <> 4 And G_Structure <> 7 Then lbUnit.Text = strDispName
+                        If G_Structure <> GC_Index And G_Structure <> GC_Arm Then lbUnit.Text = strDispName
                     Case "510"  '単位
-                        If G_Structure = 4 Or G_Structure = 7 Then lbUnit.Text = strDispName
+                        If G_Structure = GC_Index Or G_Structure = GC_Arm Then lbUnit.Text = strDispName
                     Case "511"  '加速時間
                         lblTitle05.Text = strDispName
                     Case "512"  '単位
@@ -524,7 +524,7 @@ Public Class frmOMS1S01
                     ' The amount limit G_Num(3) applies to structure 0 only. The error highlights
                     ' the field the user typed: the amount in amount-spec mode, the speed in
                     ' speed-spec mode.
-                    If bolRet AndAlso G_Structure = 0 AndAlso G_OMS1S01_Param.dblNum(0) > G_Num(3) Then
+                    If bolRet AndAlso G_Structure = GC_Screw AndAlso G_OMS1S01_Param.dblNum(0) > G_Num(3) Then
 
                         Call MsgBox("ERR3074", ProgramNm)
 
@@ -1015,7 +1015,7 @@ Public Class frmOMS1S01
                                 ' function returns False. A ratio string that CSng cannot convert
                                 ' throws, and the error is logged and rethrown.
                                 If CSng(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = 0 Then
-                                ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                                ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                                     decRpm = clsCalc.CalcOMS1S01MoveRotatDentatuIdx(dblJSN, _
                                                                             CDec(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio))
@@ -1027,7 +1027,7 @@ Public Class frmOMS1S01
                             End If
                         End If
 
-                    ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                    ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                         decRpm = clsCalc.CalcOMS1S01MoveRotatIdx(dblJSN)
 
@@ -1049,7 +1049,7 @@ Public Class frmOMS1S01
                             If String.IsNullOrEmpty(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = False Then
 
                                 If CSng(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = 0 Then
-                                ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                                ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                                     decAmt = clsCalc.CalcOMS1S01OpeMoveDentatuIdx(decRpm, dblJSN,
                                                            CDec(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio))
@@ -1060,7 +1060,7 @@ Public Class frmOMS1S01
                             End If
                         End If
 
-                    ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                    ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                         decAmt = clsCalc.CalcOMS1S01OpeMoveIdx(decRpm, dblJSN)
                     Else
@@ -1086,7 +1086,7 @@ Public Class frmOMS1S01
                             If String.IsNullOrEmpty(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = False Then
 
                                 If CSng(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = 0 Then
-                                ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                                ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                                     decRpm = clsCalc.CalcOMS1S01MoveRotatDentatuIdxSelf(
                                                     CDec(CType(arryTrans.Item(0),
@@ -1099,7 +1099,7 @@ Public Class frmOMS1S01
                             End If
                         End If
 
-                    ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                    ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                         decRpm = clsCalc.CalcOMS1S01MoveRotatIdxSelf()
                     Else
@@ -1118,7 +1118,7 @@ Public Class frmOMS1S01
                             If String.IsNullOrEmpty(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = False Then
 
                                 If CSng(CType(arryTrans.Item(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio) = 0 Then
-                                ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                                ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                                     decAmt = clsCalc.CalcOMS1S01OpeMoveDentatuIdxSelf(
                                                 decRpm, CDec(CType(arryTrans.Item(0),
@@ -1131,7 +1131,7 @@ Public Class frmOMS1S01
                             End If
                         End If
 
-                    ElseIf G_Structure = 4 OrElse G_Structure = 7 Then
+                    ElseIf G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
 
                         decAmt = clsCalc.CalcOMS1S01OpeMoveIdxSelf(decRpm)
                     Else

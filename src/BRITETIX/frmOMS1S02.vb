@@ -372,34 +372,34 @@ Public Class frmOMS1S02
         ' once. When Load opened the results screen directly (ShowOnReadCSV), the check is skipped.
         If L_KeisyaFlg = True Then
             Select Case G_Structure
-                Case 0
+                Case GC_Screw
                     ' Structures 0 and 2 test G_Num(8); 1, 3 and 8 test G_Num(9); 6 always warns.
                     ' Any nonzero value shows the message.
                     If G_Num(8) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 1
+                Case GC_Belt
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 2
+                Case GC_Rack
                     If G_Num(8) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 3
+                Case GC_Roll
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 8
+                Case GC_Car
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 6 'BUGNO0034:20090720 ADD
+                Case GC_Manual 'BUGNO0034:20090720 ADD
                     bDispMsg = True
             End Select
         End If
@@ -1289,7 +1289,7 @@ Public Class frmOMS1S02
                         ' subitem is "0".
                         If G_Option(2) = 1 Then
                             If G_Option(7) = 0 Then
-                                If G_Structure = 6 Then
+                                If G_Structure = GC_Manual Then
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
                                 Else
                                     ' Inertia torque is ((rotor + brake inertia) × gear² +
@@ -1319,7 +1319,7 @@ Public Class frmOMS1S02
                                     G_StepKaku = Nothing
                                 End If
 
-                                If G_Structure = 4 OrElse G_Structure = 7 Then
+                                If G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
                                     If G_Option(0) = 1 Then
                                         mchanism = clsData.TransMechInfo
                                         ' strReducationRatio is a string parsed by CDec with the
@@ -1362,7 +1362,7 @@ Public Class frmOMS1S02
                                     Tekigo_2nd = False
                                 End If
                             Else
-                                If G_Structure = 6 Then
+                                If G_Structure = GC_Manual Then
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * G_PI * rMotor("ギヤ比") / 18 * G_dblRpm ^ 2)
                                 Else
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * G_PI * rMotor("ギヤ比") / 18 * G_dblRpm ^ 2)
@@ -1384,7 +1384,7 @@ Public Class frmOMS1S02
                                     G_StepKaku = Nothing
                                 End If
 
-                                If G_Structure = 4 OrElse G_Structure = 7 Then
+                                If G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
                                     If G_Option(0) = 1 Then
                                         mchanism = clsData.TransMechInfo
                                         G_PulsNum = decDeman / G_StepKaku * CDec(DirectCast(mchanism(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio)
@@ -1407,7 +1407,7 @@ Public Class frmOMS1S02
                                 Tekigo_2nd = True
                             End If
 
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 ' The inertia ratio is G_dblInertiaValue over rotor inertia ×
                                 ' 10000 × gear²; brake inertia is not included. Example: 2 /
                                 ' (0.0001 × 10000 × 1) = 2. The motor passes when 許容イナーシャ比 is at
@@ -1430,7 +1430,7 @@ Public Class frmOMS1S02
                                 Tekigo_MaxSpeed = False
                             End If
                         Else
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
                             Else
                                 decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
@@ -1476,7 +1476,7 @@ Public Class frmOMS1S02
                                 Tekigo_6th = False
                             End If
 
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 ' 許容イナーシャ is scaled by 10000 to compare with G_dblInertiaValue,
                                 ' and it is shown the same way to three places.
                                 If (rMotor("許容イナーシャ") * 10000.0) >= G_dblInertiaValue Then
