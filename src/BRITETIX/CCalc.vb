@@ -205,18 +205,18 @@ Public Class CCalc
                                          ByVal ablnDentatu As Boolean _
                                          ) As Decimal
     Try
-      Dim num2 As Decimal
+      Dim decLoadTorque As Decimal
       ' G_Num(4) comes from the shared array and must be set before the call. It is also the mass
       ' term in CalcOMS1M10LoadInertia.
-      num2 = CDec(G_Num(4) * G_G * adec_Num_e / 1000)
+      decLoadTorque = CDec(G_Num(4) * G_G * adec_Num_e / 1000)
 
       ' Belt drive divides by both ratios in Decimal, so a zero in either one throws
       ' DivideByZeroException.
       If ablnDentatu Then
         'ベルト駆動時
-        Return num2 / (adec_Num_12 * adec_Num_9)
+        Return decLoadTorque / (adec_Num_12 * adec_Num_9)
       Else
-        Return num2
+        Return decLoadTorque
       End If
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
@@ -297,26 +297,26 @@ Public Class CCalc
                                          ByRef adblKaju As Decimal _
                                          ) As Decimal
     Try
-      Dim num1 As Decimal
+      Dim decRadian As Decimal
       ' G_Num(9) × G_PI / 180 turns an angle given in degrees into the radian argument that
       ' Math.Sin and Math.Cos take.
-      Dim num2 As Decimal
+      Dim decKaju As Decimal
 
       'アームの回転角(rad)計算
-      num1 = CDec(G_Num(9) * G_PI / 180)
+      decRadian = CDec(G_Num(9) * G_PI / 180)
 
       '軸に掛かる荷重(N)計算
-      num2 = CalcOMS1M11AxialLoad(num1)
+      decKaju = CalcOMS1M11AxialLoad(decRadian)
       ' The load goes back through adblKaju before torque is computed, in both drive branches.
-      adblKaju = num2
+      adblKaju = decKaju
 
       If ablnDentatu Then
         'ベルト駆動時
-        Return CDec((num2 * (G_Num(2) / 1000)) / (2 * G_Num(7) * adec_Num_12 * adec_Num_9))
+        Return CDec((decKaju * (G_Num(2) / 1000)) / (2 * G_Num(7) * adec_Num_12 * adec_Num_9))
       Else
         ' Torque = load × (G_Num(2)/1000) / (2 × G_Num(7)), and belt drive further divides by
         ' adec_Num_12 × adec_Num_9.
-        Return CDec((num2 * (G_Num(2) / 1000)) / (2 * G_Num(7)))
+        Return CDec((decKaju * (G_Num(2) / 1000)) / (2 * G_Num(7)))
       End If
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
