@@ -335,10 +335,8 @@ Public Class CCalc
       ' Load = G_Num(11) + G_Num(8) × G_G × (sin θ + G_Num(10) × cos θ). At θ = 0 only the
       ' G_Num(10) part of the bracket remains. At 90° the bracket is 1 and G_Num(10) drops out.
       ' The Decimal angle is widened to Double for Math.Sin and Math.Cos.
-      Dim num As Double
       '軸に掛かる荷重(N)計算
-      num = G_Num(11) + G_Num(8) * G_G * (Math.Sin(adecRadian) + G_Num(10) * Math.Cos(adecRadian))
-      Return CDec(num)
+      Return CDec(G_Num(11) + G_Num(8) * G_G * (Math.Sin(adecRadian) + G_Num(10) * Math.Cos(adecRadian)))
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -424,11 +422,9 @@ Public Class CCalc
   ''' <remarks></remarks>
   Private Function CalcOMS1M11CarInertia() As Decimal
     Try
-      Dim num As Double
       ' m × D²/4 equals m × (D/2)². For example, G_Num(8) = 4 and G_Num(2) = 100 give 4 × 0.01 / 4
       ' = 0.01. G_Num(8) also multiplies G_G in CalcOMS1M11AxialLoad.
-      num = G_Num(8) * (G_Num(2) / 1000) ^ 2 / 4
-      Return CDec(num)
+      Return CDec(G_Num(8) * (G_Num(2) / 1000) ^ 2 / 4)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
