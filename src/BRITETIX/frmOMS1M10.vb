@@ -897,7 +897,7 @@ Public Class frmOMS1M10
                     ' Same mass formula as in DispArmTokusei: 7.85 * 10 * 100 * 50 * 1e-6 = 0.3925
                     ' kg. If any of the four boxes is not numeric, both mass and density become 0.
                     G_Num(4) = G_Num(5) * CType(TextNum19.Text, Decimal) * CType(TextNum17.Text, Decimal) * CType(TextNum18.Text, Decimal) _
-                                               * CDbl(0.000001)
+                                               * 0.000001
                 Else
                     G_Num(5) = 0                   '  密度
                     G_Num(4) = 0
@@ -1020,7 +1020,7 @@ Public Class frmOMS1M10
                     ' kg. The same formula appears in rdoCalc0_CheckedChanged, so change both
                     ' together.
                     G_Num(4) = G_Num(5) * CType(TextNum19.Text, Decimal) * CType(TextNum17.Text, Decimal) * CType(TextNum18.Text, Decimal) _
-                                               * CDbl(0.000001)
+                                               * 0.000001
                 Else
                     G_Num(5) = 0                   '  密度
                     G_Num(4) = 0
