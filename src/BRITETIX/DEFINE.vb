@@ -34,8 +34,6 @@ Module DEFINE
         Dim decAccelRate As Decimal                            '加速度
         Dim strMountAngle As String                            '取付ベース角度
         Dim decMaxSpeed As Decimal                               '最高速度
-        '(20120910)'Add Start 2012.09.11　ID:開発-KT-045(リプレース：Act1019のどっVBA移植)
-        '(20121203)'Add Start 2012.12.06　ID:開発-KT-045(リプレース：Act1019のどっVBA移植) ↓
         Dim strSeriseName As String                            'シリーズ名称 
         Dim strVoltName As String                              '電圧名称
         Dim strDrvTypeName As String                           '駆動方式名称
@@ -43,7 +41,6 @@ Module DEFINE
         Dim strElectBrakeName As String                        '電磁ブレーキ名称
         Dim intCable As Integer                                'ケーブル
         Dim decCableLen As Decimal                             'ケーブル長さ
-        '(20121203)Add Start 2012.12.06　ID:開発-KT-045(リプレース：Act1019のどっVBA移植)↑
         Dim blnStSafety As Boolean                             '□ABS: 'ColSafety-TbCAbs,StloopSafety:StloopCAbs
         Dim blnStInertia As Boolean                            '□LB： 'ColInertia-TbCLB-- : InloopCLB
         Dim blnStAcceleration As Boolean                       '□ACCEL StColAcceleration,StloopAcceleration

@@ -486,8 +486,8 @@ Public Class frmOMS1M01
             G_Option(4) = 0
             G_Option(5) = 1 'Add 2017.01.11
             G_Option(6) = 0 'Add 2019.10.03
-            G_Option(7) = 0 'ac-05  2021.06.11
-            G_Option(8) = 0 'ac-05  2021.06.11
+            G_Option(7) = 0
+            G_Option(8) = 0
 
             For i = 0 To G_Num.Length - 1
                 G_Num(i) = 0

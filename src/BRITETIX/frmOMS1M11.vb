@@ -1068,7 +1068,7 @@ Public Class frmOMS1M11
                 ' Only the shown ratio is blanked. The stored transmission record is kept and
                 ' shows again when Equipped is chosen.
                 lblReducation.Text = String.Empty
-                '高速機能追加-No.5-伝動機構無し時、計算部分は、「その他慣性モーメント計算」には更に修正必要
+                '伝動機構無し時、計算部分は、「その他慣性モーメント計算」には更に修正必要
                 CDefCom.p_bDentatsu = False
             Else
                 btnCalcTransmission.Enabled = True

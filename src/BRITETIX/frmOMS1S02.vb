@@ -288,7 +288,7 @@ Public Class frmOMS1S02
         lbInertia.Text = CStr(G_InertiaValue)
         ' Clear removes the designer columns as well as the items, so the mode-specific column set
         ' below is the only one.
-        lsvMotor.Clear() 'TASK-020:20090513
+        lsvMotor.Clear()
 
         'ﾘｽﾄﾋﾞｭｰの選定条件の列タイトル表示
         Select Case G_Option(2)
@@ -335,7 +335,6 @@ Public Class frmOMS1S02
             End If
         End If
 
-        'TASK-017:20090512
         L_KeisyaFlg = True
 
         ' Goes straight to the results screen. If that screen asks for the menu, this screen
@@ -365,7 +364,6 @@ Public Class frmOMS1S02
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, Me.Shown
-        'TASK-017:20090512
         Dim bDispMsg As Boolean = False
         ' Activated fires on every activation (and not at all without a window manager, hence
         ' Shown). The flag limits the check to the first of these after Load and is cleared at
@@ -399,7 +397,7 @@ Public Class frmOMS1S02
                     Else
                         bDispMsg = True
                     End If
-                Case GC_Manual 'BUGNO0034:20090720 ADD
+                Case GC_Manual
                     bDispMsg = True
             End Select
         End If
@@ -522,7 +520,7 @@ Public Class frmOMS1S02
                         lblMeisaiCnt.Text = lsvMotor.Items.Count.ToString
                     End If
 
-                    L_intSortOrder = -1 'TASK-020:20090513 'TASK-021:20090512 ADD 
+                    L_intSortOrder = -1
                     _SortOrder = 0
 
                 Case 3
@@ -536,7 +534,6 @@ Public Class frmOMS1S02
                     Exit Sub
 
                 Case 2  '戻る
-                    'TASK-023:20090513 MOD
 
                     '入力結果を格納（再読み込み用）
                     InputSave()
@@ -550,7 +547,6 @@ Public Class frmOMS1S02
                         Exit Sub
                     End If
 
-                    'TASK-023:20090513 MOD
                     '入力結果を格納（再読み込み用）
                     InputSave()
 
@@ -887,7 +883,6 @@ Public Class frmOMS1S02
                     btnSelect.Enabled = False
                 End If
             End If
-            'TASK-025:20090512 MOD
             lsvMotor.Items.Clear()
 
             ' Any filter change invalidates the listed results, so the count and Next are reset.
@@ -904,7 +899,6 @@ Public Class frmOMS1S02
                 If Not (drRow Is Nothing) Then
                     lblMotor.Text = DataConverter.GetDbString(drRow("概要"))
 
-                    'TASK-024:20090513 ADD
                     If drRow("概要イメージ") IsNot DBNull.Value Then
                         If File.Exists(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ")))) Then
                             Dim imgOld As Image = picMotor.Image
@@ -917,22 +911,16 @@ Public Class frmOMS1S02
                     Else
                         picMotor.Image = Nothing
                     End If
-                    'TASK-024:20090513 ↑
                 Else
-                    'TASK-024:20090513 ADD
                     lblMotor.Text = String.Empty
                     picMotor.Visible = False
                     picMotor.Image = Nothing
-                    'TASK-024:20090513 ↑
                 End If
             Else
-                'TASK-024:20090513 ADD
                 lblMotor.Text = String.Empty
                 picMotor.Visible = False
                 picMotor.Image = Nothing
-                'TASK-024:20090513 ↑
             End If
-            'TASK-025:20090512 MOD
             mbCmbSet = False
         Catch ex As Exception
             MessageBox.Show(ex.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -1075,7 +1063,6 @@ Public Class frmOMS1S02
                         If Not (drRow Is Nothing) Then
                             lblMotor.Text = DataConverter.GetDbString(drRow("概要"))
 
-                            'TASK-024:20090513
                             If drRow("概要イメージ") IsNot DBNull.Value Then
                                 If File.Exists(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ")))) Then
                                     ' Image.FromFile keeps the file open for as long as the image
@@ -1091,7 +1078,6 @@ Public Class frmOMS1S02
                                 '画像無し
                                 Exit For
                             End If
-                            'TASK-024:20090513 ↑
                         Else
                             '詳細情報無し
                             Exit For
