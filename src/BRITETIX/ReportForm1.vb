@@ -31,7 +31,7 @@ Public Class ReportForm1
             SetDataBase()
             ' Value 1 takes the stepping branch. Values 0, 2 and any other value take the servo
             ' branch, matching the layer DispVisible chose.
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 'ラベルのセットフォント
                 SetFontNameStep()
                 'ラベルのセットする
@@ -64,7 +64,7 @@ Public Class ReportForm1
         ' Only one base layer is set to print, and the other is excluded from printed output. The
         ' same G_Option(2) test as in SetData keeps layer and fields in step.
         Try
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 ConvLayer("ステップベース").VisibleAtPrint = True
                 ConvLayer("サーボベース").VisibleAtPrint = False
                 ConvLayer("ステップベース").MoveTop()
@@ -99,7 +99,7 @@ Public Class ReportForm1
                 ' Value 2 shows lblSBMotor. Every other non-1 value shows lblBLMotor. SetLabelSv
                 ' gives lblBLMotor text only for value 0, so any other value keeps its existing
                 ' caption.
-                If G_Option(2) = 2 Then
+                If G_Option(2) = SABO Then
                     ConvLabelField("lblSBMotor").Visible = True
                     ConvLabelField("lblBLMotor").Visible = False
                 Else
@@ -553,25 +553,25 @@ Public Class ReportForm1
                         ' Label105 takes caption 512 for option 0 and caption 513 for option 2.
                         ' For option 1 it is hidden by DispVisible. For any other value it keeps
                         ' its existing text.
-                        If G_Option(2) = 0 Then
+                        If G_Option(2) = BRUSHLESS Then
                             ConvLabelField("Label105").Text = strLabelName
                         End If
                     Case "513"  '台数　➂
-                        If G_Option(2) = 2 Then
+                        If G_Option(2) = SABO Then
                             ConvLabelField("Label105").Text = strLabelName
                         End If
                     Case "514"  'ドライバ機種
                         ' Captions 514 to 516 belong to Label106 to Label108. DispVisible hides
                         ' those labels for the stepping layout, so the captions are skipped there.
-                        If G_Option(2) <> 1 Then
+                        If G_Option(2) <> STEPPING Then
                             ConvLabelField("Label106").Text = strLabelName
                         End If
                     Case "515"  'ギヤー
-                        If G_Option(2) <> 1 Then
+                        If G_Option(2) <> STEPPING Then
                             ConvLabelField("Label107").Text = strLabelName
                         End If
                     Case "516"  '回生抵抗
-                        If G_Option(2) <> 1 Then
+                        If G_Option(2) <> STEPPING Then
                             ConvLabelField("Label108").Text = strLabelName
                         End If
                     Case "517"  'ブレーキ
@@ -706,11 +706,11 @@ Public Class ReportForm1
                     Case "552"  '➂
                         ' Caption 552 fills lblSBMotor only when G_Option(2) = 2. Caption 553
                         ' fills lblBLMotor only when it is 0.
-                        If G_Option(2) = 2 Then
+                        If G_Option(2) = SABO Then
                             ConvLabelField("lblSBMotor").Text = strLabelName
                         End If
                     Case "553"
-                        If G_Option(2) = 0 Then
+                        If G_Option(2) = BRUSHLESS Then
                             ConvLabelField("lblBLMotor").Text = strLabelName
                         End If
                     Case "554"  '電圧

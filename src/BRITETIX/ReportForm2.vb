@@ -27,7 +27,7 @@ Partial Public Class ReportForm2
 
             'ステップ base サーボbase
 
-            If DEFINE.G_Option(2) = 1 Then
+            If DEFINE.G_Option(2) = STEPPING Then
                 ' Only stepping gets a per-field visibility step. For servo, this class sets
                 ' no field visibility beyond the base layer, so servo fields print as the form
                 ' was designed.
@@ -134,7 +134,7 @@ Partial Public Class ReportForm2
         Try
 
             'ベース図
-            If DEFINE.G_Option(2) = 1 Then
+            If DEFINE.G_Option(2) = STEPPING Then
                 '        ステップ選択時
                 Me.ConvLayer("ステップベース").VisibleAtPrint = True  'ステップベース
                 Me.ConvLayer("サーボベース").VisibleAtPrint = False      'サーボベース

@@ -32,7 +32,7 @@ Public Class ReportForm3
             ' AC servo value 2, takes the servo path. Visibility, font and data for one type must
             ' stay in the same branch, because the data step writes into the fields the visibility
             ' step chose, such as the hyphen fields.
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 DispVisibleStep()
                 SetFontNameStep()
 
@@ -67,7 +67,7 @@ Public Class ReportForm3
             ' Only the mechanism layer of the chosen motor type is shown, and the same mechanism's
             ' layer of the other type is hidden. G_Structure 5, or any value outside 0 to 8,
             ' matches no case and leaves every mechanism layer as the template has it.
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 '結果－計算結果－計算式についてステップ/サーボで表示制御
                 Select Case G_Structure
                     Case GC_Screw
@@ -302,7 +302,7 @@ Public Class ReportForm3
         Try
 
             '結果－計算結果－Kの原因－入力項目についてモーター種類（ACサーボかBLサーボかRKHか）で表示制御
-            If G_Option(2) = 2 Then
+            If G_Option(2) = SABO Then
                 ConvLabelField("lblSvMotor").Visible = True
                 ConvLabelField("lblBlMotor").Visible = False
             Else

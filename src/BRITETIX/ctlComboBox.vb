@@ -397,11 +397,11 @@ Public Class ctlComboBox
                 ' G_Option(2) picks the code passed to every lookup: 1 gives ST, 2 gives SV, 0
                 ' gives BL. Any other value leaves the combo empty.
                 Select Case DEFINE.G_Option(2)
-                    Case 1
+                    Case STEPPING
                         sSeriesType = "ST"
-                    Case 2
+                    Case SABO
                         sSeriesType = "SV"
-                    Case 0
+                    Case BRUSHLESS
                         sSeriesType = "BL"
                     Case Else
                         '何もしない

@@ -473,7 +473,7 @@ Public Class frmOMS1M07
                 grpWorkPattern.Enabled = False
                 radBrand1.Select()
             Else
-                If G_Option(2) = 1 Then
+                If G_Option(2) = STEPPING Then
                     'ステッピングの時
                     grpWorkPattern.Enabled = True
                 Else
@@ -740,13 +740,13 @@ Public Class frmOMS1M07
 
         If radBrand0.Checked = True Then
             'ブラシレスモーター
-            G_Option(2) = 0
+            G_Option(2) = BRUSHLESS
         ElseIf radBrand1.Checked = True Then
             'ステッピングモーター
-            G_Option(2) = 1
+            G_Option(2) = STEPPING
         Else
             'サーボモーター
-            G_Option(2) = 2
+            G_Option(2) = SABO
         End If
 
         ' G_Option(2) is set above before G_Brand is indexed with it. "SV" and "ST" keep both

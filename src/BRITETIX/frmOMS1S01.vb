@@ -423,7 +423,7 @@ Public Class frmOMS1S01
                 grpWorkPattern.Enabled = False
                 radBrand1.Select()
             Else
-                If G_Option(2) = 1 Then
+                If G_Option(2) = STEPPING Then
                     grpWorkPattern.Enabled = True
                 Else
                     grpWorkPattern.Enabled = False
@@ -690,11 +690,11 @@ Public Class frmOMS1S01
         End If
 
         If radBrand0.Checked Then
-            G_Option(2) = 0
+            G_Option(2) = BRUSHLESS
         ElseIf radBrand1.Checked Then
-            G_Option(2) = 1
+            G_Option(2) = STEPPING
         Else
-            G_Option(2) = 2
+            G_Option(2) = SABO
         End If
 
         ' "SV" types enable the stop time and "ST" types disable it. Any other type forces

@@ -292,11 +292,11 @@ Public Class frmOMS1S02
 
         'ﾘｽﾄﾋﾞｭｰの選定条件の列タイトル表示
         Select Case G_Option(2)
-            Case 0
+            Case BRUSHLESS
                 SelListViewBR() '位置
-            Case 1
+            Case STEPPING
                 SelListViewST() '速度
-            Case 2
+            Case SABO
                 SelListViewSV() 'サーボ
         End Select
 
@@ -407,7 +407,7 @@ Public Class frmOMS1S02
             ' Lets pending window messages, such as painting this form, run before the modal
             ' message and again after it.
             Application.DoEvents()
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 '速度の場合
                 MsgBox("ERR1005", ProgramNm)
             Else
@@ -581,7 +581,7 @@ Public Class frmOMS1S02
                             ' factor at 2, the inertia ratio at 3, and the accel rate or "-" at 4.
                             ' The other modes have load safety (or "***") at 2, used-torque safety
                             ' at 3, effective safety at 4 and allowable inertia at 5.
-                            If G_Option(2) = 1 Then
+                            If G_Option(2) = STEPPING Then
                                 G_OMS1S02_Param.decLoadSafety = Nothing
                                 G_OMS1S02_Param.decSafety = CDec(lsvMotor.SelectedItems(0).SubItems(2).Text)
                                 G_OMS1S02_Param.decMaxSafety = Nothing
@@ -615,7 +615,7 @@ Public Class frmOMS1S02
                                 G_OMS1S02_Param.decAccelRate = Nothing
                             End If
 
-                            If G_Option(2) = 1 Then
+                            If G_Option(2) = STEPPING Then
                                 G_OMS1S02_Param.decMaxSpeed = CDec(lsvMotor.SelectedItems(0).SubItems(5).Text)
                                 G_OMS1S02_Param.strMountAngle = lsvMotor.SelectedItems(0).SubItems(6).Text
                             Else
@@ -972,7 +972,7 @@ Public Class frmOMS1S02
         End If
         '取付角カラムのバグ対応
         Select Case G_Option(2)
-            Case 0, 2
+            Case BRUSHLESS, SABO
                 If e.Column = 2 Then
                     ' In modes 0 and 2, column 2 shows the load safety factor, which reads "***"
                     ' when the load torque is zero. Column 8 is a zero-width column holding the
@@ -982,7 +982,7 @@ Public Class frmOMS1S02
                 Else
                     lsvMotor.ListViewItemSorter = New ListViewItemComparer(e.Column, _SortOrder)
                 End If
-            Case 1
+            Case STEPPING
                 lsvMotor.ListViewItemSorter = New ListViewItemComparer(e.Column, _SortOrder)
         End Select
     End Sub
@@ -1273,7 +1273,7 @@ Public Class frmOMS1S02
                         ' effective safety factors plus allowable inertia. decLodingSafety is only
                         ' set in the other branch, so in speed mode it stays 0 and the trailing
                         ' subitem is "0".
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If G_Option(7) = 0 Then
                                 If G_Structure = GC_Manual Then
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
@@ -1495,7 +1495,7 @@ Public Class frmOMS1S02
                         lsvMotor.Columns(intClm).TextAlign = System.Windows.Forms.HorizontalAlignment.Right
                         intClm += 1
 
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If Tekigo_1st = True AndAlso Tekigo_3rd = True AndAlso Tekigo_2nd = True AndAlso Tekigo_MaxSpeed = True Then
                                 Tekigo = True
                             Else
@@ -1518,7 +1518,7 @@ Public Class frmOMS1S02
                         lsvMotor.Columns(intClm).TextAlign = System.Windows.Forms.HorizontalAlignment.Center
                         intClm += 1
 
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If Tekigo_1st = True Then
                                 lvitem.SubItems.Add(clsCalc.CalcRound(decSafety, 2).ToString)
                             Else
