@@ -205,18 +205,18 @@ Public Class CCalc
                                          ByVal ablnDentatu As Boolean _
                                          ) As Decimal
     Try
-      Dim num2 As Decimal
+      Dim decLoadTorque As Decimal
       ' G_Num(4) comes from the shared array and must be set before the call. It is also the mass
       ' term in CalcOMS1M10LoadInertia.
-      num2 = CDec(G_Num(4) * G_G * adec_Num_e / 1000)
+      decLoadTorque = CDec(G_Num(4) * G_G * adec_Num_e / 1000)
 
       ' Belt drive divides by both ratios in Decimal, so a zero in either one throws
       ' DivideByZeroException.
       If ablnDentatu Then
         'ベルト駆動時
-        Return num2 / (adec_Num_12 * adec_Num_9)
+        Return decLoadTorque / (adec_Num_12 * adec_Num_9)
       Else
-        Return num2
+        Return decLoadTorque
       End If
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
@@ -297,26 +297,26 @@ Public Class CCalc
                                          ByRef adblKaju As Decimal _
                                          ) As Decimal
     Try
-      Dim num1 As Decimal
+      Dim decRadian As Decimal
       ' G_Num(9) × G_PI / 180 turns an angle given in degrees into the radian argument that
       ' Math.Sin and Math.Cos take.
-      Dim num2 As Decimal
+      Dim decKaju As Decimal
 
       'アームの回転角(rad)計算
-      num1 = CDec(G_Num(9) * G_PI / 180)
+      decRadian = CDec(G_Num(9) * G_PI / 180)
 
       '軸に掛かる荷重(N)計算
-      num2 = CalcOMS1M11AxialLoad(num1)
+      decKaju = CalcOMS1M11AxialLoad(decRadian)
       ' The load goes back through adblKaju before torque is computed, in both drive branches.
-      adblKaju = num2
+      adblKaju = decKaju
 
       If ablnDentatu Then
         'ベルト駆動時
-        Return CDec((num2 * (G_Num(2) / 1000)) / (2 * G_Num(7) * adec_Num_12 * adec_Num_9))
+        Return CDec((decKaju * (G_Num(2) / 1000)) / (2 * G_Num(7) * adec_Num_12 * adec_Num_9))
       Else
         ' Torque = load × (G_Num(2)/1000) / (2 × G_Num(7)), and belt drive further divides by
         ' adec_Num_12 × adec_Num_9.
-        Return CDec((num2 * (G_Num(2) / 1000)) / (2 * G_Num(7)))
+        Return CDec((decKaju * (G_Num(2) / 1000)) / (2 * G_Num(7)))
       End If
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
@@ -335,10 +335,8 @@ Public Class CCalc
       ' Load = G_Num(11) + G_Num(8) × G_G × (sin θ + G_Num(10) × cos θ). At θ = 0 only the
       ' G_Num(10) part of the bracket remains. At 90° the bracket is 1 and G_Num(10) drops out.
       ' The Decimal angle is widened to Double for Math.Sin and Math.Cos.
-      Dim num As Double
       '軸に掛かる荷重(N)計算
-      num = G_Num(11) + G_Num(8) * G_G * (Math.Sin(adecRadian) + G_Num(10) * Math.Cos(adecRadian))
-      Return CDec(num)
+      Return CDec(G_Num(11) + G_Num(8) * G_G * (Math.Sin(adecRadian) + G_Num(10) * Math.Cos(adecRadian)))
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -424,11 +422,9 @@ Public Class CCalc
   ''' <remarks></remarks>
   Private Function CalcOMS1M11CarInertia() As Decimal
     Try
-      Dim num As Double
       ' m × D²/4 equals m × (D/2)². For example, G_Num(8) = 4 and G_Num(2) = 100 give 4 × 0.01 / 4
       ' = 0.01. G_Num(8) also multiplies G_G in CalcOMS1M11AxialLoad.
-      num = G_Num(8) * (G_Num(2) / 1000) ^ 2 / 4
-      Return CDec(num)
+      Return CDec(G_Num(8) * (G_Num(2) / 1000) ^ 2 / 4)
     Catch ex As Exception
       Library.OutErrorLog(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
       Throw ex
@@ -1067,7 +1063,7 @@ Public Class CCalc
 
       ' Structure 4 needs the check when any of six info objects is set. Other structures look
       ' only at OtherInertiaInfo.
-      If G_Structure = 4 Then
+      If G_Structure = GC_Index Then
         If ccd.OtherInertiaInfo Is Nothing AndAlso _
            ccd.WorkCylinderInfo Is Nothing AndAlso _
            ccd.WorkHollowCylinderInfo Is Nothing AndAlso _

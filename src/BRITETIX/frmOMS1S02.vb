@@ -288,15 +288,15 @@ Public Class frmOMS1S02
         lbInertia.Text = CStr(G_InertiaValue)
         ' Clear removes the designer columns as well as the items, so the mode-specific column set
         ' below is the only one.
-        lsvMotor.Clear() 'TASK-020:20090513
+        lsvMotor.Clear()
 
         'ﾘｽﾄﾋﾞｭｰの選定条件の列タイトル表示
         Select Case G_Option(2)
-            Case 0
+            Case BRUSHLESS
                 SelListViewBR() '位置
-            Case 1
+            Case STEPPING
                 SelListViewST() '速度
-            Case 2
+            Case SABO
                 SelListViewSV() 'サーボ
         End Select
 
@@ -335,7 +335,6 @@ Public Class frmOMS1S02
             End If
         End If
 
-        'TASK-017:20090512
         L_KeisyaFlg = True
 
         ' Goes straight to the results screen. If that screen asks for the menu, this screen
@@ -365,41 +364,40 @@ Public Class frmOMS1S02
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub Me_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated, Me.Shown
-        'TASK-017:20090512
         Dim bDispMsg As Boolean = False
         ' Activated fires on every activation (and not at all without a window manager, hence
         ' Shown). The flag limits the check to the first of these after Load and is cleared at
         ' once. When Load opened the results screen directly (ShowOnReadCSV), the check is skipped.
         If L_KeisyaFlg = True Then
             Select Case G_Structure
-                Case 0
+                Case GC_Screw
                     ' Structures 0 and 2 test G_Num(8); 1, 3 and 8 test G_Num(9); 6 always warns.
                     ' Any nonzero value shows the message.
                     If G_Num(8) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 1
+                Case GC_Belt
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 2
+                Case GC_Rack
                     If G_Num(8) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 3
+                Case GC_Roll
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 8
+                Case GC_Car
                     If G_Num(9) = 0 Then
                     Else
                         bDispMsg = True
                     End If
-                Case 6 'BUGNO0034:20090720 ADD
+                Case GC_Manual
                     bDispMsg = True
             End Select
         End If
@@ -409,7 +407,7 @@ Public Class frmOMS1S02
             ' Lets pending window messages, such as painting this form, run before the modal
             ' message and again after it.
             Application.DoEvents()
-            If G_Option(2) = 1 Then
+            If G_Option(2) = STEPPING Then
                 '速度の場合
                 MsgBox("ERR1005", ProgramNm)
             Else
@@ -522,7 +520,7 @@ Public Class frmOMS1S02
                         lblMeisaiCnt.Text = lsvMotor.Items.Count.ToString
                     End If
 
-                    L_intSortOrder = -1 'TASK-020:20090513 'TASK-021:20090512 ADD 
+                    L_intSortOrder = -1
                     _SortOrder = 0
 
                 Case 3
@@ -536,7 +534,6 @@ Public Class frmOMS1S02
                     Exit Sub
 
                 Case 2  '戻る
-                    'TASK-023:20090513 MOD
 
                     '入力結果を格納（再読み込み用）
                     InputSave()
@@ -550,7 +547,6 @@ Public Class frmOMS1S02
                         Exit Sub
                     End If
 
-                    'TASK-023:20090513 MOD
                     '入力結果を格納（再読み込み用）
                     InputSave()
 
@@ -585,7 +581,7 @@ Public Class frmOMS1S02
                             ' factor at 2, the inertia ratio at 3, and the accel rate or "-" at 4.
                             ' The other modes have load safety (or "***") at 2, used-torque safety
                             ' at 3, effective safety at 4 and allowable inertia at 5.
-                            If G_Option(2) = 1 Then
+                            If G_Option(2) = STEPPING Then
                                 G_OMS1S02_Param.decLoadSafety = Nothing
                                 G_OMS1S02_Param.decSafety = CDec(lsvMotor.SelectedItems(0).SubItems(2).Text)
                                 G_OMS1S02_Param.decMaxSafety = Nothing
@@ -619,7 +615,7 @@ Public Class frmOMS1S02
                                 G_OMS1S02_Param.decAccelRate = Nothing
                             End If
 
-                            If G_Option(2) = 1 Then
+                            If G_Option(2) = STEPPING Then
                                 G_OMS1S02_Param.decMaxSpeed = CDec(lsvMotor.SelectedItems(0).SubItems(5).Text)
                                 G_OMS1S02_Param.strMountAngle = lsvMotor.SelectedItems(0).SubItems(6).Text
                             Else
@@ -887,7 +883,6 @@ Public Class frmOMS1S02
                     btnSelect.Enabled = False
                 End If
             End If
-            'TASK-025:20090512 MOD
             lsvMotor.Items.Clear()
 
             ' Any filter change invalidates the listed results, so the count and Next are reset.
@@ -904,7 +899,6 @@ Public Class frmOMS1S02
                 If Not (drRow Is Nothing) Then
                     lblMotor.Text = DataConverter.GetDbString(drRow("概要"))
 
-                    'TASK-024:20090513 ADD
                     If drRow("概要イメージ") IsNot DBNull.Value Then
                         If File.Exists(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ")))) Then
                             Dim imgOld As Image = picMotor.Image
@@ -917,22 +911,16 @@ Public Class frmOMS1S02
                     Else
                         picMotor.Image = Nothing
                     End If
-                    'TASK-024:20090513 ↑
                 Else
-                    'TASK-024:20090513 ADD
                     lblMotor.Text = String.Empty
                     picMotor.Visible = False
                     picMotor.Image = Nothing
-                    'TASK-024:20090513 ↑
                 End If
             Else
-                'TASK-024:20090513 ADD
                 lblMotor.Text = String.Empty
                 picMotor.Visible = False
                 picMotor.Image = Nothing
-                'TASK-024:20090513 ↑
             End If
-            'TASK-025:20090512 MOD
             mbCmbSet = False
         Catch ex As Exception
             MessageBox.Show(ex.Message, "OMS", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -984,7 +972,7 @@ Public Class frmOMS1S02
         End If
         '取付角カラムのバグ対応
         Select Case G_Option(2)
-            Case 0, 2
+            Case BRUSHLESS, SABO
                 If e.Column = 2 Then
                     ' In modes 0 and 2, column 2 shows the load safety factor, which reads "***"
                     ' when the load torque is zero. Column 8 is a zero-width column holding the
@@ -994,7 +982,7 @@ Public Class frmOMS1S02
                 Else
                     lsvMotor.ListViewItemSorter = New ListViewItemComparer(e.Column, _SortOrder)
                 End If
-            Case 1
+            Case STEPPING
                 lsvMotor.ListViewItemSorter = New ListViewItemComparer(e.Column, _SortOrder)
         End Select
     End Sub
@@ -1075,7 +1063,6 @@ Public Class frmOMS1S02
                         If Not (drRow Is Nothing) Then
                             lblMotor.Text = DataConverter.GetDbString(drRow("概要"))
 
-                            'TASK-024:20090513
                             If drRow("概要イメージ") IsNot DBNull.Value Then
                                 If File.Exists(Path.Combine(ImageFilePath, CStr(drRow("概要イメージ")))) Then
                                     ' Image.FromFile keeps the file open for as long as the image
@@ -1091,7 +1078,6 @@ Public Class frmOMS1S02
                                 '画像無し
                                 Exit For
                             End If
-                            'TASK-024:20090513 ↑
                         Else
                             '詳細情報無し
                             Exit For
@@ -1287,9 +1273,9 @@ Public Class frmOMS1S02
                         ' effective safety factors plus allowable inertia. decLodingSafety is only
                         ' set in the other branch, so in speed mode it stays 0 and the trailing
                         ' subitem is "0".
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If G_Option(7) = 0 Then
-                                If G_Structure = 6 Then
+                                If G_Structure = GC_Manual Then
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
                                 Else
                                     ' Inertia torque is ((rotor + brake inertia) × gear² +
@@ -1319,7 +1305,7 @@ Public Class frmOMS1S02
                                     G_StepKaku = Nothing
                                 End If
 
-                                If G_Structure = 4 OrElse G_Structure = 7 Then
+                                If G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
                                     If G_Option(0) = 1 Then
                                         mchanism = clsData.TransMechInfo
                                         ' strReducationRatio is a string parsed by CDec with the
@@ -1362,7 +1348,7 @@ Public Class frmOMS1S02
                                     Tekigo_2nd = False
                                 End If
                             Else
-                                If G_Structure = 6 Then
+                                If G_Structure = GC_Manual Then
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * G_PI * rMotor("ギヤ比") / 18 * G_dblRpm ^ 2)
                                 Else
                                     decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * G_PI * rMotor("ギヤ比") / 18 * G_dblRpm ^ 2)
@@ -1384,7 +1370,7 @@ Public Class frmOMS1S02
                                     G_StepKaku = Nothing
                                 End If
 
-                                If G_Structure = 4 OrElse G_Structure = 7 Then
+                                If G_Structure = GC_Index OrElse G_Structure = GC_Arm Then
                                     If G_Option(0) = 1 Then
                                         mchanism = clsData.TransMechInfo
                                         G_PulsNum = decDeman / G_StepKaku * CDec(DirectCast(mchanism(0), CDefCom.REC_TRANSMISSION_MECHANISM).strReducationRatio)
@@ -1407,7 +1393,7 @@ Public Class frmOMS1S02
                                 Tekigo_2nd = True
                             End If
 
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 ' The inertia ratio is G_dblInertiaValue over rotor inertia ×
                                 ' 10000 × gear²; brake inertia is not included. Example: 2 /
                                 ' (0.0001 × 10000 × 1) = 2. The motor passes when 許容イナーシャ比 is at
@@ -1430,7 +1416,7 @@ Public Class frmOMS1S02
                                 Tekigo_MaxSpeed = False
                             End If
                         Else
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
                             Else
                                 decInertia = CDec(((rMotor("ローターイナーシャ") + rMotor("電磁Ｂ慣性")) * rMotor("ギヤ比") ^ 2 + G_dblInertiaValue / 10000) * (G_dblRpm / decJissokoTorque) * (2 * G_PI / 60))
@@ -1476,7 +1462,7 @@ Public Class frmOMS1S02
                                 Tekigo_6th = False
                             End If
 
-                            If G_Structure = 6 Then
+                            If G_Structure = GC_Manual Then
                                 ' 許容イナーシャ is scaled by 10000 to compare with G_dblInertiaValue,
                                 ' and it is shown the same way to three places.
                                 If (rMotor("許容イナーシャ") * 10000.0) >= G_dblInertiaValue Then
@@ -1509,7 +1495,7 @@ Public Class frmOMS1S02
                         lsvMotor.Columns(intClm).TextAlign = System.Windows.Forms.HorizontalAlignment.Right
                         intClm += 1
 
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If Tekigo_1st = True AndAlso Tekigo_3rd = True AndAlso Tekigo_2nd = True AndAlso Tekigo_MaxSpeed = True Then
                                 Tekigo = True
                             Else
@@ -1532,7 +1518,7 @@ Public Class frmOMS1S02
                         lsvMotor.Columns(intClm).TextAlign = System.Windows.Forms.HorizontalAlignment.Center
                         intClm += 1
 
-                        If G_Option(2) = 1 Then
+                        If G_Option(2) = STEPPING Then
                             If Tekigo_1st = True Then
                                 lvitem.SubItems.Add(clsCalc.CalcRound(decSafety, 2).ToString)
                             Else
