@@ -295,5 +295,27 @@ namespace Alvovia.Tests
 
             Assert.Equal(new Rectangle(120 * PX, 20 * PX, 0, 120 * PX), line.GetRectangle());
         }
+
+        [Fact]
+        public void MergeFromTheOriginOfAMergeReplacesThatMerge()
+        {
+            CxList list = new CxList();
+            list.Columns = 3;
+            list.Rows = 2;
+            for (short i = 0; i < 6; i++)
+            {
+                list.AddData((short)(i % 3), (short)(i / 3), new CxDataField());
+            }
+            list.SetMergeCell(0, 0, 2, 1);
+
+            // The change a list field's merge sends: start column and row, end column and row.
+            list.ChangeProperty(EmPropertyId.ListMergeCell, "0:0:1:0");
+
+            CxData origin = list.GetCellData(0, 0);
+            Assert.Equal(1, origin.MergeColumn);
+            Assert.Equal(0, origin.MergeRow);
+            Assert.Same(origin, list.GetCellData(1, 0).MergeObj);
+            Assert.Null(list.GetCellData(2, 1).MergeObj);
+        }
     }
 }

@@ -624,10 +624,9 @@ namespace Alvovia.CxCommon.Fed.Object
 		{
 			CxData wStartCell, wCell;
 			wStartCell = (CxData)GetCellData(startCol, startRow);
-			// The origin cell gets the merge end before the cells are marked. Any cell already in
-			// another merge first has that whole merge released, so merges never overlap.
-			wStartCell.MergeColumn = endCol;
-			wStartCell.MergeRow = endRow;
+			// Any cell already in another merge first has that whole merge released, so merges
+			// never overlap. The origin cell gets the merge end after the cells are marked, since
+			// releasing a merge it already starts clears its merge end.
 			for (short wCol = startCol; wCol <= endCol; wCol++)
 			{
 				for (short wRow = startRow; wRow <= endRow; wRow++)
@@ -640,6 +639,8 @@ namespace Alvovia.CxCommon.Fed.Object
 					wCell.MergeObj = wStartCell;
 				}
 			}
+			wStartCell.MergeColumn = endCol;
+			wStartCell.MergeRow = endRow;
 		}
 		/// <summary>
 		/// マージセルを解除する
