@@ -277,6 +277,22 @@ namespace Alvovia.Tests
             Assert.Contains("/Title <feff90785b9a>", File.ReadAllText(qdf, Encoding.GetEncoding("iso-8859-1")));
         }
 
+        /// <summary>Writes an A4 PDF with the image drawn one inch square, one inch from the top left.</summary>
+        private void WriteImagePdf(string png, string file)
+        {
+            var control = new PdfControl();
+            control.Unit = EmUnit.None;
+            control.Open(file, dir);
+            CPage page = control.NewPage();
+            page.SetPaperSize(11905512, 16837795);
+            PdfStream stream = page.NewStream();
+            stream.BeginDraw(false);
+            Assert.Equal(EmPdfError.NoError, stream.DrawImage(png, 1440000, 1440000, 1440000, 1440000));
+            stream.EndDraw();
+            control.OutputPage();
+            control.Close();
+        }
+
         /// <summary>A truecolour PNG that carries a suggested palette (PLTE) stays an RGB image in the PDF.</summary>
         [Fact]
         public void TruecolourPngWithAPaletteStaysRgb()
@@ -290,20 +306,30 @@ namespace Alvovia.Tests
             byte[] bytes = File.ReadAllBytes(png);
             byte[] plte = { 0, 0, 0, 3, (byte)'P', (byte)'L', (byte)'T', (byte)'E', 255, 0, 0, 0x19, 0xe2, 0x09, 0x37 };   // one red entry and its CRC
             File.WriteAllBytes(png, bytes.Take(33).Concat(plte).Concat(bytes.Skip(33)).ToArray());   // after the 8-byte signature and the 25-byte IHDR
-            var control = new PdfControl();
-            control.Unit = EmUnit.None;
-            control.Open(file, dir);
-            CPage page = control.NewPage();
-            page.SetPaperSize(11905512, 16837795);
-            PdfStream stream = page.NewStream();
-            stream.BeginDraw(false);
-            Assert.Equal(EmPdfError.NoError, stream.DrawImage(png, 1440000, 1440000, 1440000, 1440000));
-            stream.EndDraw();
-            control.OutputPage();
-            control.Close();
+            WriteImagePdf(png, file);
 
             int exit;
             Assert.Matches(@"\n\s*\d+\s+0\s+image\s+4\s+4\s+rgb\s+3\s+8 ", Run("pdfimages", "-list " + file, out exit));
+        }
+
+        /// <summary>
+        /// A palette PNG whose tRNS makes index 1 (green) transparent and leaves index 0 (red)
+        /// opaque: columns red, green, blue, green.
+        /// </summary>
+        [Fact]
+        public void PalettePngMasksTheIndicesItsTransparencyChunkMarks()
+        {
+            string png = Path.Combine(dir, "indexed.png"), file = Path.Combine(dir, "indexed.pdf");
+            File.WriteAllBytes(png, Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAQAAAAECAMAAACeL25MAAAACVBMVEX/AAAA/wAAAP8tSs2KAAAAAnRSTlP/AOW3MEoAAAAPSURBVHjaY2BgZGJkQCUAAKwAER1LV6QAAAAASUVORK5CYII="));
+            WriteImagePdf(png, file);
+
+            int exit;
+            Run("pdftoppm", "-r 72 -png -singlefile " + file + " " + Path.Combine(dir, "page"), out exit);
+            using (var bitmap = new Bitmap(Path.Combine(dir, "page.png")))
+            {
+                Assert.Equal(Color.Red.ToArgb(), bitmap.GetPixel(81, 90).ToArgb());     // one inch in, the middle of each 18-pixel column
+                Assert.Equal(Color.White.ToArgb(), bitmap.GetPixel(99, 90).ToArgb());
+            }
         }
 
         [Theory]

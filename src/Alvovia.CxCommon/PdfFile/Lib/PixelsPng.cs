@@ -243,7 +243,9 @@ namespace Alvovia.CxCommon.PdfFile.Lib
                                     }
                                 }
                             }
-                            if (readData)
+                            // An indexed tRNS with no alpha of 0 makes no index transparent, so it
+                            // gives no /Mask.
+                            if (readData && ((colorType != COLORTYPE_INDEXED) || (Array.IndexOf(buffer, (byte) 0) >= 0)))
                             {
                                 this.trans = buffer;
                             }
@@ -333,10 +335,11 @@ namespace Alvovia.CxCommon.PdfFile.Lib
             {
                 string str = string.Empty;
                 writer.Write("/Mask [");
-                // For indexed images, /Mask [0 0] makes palette index 0 transparent.
+                // For indexed images, /Mask makes the palette indices from the first to the last
+                // whose tRNS alpha is 0 transparent; tRNS [255 0] gives "1 1".
                 if (base.colorSpace == 0)
                 {
-                    str = str + string.Format("{0} {0}", 0);
+                    str = str + string.Format("{0} {1}", Array.IndexOf(this.trans, (byte) 0), Array.LastIndexOf(this.trans, (byte) 0));
                 }
                 else
                 {
