@@ -20,15 +20,15 @@ namespace Alvovia.CxCommon.PdfFile.Lib
         static Module GetModule()
         {
             Module module = null;
-            try {
-                for (int cp = 0; cp < corePath.Length; cp++) {
+            for (int cp = 0; cp < corePath.Length; cp++) {
+                try {
                     Assembly asm = System.Reflection.Assembly.Load(corePath[cp]);
                     module = asm.GetModule("PresentationCore.dll");
                     if (module != null) {
                         break;
                     }
+                } catch {
                 }
-            } catch {
             }
             return module;
         }
