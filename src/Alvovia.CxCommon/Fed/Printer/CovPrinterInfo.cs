@@ -547,8 +547,8 @@ namespace Alvovia.CxCommon.Fed.Printer
 		}
 
 		/// <summary>
-		/// Width and height come in hundredths of an inch and are matched against the printer's
-		/// list in tenths of a millimetre.
+		/// Width and height come in tenths of a millimetre and are matched against the printer's
+		/// list in hundredths of an inch.
 		/// </summary>
 		public PaperSize GetPaperSize(long paperWidth, long paperHeight, PrinterSettings printerSettings, string paperName)
 		{
