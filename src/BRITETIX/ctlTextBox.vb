@@ -319,8 +319,7 @@ Imports System.Windows.Forms
                 Return True
             Case Else
                 ' Control characters, including Backspace and Ctrl+V, return here before the
-                ' length check. Pasted text is therefore limited only by the base character-count
-                ' MaxLength.
+                ' length check. Pasted text is counted in ProcessCmdKey.
                 If Char.IsControl(charCode) = True Then
                     Return MyBase.ProcessDialogChar(charCode)
                 End If
@@ -375,6 +374,25 @@ Imports System.Windows.Forms
 
         Return MyBase.ProcessDialogChar(charCode)
 
+    End Function
+
+    ''' <summary>
+    ''' 貼り付け（Ctrl+V、Shift+Insert）もMaxLengthチェックする
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        Dim newText As String
+
+        If (keyData = (Keys.Control Or Keys.V) OrElse keyData = (Keys.Shift Or Keys.Insert)) _
+            AndAlso _LengthAsByte = True AndAlso MyBase.MaxLength <> 0 Then
+            ' The clipboard text replaces any selection, as a typed character does.
+            newText = MyBase.Text.Remove(Me.SelectionStart, MyBase.SelectionLength).Insert(Me.SelectionStart, Clipboard.GetText())
+            If System.Text.Encoding.GetEncoding("Shift-Jis").GetByteCount(newText) > MyBase.MaxLength Then
+                ' Returning True discards the paste, leaving the text unchanged.
+                Return True
+            End If
+        End If
+
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 End Class

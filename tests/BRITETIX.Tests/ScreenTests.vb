@@ -38,4 +38,21 @@ Public Class ScreenTests
         Assert.Equal(screens.Length, built.Count)
     End Sub
 
+    <Fact>
+    Public Sub CustomerNamePastedPastItsByteLimitIsRefused()
+        ScreenTestEnv.Connect()
+        ' The customer name holds 40 Shift-JIS bytes: Ctrl+V with 30 kanji (60 bytes) on the
+        ' clipboard is consumed, so nothing is pasted; 20 kanji (40 bytes) go on to be pasted.
+        OnOwnThread(Sub()
+                        Using s08 As New frmOMS1S08()
+                            Dim consumed = Function(text As String)
+                                               Clipboard.SetText(text)
+                                               Return CBool(CallPrivate(s08.txtCsName, "ProcessCmdKey", New Message(), Keys.Control Or Keys.V))
+                                           End Function
+                            Assert.True(consumed(New String("漢"c, 30)))
+                            Assert.False(consumed(New String("漢"c, 20)))
+                        End Using
+                    End Sub)
+    End Sub
+
 End Class
