@@ -136,6 +136,38 @@ namespace Alvovia.Tests
         }
 
         [Fact]
+        public void BarWidthSetOnALaterPageIsKeptInAnXmlDocument()
+        {
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM.Replace("</Objects></Layer>\n</Layers>",
+                @"<Barcode><Name>Bar1</Name><Start X=""680"" Y=""2000""/><Size Width=""5000"" Height=""500""/><BarcodeType>4</BarcodeType>"
+                + @"<BarSize Index=""0"">1</BarSize><BarSize Index=""1"">2</BarSize><BarSize Index=""2"">3</BarSize><BarSize Index=""3"">4</BarSize>"
+                + "<InputData>12345670</InputData></Barcode></Objects></Layer>\n</Layers>"), Encoding.UTF8);
+            string file;
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.FormPath = dir;
+                draw.DocumentPath = dir;
+                draw.WorkPath = dir;
+                CnForm form = CnForm.Open(draw, "Form1.cfx");
+                CnFileOutJob job = new CnFileOutJob(ConFileType.Xml, "CnDoc.xml");
+                draw.StartJob(job);
+                form.PrintOut();
+                ((CnBarcode)form.CnObjects["Bar1"]).BarWidth(1, 55);
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+                file = job.DocumentFileName;
+            }
+
+            using (DocumentIO doc = new DocumentIO(dir))
+            {
+                doc.Open(file);
+                CxBarcode bar = (CxBarcode)doc[doc.GetPageInfo(1).endIndex].FindObjectByName("Bar1");
+                Assert.Equal(new long[] { 1, 55, 3, 4 }, bar.AdjustData);
+            }
+        }
+
+        [Fact]
         public void DamagedHeaderIsReportedAsADocumentFileError()
         {
             string file = WriteDocument(doc => { }, form => { }, "1");

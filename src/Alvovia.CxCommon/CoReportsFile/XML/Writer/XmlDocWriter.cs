@@ -983,14 +983,13 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
 					this.updateProp.WriteObjFontPropChange(ref this.writer, change, ref cnt, ref firstElement);
 					errNo = this.updateProp.OrderWriteUpdateObj(ref this.writer, obj, change);
 				}
+				// The barcode bar sizes go inside the object's UpdateObject, where the reader takes
+				// them.
+				updateProp.WriteBarcodeBarSize(ref writer);
 				// CloseElement ends UpdateObject, and also a pending inner font element when
 				// firstElement is true. Its return value resets firstElement for the next entry.
 				firstElement = CloseElement(ref close, firstElement);
 			}
-            
-            // Written after all UpdateObject elements have been closed, so the barcode bar-size
-            // output always sits directly under the page element.
-            updateProp.WriteBarcodeBarSize(ref writer);
 
 			firstElement = CloseElement(ref close, firstElement);
 			return errNo;
