@@ -2,12 +2,16 @@ using System;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Xml;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.Document;
 using Alvovia.CnDraw.Object;
+using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.CoReportsFile;
 using Alvovia.CxCommon.CoReportsFile.Cipher;
+using Alvovia.CxCommon.CoReportsFile.XML.Reader;
+using Alvovia.CxCommon.CoReportsFile.XML.Writer;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -165,6 +169,31 @@ namespace Alvovia.Tests
                 CxBarcode bar = (CxBarcode)doc[doc.GetPageInfo(1).endIndex].FindObjectByName("Bar1");
                 Assert.Equal(new long[] { 1, 55, 3, 4 }, bar.AdjustData);
             }
+        }
+
+        [Fact]
+        public void BarCountChangeIsWrittenAndReadAsTheCountNotAsTheFirstBarWidth()
+        {
+            CxBarcode bar = new CxBarcode();
+            bar.AdjustCount = 4;
+            bar.AdjustData = new long[] { 1, 2, 3, 4 };
+            StringWriter text = new StringWriter();
+            XmlTextWriter writer = new XmlTextWriter(text);
+            WriteCommon common = new WriteCommon();
+            WriteUpdateProperty update = new WriteUpdateProperty(ref common);
+            writer.WriteStartElement("UpdateObject");
+            update.OrderWriteUpdateObj(ref writer, bar, new ChangeData { ChangeId = EmPropertyId.BarcodeAdjustCount, Data = 2 });
+            update.OrderWriteUpdateObj(ref writer, bar, new ChangeData { ChangeId = EmPropertyId.BarcodeAdjustData2, Data = 9L });
+            update.WriteBarcodeBarSize(ref writer);
+            writer.WriteEndElement();
+            Assert.Equal(@"<UpdateObject><BarSizeCount>2</BarSizeCount><BarSize Index=""1"">9</BarSize></UpdateObject>", text.ToString());
+
+            ReadCommon readCommon = new ReadCommon();
+            EmPropertyId id = EmPropertyId.None;
+            object data = null;
+            Assert.True(new ReadUpdateProperty(ref readCommon, null).ReadBarcodePropChange(ref id, ref data, "BarSizeCount", "2"));
+            Assert.Equal(EmPropertyId.BarcodeAdjustCount, id);
+            Assert.Equal(2, data);
         }
 
         [Fact]

@@ -708,6 +708,10 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Reader
                         id = EmPropertyId.BarcodeVisibleText;
                         data = System.Convert.ToInt32(readValue);
                         break;
+                    case "BarSizeCount":
+                        id = EmPropertyId.BarcodeAdjustCount;
+                        data = System.Convert.ToInt32(readValue);
+                        break;
                     // The BarSize slot is chosen by barSizeindex, which is set from outside before
                     // each BarSize tag. data is assigned before the slot is resolved.
                     case "BarSize":

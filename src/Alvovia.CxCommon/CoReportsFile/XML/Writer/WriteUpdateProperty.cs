@@ -585,11 +585,12 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
                     break;
 
                 case EmPropertyId.BarcodeAdjustCount:
+                    writer.WriteElementString("BarSizeCount", data.ToString());
+                    break;
                 case EmPropertyId.BarcodeAdjustData1:
-                    // AdjustCount and AdjustData1 share this branch, so a change to either is
-                    // stored with index 0. Each stored entry advances barSizeCount, and setData is
-                    // first sized from the first barcode's AdjustCount and enlarged above when
-                    // full, until WriteBarcodeBarSize resets the counter.
+                    // Each stored entry advances barSizeCount, and setData is first sized from the
+                    // first barcode's AdjustCount and enlarged above when full, until
+                    // WriteBarcodeBarSize resets the counter.
                     this.setData[barSizeCount].index = 0;
                     this.setData[barSizeCount].data = data.ToString();
                     barSizeCount++;
