@@ -2097,7 +2097,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             // DIRECTION
             NumericWriteUint( ( int )cxText.Direction ) ;
 
-            // ANGLE_X10
+            // ANGLE_X100
             NumericWriteUint( ( int )( CxText.ConvEmAngleToNumber( cxText.Angle ) * 100 ) ) ;
 
             // ALIGNMENT
@@ -2311,7 +2311,7 @@ namespace Alvovia.CxCommon.CoReportsFile.Binary.Writer
             // DIRECTION
             nObjectSize += GetNumericUintSize() ;
 
-            // ANGLE_X10
+            // ANGLE_X100
             nObjectSize += GetNumericUintSize() ;
 
             // ALIGNMENT
