@@ -58,7 +58,7 @@ namespace Alvovia.CxCommon.Util
 		/// <summary>単位変換を行わない</summary>
 		None		= 16,
 
-		/// <summary> 1/1000ポイント </summary>
+		/// <summary> 1/1000 トウィップ (内部単位。変換しない None と同じ値) </summary>
 		Twip1000	= 16,
 
 		/// <summary> 1/1000 mm     </summary>
