@@ -140,12 +140,15 @@ namespace Alvovia.Tests
         }
 
         [Fact]
-        public void BarWidthSetOnALaterPageIsKeptInAnXmlDocument()
+        public void BarWidthsSetOnALaterPageAreKeptInAnXmlDocument()
         {
             File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM.Replace("</Objects></Layer>\n</Layers>",
                 @"<Barcode><Name>Bar1</Name><Start X=""680"" Y=""2000""/><Size Width=""5000"" Height=""500""/><BarcodeType>4</BarcodeType>"
                 + @"<BarSize Index=""0"">1</BarSize><BarSize Index=""1"">2</BarSize><BarSize Index=""2"">3</BarSize><BarSize Index=""3"">4</BarSize>"
-                + "<InputData>12345670</InputData></Barcode></Objects></Layer>\n</Layers>"), Encoding.UTF8);
+                + "<InputData>12345670</InputData></Barcode>"
+                + @"<Barcode><Name>Bar2</Name><Start X=""680"" Y=""3000""/><Size Width=""5000"" Height=""500""/><BarcodeType>11</BarcodeType>"
+                + string.Concat(Enumerable.Range(0, 8).Select(i => "<BarSize>" + i + "</BarSize>"))
+                + "<InputData>AB12</InputData></Barcode></Objects></Layer>\n</Layers>"), Encoding.UTF8);
             string file;
             using (CnDraw draw = new CnDraw())
             {
@@ -157,6 +160,7 @@ namespace Alvovia.Tests
                 draw.StartJob(job);
                 form.PrintOut();
                 ((CnBarcode)form.CnObjects["Bar1"]).BarWidth(1, 55);
+                ((CnBarcode)form.CnObjects["Bar2"]).BarWidth(6, 66);
                 form.PrintOut();
                 draw.EndJob();
                 form.Close();
@@ -166,8 +170,9 @@ namespace Alvovia.Tests
             using (DocumentIO doc = new DocumentIO(dir))
             {
                 doc.Open(file);
-                CxBarcode bar = (CxBarcode)doc[doc.GetPageInfo(1).endIndex].FindObjectByName("Bar1");
-                Assert.Equal(new long[] { 1, 55, 3, 4 }, bar.AdjustData);
+                CxFedObject page = doc[doc.GetPageInfo(1).endIndex];
+                Assert.Equal(new long[] { 1, 55, 3, 4 }, ((CxBarcode)page.FindObjectByName("Bar1")).AdjustData);
+                Assert.Equal(new long[] { 0, 1, 2, 3, 4, 5, 66, 7 }, ((CxBarcode)page.FindObjectByName("Bar2")).AdjustData);
             }
         }
 

@@ -546,11 +546,12 @@ namespace Alvovia.CxCommon.CoReportsFile.XML.Writer
             long rc = 0;
             object data;
 
-            // setData is allocated on the first barcode change seen by this instance and is
-            // never cleared here. It is enlarged whenever every slot is already in use.
-            if (setData == null)
+            // setData is allocated for the first barcode change seen by this instance, and again
+            // for a barcode with more adjust values than it holds; it is never cleared here. It is
+            // enlarged whenever every slot is already in use.
+            CxBarcode barcodeObj = (CxBarcode)obj;
+            if (setData == null || setData.Length < barcodeObj.AdjustCount)
             {
-                CxBarcode barcodeObj = (CxBarcode)obj;
                 setData = new barSizeData[barcodeObj.AdjustCount];
             }
             if (barSizeCount >= setData.Length)
