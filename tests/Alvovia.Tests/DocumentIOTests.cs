@@ -2,12 +2,16 @@ using System;
 using System.IO;
 using System.Linq;
 using System.Text;
+using System.Xml;
 using Alvovia.CnDraw;
 using Alvovia.CnDraw.Constants;
 using Alvovia.CnDraw.Document;
 using Alvovia.CnDraw.Object;
+using Alvovia.CxCommon.Change;
 using Alvovia.CxCommon.CoReportsFile;
 using Alvovia.CxCommon.CoReportsFile.Cipher;
+using Alvovia.CxCommon.CoReportsFile.XML.Reader;
+using Alvovia.CxCommon.CoReportsFile.XML.Writer;
 using Alvovia.CxCommon.Fed;
 using Alvovia.CxCommon.Fed.Object;
 using Alvovia.CxCommon.Util;
@@ -133,6 +137,68 @@ namespace Alvovia.Tests
                 Assert.Equal("フィールド1", TextOf(doc[0], "Field1"));
                 Assert.False(doc.AllowPrint);
             }
+        }
+
+        [Fact]
+        public void BarWidthsSetOnALaterPageAreKeptInAnXmlDocument()
+        {
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM.Replace("</Objects></Layer>\n</Layers>",
+                @"<Barcode><Name>Bar1</Name><Start X=""680"" Y=""2000""/><Size Width=""5000"" Height=""500""/><BarcodeType>4</BarcodeType>"
+                + @"<BarSize Index=""0"">1</BarSize><BarSize Index=""1"">2</BarSize><BarSize Index=""2"">3</BarSize><BarSize Index=""3"">4</BarSize>"
+                + "<InputData>12345670</InputData></Barcode>"
+                + @"<Barcode><Name>Bar2</Name><Start X=""680"" Y=""3000""/><Size Width=""5000"" Height=""500""/><BarcodeType>11</BarcodeType>"
+                + string.Concat(Enumerable.Range(0, 8).Select(i => "<BarSize>" + i + "</BarSize>"))
+                + "<InputData>AB12</InputData></Barcode></Objects></Layer>\n</Layers>"), Encoding.UTF8);
+            string file;
+            using (CnDraw draw = new CnDraw())
+            {
+                draw.FormPath = dir;
+                draw.DocumentPath = dir;
+                draw.WorkPath = dir;
+                CnForm form = CnForm.Open(draw, "Form1.cfx");
+                CnFileOutJob job = new CnFileOutJob(ConFileType.Xml, "CnDoc.xml");
+                draw.StartJob(job);
+                form.PrintOut();
+                ((CnBarcode)form.CnObjects["Bar1"]).BarWidth(1, 55);
+                ((CnBarcode)form.CnObjects["Bar2"]).BarWidth(6, 66);
+                form.PrintOut();
+                draw.EndJob();
+                form.Close();
+                file = job.DocumentFileName;
+            }
+
+            using (DocumentIO doc = new DocumentIO(dir))
+            {
+                doc.Open(file);
+                CxFedObject page = doc[doc.GetPageInfo(1).endIndex];
+                Assert.Equal(new long[] { 1, 55, 3, 4 }, ((CxBarcode)page.FindObjectByName("Bar1")).AdjustData);
+                Assert.Equal(new long[] { 0, 1, 2, 3, 4, 5, 66, 7 }, ((CxBarcode)page.FindObjectByName("Bar2")).AdjustData);
+            }
+        }
+
+        [Fact]
+        public void BarCountChangeIsWrittenAndReadAsTheCountNotAsTheFirstBarWidth()
+        {
+            CxBarcode bar = new CxBarcode();
+            bar.AdjustCount = 4;
+            bar.AdjustData = new long[] { 1, 2, 3, 4 };
+            StringWriter text = new StringWriter();
+            XmlTextWriter writer = new XmlTextWriter(text);
+            WriteCommon common = new WriteCommon();
+            WriteUpdateProperty update = new WriteUpdateProperty(ref common);
+            writer.WriteStartElement("UpdateObject");
+            update.OrderWriteUpdateObj(ref writer, bar, new ChangeData { ChangeId = EmPropertyId.BarcodeAdjustCount, Data = 2 });
+            update.OrderWriteUpdateObj(ref writer, bar, new ChangeData { ChangeId = EmPropertyId.BarcodeAdjustData2, Data = 9L });
+            update.WriteBarcodeBarSize(ref writer);
+            writer.WriteEndElement();
+            Assert.Equal(@"<UpdateObject><BarSizeCount>2</BarSizeCount><BarSize Index=""1"">9</BarSize></UpdateObject>", text.ToString());
+
+            ReadCommon readCommon = new ReadCommon();
+            EmPropertyId id = EmPropertyId.None;
+            object data = null;
+            Assert.True(new ReadUpdateProperty(ref readCommon, null).ReadBarcodePropChange(ref id, ref data, "BarSizeCount", "2"));
+            Assert.Equal(EmPropertyId.BarcodeAdjustCount, id);
+            Assert.Equal(2, data);
         }
 
         [Fact]
