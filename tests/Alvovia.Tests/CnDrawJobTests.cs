@@ -218,6 +218,28 @@ namespace Alvovia.Tests
             }
         }
 
+        /// <summary>
+        /// A divided QR takes off only its own children: with none it refuses to remove a QR
+        /// that has another parent.
+        /// </summary>
+        [Fact]
+        public void ParentQrRemovesOnlyItsOwnChildren()
+        {
+            string qr = @"<QR><Name>{0}</Name><Start X=""680"" Y=""1360""/><Size Width=""1000"" Height=""1000""/><Divide>{1}</Divide>{2}</QR>";
+            File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM.Replace("</Objects>", string.Format(qr, "Parent1", true, "")
+                + string.Format(qr, "Parent2", true, "")
+                + string.Format(qr, "Child", false, "") + "</Objects>"), Encoding.UTF8);
+
+            using (CnDraw draw = new CnDraw())
+            {
+                CnForm form = OpenForm(draw);
+                ((CnParentQR)form.CnObjects["Parent1"]).AddChild("Child");
+                Assert.Throws<CnException>(() => ((CnParentQR)form.CnObjects["Parent2"]).RemoveChild("Child"));
+                Assert.Equal("Parent1", ((CnQRField)form.CnObjects["Child"]).ParentQR);
+                form.Close();
+            }
+        }
+
         [Fact]
         public void UnknownLayerNameIsReportedAsLayerNotFound()
         {

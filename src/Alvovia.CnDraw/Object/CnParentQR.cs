@@ -200,6 +200,10 @@ namespace Alvovia.CnDraw.Object
                 CoReports.WriteLogMethod(1, "", new CnException("Alvovia.CnDraw.Error.InvalIdMethods"));
             }
 			//含まれているかどうかチェック
+			if(ChildCount == 0) 
+			{
+				ChildThorow(ERROR_NOT_EXISTS_CHILD,name);
+			}
 			for(int i=0;i < ChildCount;i++) 
 			{
 				if(ChildName(i) == name) 
