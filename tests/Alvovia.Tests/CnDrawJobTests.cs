@@ -220,14 +220,14 @@ namespace Alvovia.Tests
 
         /// <summary>
         /// A divided QR takes off only its own children: with none it refuses to remove a QR
-        /// that has another parent.
+        /// that has another parent, and one whose child list names a text stays itself.
         /// </summary>
         [Fact]
         public void ParentQrRemovesOnlyItsOwnChildren()
         {
             string qr = @"<QR><Name>{0}</Name><Start X=""680"" Y=""1360""/><Size Width=""1000"" Height=""1000""/><Divide>{1}</Divide>{2}</QR>";
             File.WriteAllText(Path.Combine(dir, "Form1.cfx"), FORM.Replace("</Objects>", string.Format(qr, "Parent1", true, "")
-                + string.Format(qr, "Parent2", true, "")
+                + string.Format(qr, "Parent2", true, "") + string.Format(qr, "Parent3", true, "<ChildName>Field1</ChildName>")
                 + string.Format(qr, "Child", false, "") + "</Objects>"), Encoding.UTF8);
 
             using (CnDraw draw = new CnDraw())
@@ -236,6 +236,11 @@ namespace Alvovia.Tests
                 ((CnParentQR)form.CnObjects["Parent1"]).AddChild("Child");
                 Assert.Throws<CnException>(() => ((CnParentQR)form.CnObjects["Parent2"]).RemoveChild("Child"));
                 Assert.Equal("Parent1", ((CnQRField)form.CnObjects["Child"]).ParentQR);
+
+                CnParentQR parent = (CnParentQR)form.CnObjects["Parent3"];
+                Assert.Throws<CnException>(() => parent.RemoveChild("Field1"));
+                Assert.Throws<CnException>(() => parent.RemoveAllChild());
+                Assert.Equal("Parent3", parent.Name);
                 form.Close();
             }
         }

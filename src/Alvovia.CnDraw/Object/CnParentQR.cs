@@ -147,13 +147,13 @@ namespace Alvovia.CnDraw.Object
 
 
 			//変更情報に登録
+            CxObject cxSaveObject = this.cxObject;
 			try 
 			{
 				//親データ登録
                 ChangeProperty(EmPropertyId.QrcodeChildName, name);
 
 				//親データ登録
-                CxObject cxSaveObject = this.cxObject;
                 CxLayer cxLayer = this.cxObject.Layer;
                 // ChangeProperty acts on this.cxObject, so it is pointed at the child briefly to
                 // record the child's PARENT_NAME and is then restored.
@@ -173,6 +173,8 @@ namespace Alvovia.CnDraw.Object
 			}
 			catch 
 			{
+                this.cxObject = cxSaveObject;
+                ((CxQR)this.cxObject).ChildList.Remove(name);
 				ChildThorow(ERROR_ADDCHILD,name);
 			}				
 		}
@@ -217,15 +219,14 @@ namespace Alvovia.CnDraw.Object
 				}
 			}
 			//正常に削除できるかどうか確認
+            CxObject cxSaveObject = this.cxObject;
 			try 
 			{
 				//親データ登録
-                CxObject cxSaveObject;
                 CxLayer cxLayer;
 
                 cxLayer = this.cxObject.Layer;
 
-                cxSaveObject = this.cxObject;
                 this.cxObject = cxLayer.ObjectList[name];
 
 				//子の親名を消去
@@ -246,6 +247,7 @@ namespace Alvovia.CnDraw.Object
 			}
 			catch 
 			{
+                this.cxObject = cxSaveObject;
 				ChildThorow(ERROR_REMOVECHILD,name);
 			}		
 			
@@ -272,18 +274,23 @@ namespace Alvovia.CnDraw.Object
             CxLayer CxLayer = this.cxObject.Layer;
 
             // Each child has its PARENT_NAME cleared by temporarily retargeting this.cxObject. The
-            // original is restored after the loop.
-            foreach (string childName in ((CxQR)this.cxObject).ChildList)
+            // original is restored after the loop, also when a change fails.
+            try
             {
+                foreach (string childName in ((CxQR)this.cxObject).ChildList)
+                {
 
-                this.cxObject = CxLayer.ObjectList[childName];
+                    this.cxObject = CxLayer.ObjectList[childName];
 
-				//子の親名を消去
-                ChangeProperty(EmPropertyId.QrcodeParentQR, "");
+					//子の親名を消去
+                    ChangeProperty(EmPropertyId.QrcodeParentQR, "");
 
+                }
             }
-
-            this.cxObject = CxSaveObject;
+            finally
+            {
+                this.cxObject = CxSaveObject;
+            }
 		
 			//子配列情報を保存
             ChangeProperty(EmPropertyId.QrcodeChildList, new ArrayList());
