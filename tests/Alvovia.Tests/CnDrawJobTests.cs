@@ -218,6 +218,20 @@ namespace Alvovia.Tests
             }
         }
 
+        /// <summary>A copy of a horizontal or vertical line has the same place and size as the line.</summary>
+        [Theory]
+        [InlineData(3000, 1000)]
+        [InlineData(1000, 2000)]
+        public void CopiedLineKeepsItsPlace(int x, int y)
+        {
+            using (CnDraw draw = new CnDraw())
+            {
+                CnPolygon polygon = new CnPolygon(ConPolyType.Lines, new[] { new Point(1000, 1000), new Point(x, y) });
+                CnPolygon copy = new CnPolygon(polygon);
+                Assert.Equal(new[] { 1000L, 1000L, x - 1000L, y - 1000L }, new[] { copy.StartX, copy.StartY, copy.Width, copy.Height });
+            }
+        }
+
         /// <summary>
         /// A divided QR takes off only its own children: with none it refuses to remove a QR
         /// that has another parent, and one whose child list names a text stays itself.

@@ -273,9 +273,8 @@ namespace Alvovia.CnDraw.Object
                 Rectangle subxObject = this.cxObject.GetRectangle();
                 Alvovia.CxCommon.Util.EmUnit unit = EnumConv.EnumToUnit(this.Unit);
                 long tmp = CnDraw.unitConvert.GetUnitToTwips(value , unit);
-                // A zero-width polygon gives a ratio of infinity, or NaN for a zero target width,
-                // and the int cast then gives undefined coordinates.
-                double yratio = (double)tmp / (double)subxObject.Width;
+                // A zero-width polygon (a vertical line) cannot be stretched and keeps its points.
+                double yratio = (subxObject.Width == 0) ? 1 : (double)tmp / (double)subxObject.Width;
                 
                 int FirstX = subxObject.X;
                 Point[] point = new Point[((CxPolygon)this.cxObject).PointArray.Length];
@@ -311,8 +310,8 @@ namespace Alvovia.CnDraw.Object
                 Rectangle subxObject = this.cxObject.GetRectangle();
                 Alvovia.CxCommon.Util.EmUnit unit = EnumConv.EnumToUnit(this.Unit);
                 long tmp = CnDraw.unitConvert.GetUnitToTwips(value , unit);
-                // A zero height fails in the same way as a zero width.
-                double yratio = (double)tmp / (double)subxObject.Height;
+                // A zero height keeps its points in the same way as a zero width.
+                double yratio = (subxObject.Height == 0) ? 1 : (double)tmp / (double)subxObject.Height;
                 
                 int FirstY = subxObject.Y;
                 Point[] point = new Point[((CxPolygon)this.cxObject).PointArray.Length];
