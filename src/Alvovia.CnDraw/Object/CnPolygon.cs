@@ -129,14 +129,13 @@ namespace Alvovia.CnDraw.Object
             {
                 // コピー元の単位に変換する
                 thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetTwipsToUnit(thisObj.PointArray[i].X, UnitType);
-                // Going twips to unit and back to twips as points snaps each coordinate to the
-                // unit's precision. For example, 25 twips in points becomes 1 point and then 20
-                // twips.
+                // Going twips to unit and back to twips snaps each coordinate to the unit's
+                // precision. For example, 25 twips in points becomes 1 point and then 20 twips.
                 thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetTwipsToUnit(thisObj.PointArray[i].Y, UnitType);
 
-                // ポイント単位として内部単位に戻す
-                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, EmUnit.Point);
-                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, EmUnit.Point);
+                // コピー元の単位として内部単位に戻す
+                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, UnitType);
+                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, UnitType);
             }
             //〇コピーにしたがって定義する内容
             //名前はコピーしない
