@@ -15,9 +15,10 @@ namespace Alvovia.CnDraw.Log
         /// <summary>
         /// データのインスタンスを作成します。
         /// </summary>
-        public CnAppenderEventArgs()
+        /// <param name="appender">所属するAppender</param>
+        public CnAppenderEventArgs(CnAppender appender)
         {
-            // 特に処理なし
+            this.appender = appender;
         }
 
         /// <summary>
@@ -25,8 +26,6 @@ namespace Alvovia.CnDraw.Log
         /// </summary>
         public CnAppender GetAppender
         {
-            // No code in this class assigns appender, so this returns null unless it is set
-            // somewhere else.
             get
             {
                 return this.appender;
