@@ -129,14 +129,13 @@ namespace Alvovia.CnDraw.Object
             {
                 // コピー元の単位に変換する
                 thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetTwipsToUnit(thisObj.PointArray[i].X, UnitType);
-                // Going twips to unit and back to twips as points snaps each coordinate to the
-                // unit's precision. For example, 25 twips in points becomes 1 point and then 20
-                // twips.
+                // Going twips to unit and back to twips snaps each coordinate to the unit's
+                // precision. For example, 25 twips in points becomes 1 point and then 20 twips.
                 thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetTwipsToUnit(thisObj.PointArray[i].Y, UnitType);
 
-                // ポイント単位として内部単位に戻す
-                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, EmUnit.Point);
-                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, EmUnit.Point);
+                // コピー元の単位として内部単位に戻す
+                thisObj.PointArray[i].X = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].X, UnitType);
+                thisObj.PointArray[i].Y = (int)CnDraw.unitConvert.GetUnitToTwips(thisObj.PointArray[i].Y, UnitType);
             }
             //〇コピーにしたがって定義する内容
             //名前はコピーしない
@@ -273,9 +272,8 @@ namespace Alvovia.CnDraw.Object
                 Rectangle subxObject = this.cxObject.GetRectangle();
                 Alvovia.CxCommon.Util.EmUnit unit = EnumConv.EnumToUnit(this.Unit);
                 long tmp = CnDraw.unitConvert.GetUnitToTwips(value , unit);
-                // A zero-width polygon gives a ratio of infinity, or NaN for a zero target width,
-                // and the int cast then gives undefined coordinates.
-                double yratio = (double)tmp / (double)subxObject.Width;
+                // A zero-width polygon (a vertical line) cannot be stretched and keeps its points.
+                double yratio = (subxObject.Width == 0) ? 1 : (double)tmp / (double)subxObject.Width;
                 
                 int FirstX = subxObject.X;
                 Point[] point = new Point[((CxPolygon)this.cxObject).PointArray.Length];
@@ -311,8 +309,8 @@ namespace Alvovia.CnDraw.Object
                 Rectangle subxObject = this.cxObject.GetRectangle();
                 Alvovia.CxCommon.Util.EmUnit unit = EnumConv.EnumToUnit(this.Unit);
                 long tmp = CnDraw.unitConvert.GetUnitToTwips(value , unit);
-                // A zero height fails in the same way as a zero width.
-                double yratio = (double)tmp / (double)subxObject.Height;
+                // A zero height keeps its points in the same way as a zero width.
+                double yratio = (subxObject.Height == 0) ? 1 : (double)tmp / (double)subxObject.Height;
                 
                 int FirstY = subxObject.Y;
                 Point[] point = new Point[((CxPolygon)this.cxObject).PointArray.Length];
