@@ -106,10 +106,10 @@ Public Class MechanismTests
 
     ''' <summary>
     ''' Opens the motor list from a manual input as the user does, searches AC200 speed-control BLB motors with no
-    ''' gear and no brake, hands the list to the action, and goes back; the result screen that the action's Next
-    ''' opens is left by Back.
+    ''' gear and no brake, hands the list to the action, and goes back; with thenNext, Next is pressed first, once
+    ''' the action is done, and the result screen it opens is left by Back.
     ''' </summary>
-    Private Shared Sub OnBlbMotorList(ByVal act As Action(Of frmOMS1S02))
+    Private Shared Sub OnBlbMotorList(ByVal act As Action(Of frmOMS1S02), Optional ByVal thenNext As Boolean = False)
         StartAndMenu()
         G_Structure = 6
         Dim listed = False
@@ -121,6 +121,7 @@ Public Class MechanismTests
                                    Dim s02 = TryCast(top, frmOMS1S02)
                                    If s02 Is Nothing Then Exit Sub
                                    If listed Then
+                                       If thenNext Then Exit Sub
                                        t.Stop()
                                        s02.btnBack.PerformClick()
                                        Exit Sub
@@ -133,6 +134,14 @@ Public Class MechanismTests
                                    s02.cboMotor03.Text = "なし"
                                    s02.btnSelect.PerformClick()
                                    act(s02)
+                                   ' Pressed from the queue, as a click comes, so that its result screen runs outside this tick.
+                                   If thenNext Then s02.BeginInvoke(New MethodInvoker(Sub()
+                                                                                           Try
+                                                                                               s02.btnNext.PerformClick()
+                                                                                           Finally
+                                                                                               thenNext = False
+                                                                                           End Try
+                                                                                       End Sub))
                                End Sub
             ' The list's tilt warning, which it gives for every manual input, is closed.
             ShownMessages(Sub()
@@ -174,8 +183,7 @@ Public Class MechanismTests
                                                  s02.lsvMotor.Items(0).Selected = False
                                                  nextAfterLettingGo = s02.btnNext.Enabled
                                                  s02.lsvMotor.Items(1).Selected = True
-                                                 s02.BeginInvoke(New MethodInvoker(AddressOf s02.btnNext.PerformClick))
-                                             End Sub))
+                                             End Sub, True))
         Finally
             SharedValues.PrintWorkPath = workPath
         End Try
